@@ -435,8 +435,9 @@ Public Class Win32API
         x = LV.Columns.Count
         If x < 1 Then Return False 'No columns, nothing to do
         ReDim aryOrder(x - 1)
-        res = SendMessage(LV.Handle, LVM_GETCOLUMNORDERARRAY, x, aryOrder)
-        If res.ToInt32 = 0 Then Return False 'Process failed if result is zero.
+        For Each ch As System.Windows.Forms.ColumnHeader In LV.Columns
+            aryOrder(ch.DisplayIndex) = ch.Index
+        Next
         columns = aryOrder
         Return True
 
@@ -446,8 +447,14 @@ Public Class Win32API
 
         Dim i, x As Int32, res As IntPtr
         x = LV.Columns.Count
-        res = SendMessage(LV.Handle, LVM_SETCOLUMNORDERARRAY, x, columns)
-        If res.ToInt32 = 0 Then Return False 'Process failed if result is zero.
+        If columns Is Nothing OrElse columns.Length < x Then Return False
+        Try
+            For i = 0 To x - 1
+                LV.Columns(columns(i)).DisplayIndex = i
+            Next
+        Catch ex As ArgumentException
+            Return False 'Not an order of these columns.
+        End Try
         Return True
 
     End Function
@@ -476,11 +483,16 @@ Public Class WinINetAPI
 
         Dim statusDWORD As Integer = 0
 
-        If InternetGetConnectedState(statusDWORD, 0) Then
-            Return statusDWORD
-        Else
+        Try
+            If InternetGetConnectedState(statusDWORD, 0) Then
+                Return statusDWORD
+            Else
+                Return 0
+            End If
+        Catch ex As DllNotFoundException
+            ' No wininet here (Mono on Linux): a constant state, so the monitor's server probes decide.
             Return 0
-        End If
+        End Try
 
     End Function
 

@@ -3,7 +3,7 @@ Option Explicit On
 
 Imports System.IO
 Imports System.Data
-Imports System.Data.OleDb
+Imports Jet
 Imports System.Text
 
 ''' <summary>

@@ -54,7 +54,7 @@ Public Class CClipboard
 
 		CCT = m_HASH_CLIPBOARD(nTID)
 
-		With CCT.m_DataSet.Tables(ViewTicketDataSetTable.ResponseRows)
+		With CCT.m_DataSet.Tables(ViewTicketDataSetTable.Ticket_Responses)
 			bClosed = True
 			bOLRQ_HAVE_RESPONSE = False
 			bResponseDone = True
@@ -423,8 +423,8 @@ Public Class CClipboardTicket
 				Dim DR_RESPONSE As DataRelation
 
 				DT_TICKET = .Tables(ViewTicketDataSetTable.Ticket)
-				DT_STATUS = .Tables(ViewTicketDataSetTable.StatusRows)
-				DT_RESPONSE = .Tables(ViewTicketDataSetTable.ResponseRows)
+				DT_STATUS = .Tables(ViewTicketDataSetTable.Ticket_Status)
+				DT_RESPONSE = .Tables(ViewTicketDataSetTable.Ticket_Responses)
 
 				DR_STATUS = New DataRelation("STATUS", DT_TICKET.Columns("tid"), DT_STATUS.Columns("tid"))
 				DR_RESPONSE = New DataRelation("RESPONSES", DT_TICKET.Columns("tid"), DT_RESPONSE.Columns("tid"))

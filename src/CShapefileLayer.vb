@@ -173,7 +173,7 @@ Public Class CShapefileLayer
                     MS_P = New Pen(col)
                 End If
 
-                Dim PM As PolyMap.MapPoint = New PolyMap.MapPoint(m_MLR.shapestring)
+                Dim PM As PolyMap.MapPoint = New PolyMap.MapPoint(m_MLR.shapestring, "")
                 ' The search works on the view rectangle. This test keeps only points that lie
                 ' inside the view polygon.
                 If mpLayerView.IsPointIn(PM) Then

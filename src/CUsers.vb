@@ -182,10 +182,10 @@
         m_account = DR("account")
         m_password = DR("password")
         ' m_account must already be loaded on the line above, because it is passed to
-        ' Crypto.EncryptDecrypt with the stored text. Swapping these lines would hand it the
+        ' Crypto.f with the stored text. Swapping these lines would hand it the
         ' previous account. After this line m_password holds the converted value, not the column
         ' text.
-        m_password = Crypto.EncryptDecrypt(m_account, False, m_password, True)
+        m_password = Crypto.f(m_account, False, m_password, True)
         m_created = DR("created")
         m_created_by = DR("created_by")
         m_updated = DR("updated")
@@ -281,7 +281,7 @@
         ' The account is passed along with the password, so changing m_account also changes what
         ' this returns for the same m_password. Every value list below calls this, so the stored
         ' column never receives m_password as it sits in memory.
-        Return Crypto.EncryptDecrypt(m_account, True, m_password, True)
+        Return Crypto.f(m_account, True, m_password, True)
     End Function
     '********************************************************************************
     Public Function GET_SQL_VALUES(ByVal bIncludeID As Boolean) As String

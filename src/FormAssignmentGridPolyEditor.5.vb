@@ -173,7 +173,7 @@ Partial Public Class FormAssignmentGridPolyEditor
                 ' The label box is centred on the block point. A point at pixel (200,100) with a
                 ' 40x14 box is filled and written from (180,93).
                 x = BL.point.ToPixPointF(m_MapCoords).X : y = BL.point.ToPixPointF(m_MapCoords).Y
-                G.FillRectangle(BL.fill, x - BL.rect.Width / 2, y - BL.rect.Height / 2, BL.rect.Width, BL.rect.Height)
+                G.FillRectangle(BL.fill, CSng(x - BL.rect.Width / 2), CSng(y - BL.rect.Height / 2), BL.rect.Width, BL.rect.Height)
                 G.DrawString(BL.text, BL.font, BL.brush, x - BL.rect.Width / 2, y - BL.rect.Height / 2)
             Next
         End If

@@ -671,7 +671,9 @@ Partial Public Class FormAssignmentGridPolyEditor
 
 #Region " Map Menu "
     Private Sub MenuItem_Zoom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem_Zoom1.Click, MenuItem_Zoom2.Click, MenuItem_Zoom3.Click, MenuItem_Zoom4.Click, MenuItem_Zoom5.Click, MenuItem_Zoom6.Click, MenuItem_Zoom7.Click, MenuItem_Zoom8.Click, MenuItem_Zoom9.Click, MenuItem_Zoom10.Click
-        MAP_HELPER_ZoomToLevel(5)
+        ' Each item zooms to its own level: MenuItem_Zoom1 to level 1 ... MenuItem_Zoom10 to level 10.
+        Dim Items() As MenuItem = {MenuItem_Zoom1, MenuItem_Zoom2, MenuItem_Zoom3, MenuItem_Zoom4, MenuItem_Zoom5, MenuItem_Zoom6, MenuItem_Zoom7, MenuItem_Zoom8, MenuItem_Zoom9, MenuItem_Zoom10}
+        MAP_HELPER_ZoomToLevel(Array.IndexOf(Items, sender) + 1)
     End Sub
 #End Region
 

@@ -168,7 +168,7 @@ EndOfFor:
         Dim streamRequest As IO.Stream
         Dim buffer() As Byte
 
-        szArgs = Crypto.HexEncode(Crypto.Encrypt_String("lanletra", True, szArgs))
+        szArgs = Crypto.HexEncode(Crypto.f("lanletra", True, szArgs))
         szHttpUri = "http://" + m_AppData.ServerHostname + ":" + m_AppData.ServerPort.ToString + "/LanletraWeb/LanletraUpload.nap?arg=" + szArgs
         Dim WebReq As HttpWebRequest = CType(WebRequest.Create(szHttpUri), HttpWebRequest)
         WebReq.Method = "POST"                              ' must be POST to be a file upload
@@ -256,7 +256,7 @@ EndOfFor:
             SB.AppendFormat("length={0}{1}", FI.Length, vbCrLf)
             If bResumeMode = False Then SB.Append("chunksize=" + nChunkSize.ToString + vbCrLf)
             sFields = SB.ToString()
-            sMessage = Crypto.HexEncode(Crypto.Encrypt_String("lanletra", True, sFields))
+            sMessage = Crypto.HexEncode(Crypto.f("lanletra", True, sFields))
             szURI = String.Format("http://{0}:{1}{2}?arg={3}", N.web_host, N.web_port, szSRV_FILE_PATH, sMessage)
 
             LanletraUploadFile_DoWebRequest_GetResponse(szURI, "GET", m_AppData.ServerUsername, m_AppData.ServerPassword, fldsResponse)
@@ -288,7 +288,7 @@ EndOfFor:
             SB.Append("fid=" + szFID + vbCrLf)
             SB.Append(szCommitArgs)
             sFields = SB.ToString
-            sMessage = Crypto.HexEncode(Crypto.Encrypt_String("lanletra", True, sFields))
+            sMessage = Crypto.HexEncode(Crypto.f("lanletra", True, sFields))
             szURI = String.Format("http://{0}:{1}{2}?arg={3}", N.web_host, N.web_port, szSRV_FILE_PATH, sMessage)
 
             LanletraUploadFile_DoWebRequest_GetResponse(szURI, "GET", m_AppData.ServerUsername, m_AppData.ServerPassword, fldsResponse)
@@ -379,7 +379,7 @@ EndOfFor:
         SB.Append("length=" + nChunkSizeActual.ToString + vbCrLf)
         SB.Append("crc=" + WebTMS.CRC32.CalcCRC32(buff, nChunkSizeActual).ToString + vbCrLf)
         szFields = SB.ToString
-        szEncryptedArgs = Crypto.HexEncode(Crypto.Encrypt_String("lanletra", True, szFields))
+        szEncryptedArgs = Crypto.HexEncode(Crypto.f("lanletra", True, szFields))
         szArgs = String.Format("http://{0}:{1}{2}?arg={3}", N.web_host, N.web_port, szNAP, szEncryptedArgs)
         szPassword = Crypto.Password(6)
         htParams = New Hashtable

@@ -42,7 +42,7 @@ Public Class FormTicketNote
                 m_NOTE.CopyFrom(TN)
             End If
         Catch ex As Exception
-            MsgBox(String.Format("Error posting note:{0}{0}{1}", vbCrLf, ex.Message), MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation)
+            MsgBox(String.Format("Error posting note:{0}{0}{1}", vbCrLf, ex.Message), MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
             e.Cancel = True
         End Try
     End Sub

@@ -48,6 +48,49 @@ Partial Public Class FormViewTicket_IR
         UpdateUI()
     End Sub
 
+    Private Sub CheckBoxKeepOnClipboard_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxKeepOnClipboard.CheckedChanged
+        ' Load sets the box from the clipboard ticket; only a change is written and saved.
+        If (m_ClipboardTicket Is Nothing) OrElse (m_ClipboardTicket.m_bKeepOnClipboard = CheckBoxKeepOnClipboard.Checked) Then Exit Sub
+        m_ClipboardTicket.m_bKeepOnClipboard = CheckBoxKeepOnClipboard.Checked
+        m_AppData.CLIPBOARD_SAVE()
+    End Sub
+
+    ''' <summary>
+    ''' Posts a response for this ticket with the user button's code as the default, as the main
+    ''' window's F1-F4 do for a list row, then reloads the view.
+    ''' </summary>
+    Private Sub btnIR_F1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIR_F1.Click, btnIR_F2.Click, btnIR_F3.Click, btnIR_F4.Click
+        Dim szFN As String = "F" & CStr(Array.IndexOf(New Button() {btnIR_F1, btnIR_F2, btnIR_F3, btnIR_F4}, sender) + 1)
+        Dim szCode As String = m_AppData.USER_OPTION_GET(USER_OPTION.GetOptionEnum(String.Format("USER_RESP_BUTTON_{0}_CODE", szFN)))
+        If (m_AppData.IS_VALID_RESPONSE_CODE(szCode) = False) Then
+            MsgBox(String.Format("Warning:  User Button {1} has response code {2},{0}which is no longer a valid code.{0}{0}Please update in settings.", vbCrLf, szFN, szCode), MsgBoxStyle.Information)
+            szCode = ""
+        End If
+
+        Dim dlgPostResp As New FormPostResponse
+        dlgPostResp.m_AppData = m_AppData
+        dlgPostResp.m_TICKETS = New ArrayList(New DataRow() {m_DR_Ticket})
+        dlgPostResp.m_szRespCodeDefault = szCode
+        ' Clipboard tickets post in the AL context, as the main window's clipboard does.
+        If (m_szArea = "IR") Then
+            dlgPostResp.m_Context = FormPostResponse.FormPostResponseContext.Context_IR
+        Else
+            dlgPostResp.m_Context = FormPostResponse.FormPostResponseContext.Context_AL
+        End If
+        Dim dlgResult As DialogResult = dlgPostResp.ShowDialog(Me)
+        dlgPostResp.Dispose()
+        If (dlgResult = DialogResult.Cancel) Then Exit Sub
+
+        m_bResponsesUpdated = True
+        ' Offline the response is only queued, so there is nothing new to load.
+        If (m_AppData.ONLINE = False) Then Exit Sub
+        If (REFRESH_FORM_DATASET() = False) Then
+            Me.Close()
+            Exit Sub
+        End If
+        REFRESH_FORM_DATA_VIEW()
+    End Sub
+
     Private Sub Init_UserButtons(ByVal szTicketStage As String)
         Dim m_graphics As Graphics
         Dim szButtonText As String

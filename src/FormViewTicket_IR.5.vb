@@ -505,6 +505,57 @@ Partial Public Class FormViewTicket_IR : Inherits System.Windows.Forms.Form
         SET_MAP_MODE(MapMode.Mode_NearPoint)
     End Sub
 
+    ''' <summary>
+    ''' Set while the label box is synced to the selected layer, so the sync changes no layer.
+    ''' </summary>
+    Private m_bIgnoreLayerLabelChange As Boolean = False
+
+    Private Sub ListViewLayers_ItemCheck(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs) Handles ListViewLayers.ItemCheck
+        ' The tab init checks each item before it sets its Tag.
+        Dim L As CShapefileLayer = CType(ListViewLayers.Items(e.Index).Tag, CShapefileLayer)
+        If L Is Nothing Then Exit Sub
+        L.m_bLayerVisible = (e.NewValue = CheckState.Checked)
+        MAP_RefreshLocalLayers()
+    End Sub
+
+    ''' <summary>
+    ''' The label box shows, and sets, the labelling of the selected layers. It stays hidden
+    ''' while none is selected.
+    ''' </summary>
+    Private Sub ListViewLayers_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListViewLayers.SelectedIndexChanged
+        Dim bAny As Boolean = (ListViewLayers.SelectedItems.Count > 0)
+        CheckBoxLabelThisLayer.Visible = bAny
+        CheckBoxLabelThisLayer.Enabled = bAny
+        If bAny Then
+            m_bIgnoreLayerLabelChange = True
+            CheckBoxLabelThisLayer.Checked = CType(ListViewLayers.SelectedItems(0).Tag, CShapefileLayer).m_bLabelFeatures
+            m_bIgnoreLayerLabelChange = False
+        End If
+    End Sub
+
+    Private Sub CheckBoxLabelThisLayer_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBoxLabelThisLayer.CheckedChanged
+        If m_bIgnoreLayerLabelChange Then Exit Sub
+        For Each lvi As ListViewItem In ListViewLayers.SelectedItems
+            CType(lvi.Tag, CShapefileLayer).m_bLabelFeatures = CheckBoxLabelThisLayer.Checked
+            lvi.SubItems(1).Text = IIf(CheckBoxLabelThisLayer.Checked, "Yes", "No")
+        Next
+        MAP_RefreshLocalLayers()
+    End Sub
+
+    Private Sub CheckBoxShowLocalLayers_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBoxShowLocalLayers.CheckedChanged, CheckBoxShowLabelsGlobal.CheckedChanged
+        MAP_RefreshLocalLayers()
+    End Sub
+
+    ''' <summary>
+    ''' Re-renders the local layer overlay for the current map and repaints. Before the first map
+    ''' is loaded there is nothing to draw on.
+    ''' </summary>
+    Private Sub MAP_RefreshLocalLayers()
+        If m_bMapTabInitialized = False Then Exit Sub
+        HELPER_MAP_RenderLocalLayersImage(m_Map.Size, m_MapCoords)
+        m_Map.Invalidate()
+    End Sub
+
     Private Sub btnMAP_MODE_Place_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMAP_MODE_Place.Click
         SET_MAP_MODE(MapMode.Mode_PlaceID)
     End Sub

@@ -61,7 +61,7 @@ Partial Public Class FormViewTicket_IR
                 ' in any case.
                 Select Case (CStr(m_NEAR_Target.ShapeType)).ToUpper
                     Case "1", "POINT"
-                        Dim mp As WebTMS.PolyMap.MapPoint = New WebTMS.PolyMap.MapPoint(mlr.shapestring, mlr.get_attrib(shpInNm).Trim)
+                        Dim mp As WebTMS.PolyMap.MapPoint = New WebTMS.PolyMap.MapPoint(mlr.shapestring, mlr.attrib(shpInNm).Trim)
                         If x.IsPointIn(mp) = True Then
                             Dim d As Double = mp.DistanceTo(nearPoint)
                             If shpRelDist < 0 Or d < shpRelDist Then
@@ -70,7 +70,7 @@ Partial Public Class FormViewTicket_IR
                             End If
                         End If
                     Case "3", "LINE"
-                        Dim ml As WebTMS.PolyMap.MapLine = New WebTMS.PolyMap.MapLine(mlr.shapestring, mlr.get_attrib(shpInNm).Trim)
+                        Dim ml As WebTMS.PolyMap.MapLine = New WebTMS.PolyMap.MapLine(mlr.shapestring, mlr.attrib(shpInNm).Trim)
                         If x.Intersects(ml) = True Then
                             Dim d As Double = ml.DistanceTo(nearPoint)
                             If shpRelDist < 0 Or d < shpRelDist Then
@@ -79,7 +79,7 @@ Partial Public Class FormViewTicket_IR
                             End If
                         End If
                     Case "5", "POLY", "POLYGON"
-                        Dim mp As WebTMS.PolyMap.MapPoly = New WebTMS.PolyMap.MapPoly(mlr.shapestring, mlr.get_attrib(shpInNm).Trim)
+                        Dim mp As WebTMS.PolyMap.MapPoly = New WebTMS.PolyMap.MapPoly(mlr.shapestring, mlr.attrib(shpInNm).Trim)
                         If x.Intersects(mp) = True Then
                             Dim d As Double = mp.DistanceTo(nearPoint)
                             ' A polygon that contains the point gets distance 0, so it ranks ahead

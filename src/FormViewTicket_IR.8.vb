@@ -642,6 +642,49 @@ Partial Public Class FormViewTicket_IR
 
     End Function
 
+    Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
+        ' The parameter's defaults select the ticket text. PrintPage reads it page by page.
+        m_PrintTicketParam = New CPrintTicketParam
+        m_PrintTicketParam.InitPrint(GET_PRINT_TEXT(m_PrintTicketParam))
+        If PrintDialog1.ShowDialog(Me) = DialogResult.OK Then
+            PrintDocument1.DocumentName = Me.Text.Replace("/", "-").Replace("\", "-")
+            Try
+                PrintDocument1.Print()
+            Catch ex As Exception
+                MsgBox("Error Printing Ticket:" & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Exclamation)
+            End Try
+        End If
+        m_PrintTicketParam.Dispose()
+        m_PrintTicketParam = Nothing
+    End Sub
+
+    ''' <summary>
+    ''' Prints as many lines of the print text as fit on the page and asks for another page until
+    ''' the text runs out.
+    ''' </summary>
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        Dim nLinesCount As Integer = 0
+        Dim strLine As String
+        Dim Printfont As New Font("Courier New", 10, FontStyle.Regular, GraphicsUnit.Point)
+        Dim PrintBrush As New SolidBrush(Color.Black)
+        Dim fLineHeight As Single = Printfont.GetHeight(e.Graphics)
+
+        e.HasMorePages = True
+        Do While nLinesCount < e.MarginBounds.Height / fLineHeight
+            strLine = m_PrintTicketParam.m_StringReader.ReadLine()
+            If strLine Is Nothing Then
+                e.HasMorePages = False
+                m_PrintTicketParam.m_StringReader.Close()
+                Exit Do
+            End If
+            e.Graphics.DrawString(strLine, Printfont, PrintBrush, e.MarginBounds.Left, e.MarginBounds.Top + (nLinesCount * fLineHeight), New StringFormat())
+            nLinesCount += 1
+        Loop
+
+        Printfont.Dispose()
+        PrintBrush.Dispose()
+    End Sub
+
     ' Our default print template
     Private Function GET_PRINT_TEXT_OLD() As String
 

@@ -28,6 +28,86 @@ Public Class Lanletra
 
     End Sub
 
+#Region "Startup Checks"
+
+    ''' <summary>
+    ''' Reads a web launch from the command line the way LoginFromWeb does: host, port, account,
+    ''' password, login time and program. False with no arguments, and False with the error text for
+    ''' credentials older than the 120-hour limit or made for another program.
+    ''' </summary>
+    Public Shared Function ParseCommandLineArguments(ByRef szHost As String, ByRef nPort As Integer, ByRef szUser As String, ByRef szPass As String, ByRef szTime As String, ByRef szApp As String, ByRef szErr As String) As Boolean
+        Dim sArgs() As String = Environment.GetCommandLineArgs
+        If sArgs.Length < 2 Then Return False
+
+        Dim sLogin() As String
+        Dim sData As String
+        Try
+            sLogin = Split(sArgs(1), "?")
+            sLogin = Split(sLogin(1), "#")
+            sData = Crypto.HexToAsc(sLogin(0))
+            sData = Crypto.f(sData.Substring(0, 6), False, sData.Substring(6))
+            sLogin = sData.Split(",")
+
+            If DateDiff(DateInterval.Hour, DateTime.Parse(sLogin(4)), Now) >= 120 Then
+                szErr = "Login credentials are more than 120 hours old, log in again!"
+                Return False
+            End If
+            If Not sLogin(5).ToLower = (System.Reflection.Assembly.GetExecutingAssembly.GetName.Name & ".exe").ToLower Then
+                szErr = "Login credentials are incorrect, log in again!"
+                Return False
+            End If
+
+            szHost = sLogin(0)
+            nPort = CInt(sLogin(1))
+            szUser = sLogin(2)
+            szPass = sLogin(3)
+            szTime = sLogin(4)
+            szApp = sLogin(5)
+        Catch ex As Exception
+            szErr = "Login credentials are incorrect, log in again!"
+            Return False
+        End Try
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Asks the server's clock (/Parsley). False with the error text when the server can't be
+    ''' reached or the clocks differ by more than 5 minutes.
+    ''' </summary>
+    Public Shared Function ParsleyEx(ByVal szHost As String, ByVal nPort As Integer, ByRef szErr As String) As Boolean
+        Dim tServer As Date
+        Dim wclient As New WebClient
+        Try
+            wclient.Headers.Add("Cache-Control", "no-cache")
+            tServer = CDate(Encoding.ASCII.GetString(wclient.DownloadData(String.Format("http://{0}:{1}/Parsley", szHost, nPort))))
+        Catch ex As Exception
+            szErr = String.Format("Unable to get time from server ({0}:{1}): {2}", szHost, nPort, ex.Message)
+            Return False
+        Finally
+            wclient.Dispose()
+        End Try
+
+        If Math.Abs(DateDiff(DateInterval.Minute, tServer.ToUniversalTime(), Now.ToUniversalTime())) > 5 Then
+            szErr = "Your computer's time is off by more than 5 minutes.  You must adjust your time to match the server time which is currently " & tServer & " before you can proceed."
+            Return False
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' The version of the program file that the server serves at szPath (the getver command).
+    ''' </summary>
+    Public Function GetProgramVersion(ByVal szPath As String, ByRef szResponse As String, ByRef szErr As String) As Boolean
+        szResponse = GetVer("getver;" & szPath)
+        If szResponse.StartsWith("ERR") Then
+            szErr = szResponse
+            Return False
+        End If
+        Return True
+    End Function
+
+#End Region
+
 #Region ".INI File Methods"
 
     Public Shared Sub INI_LoadDefaults(ByRef theDefaultServers As ArrayList, ByRef theDefaultAccount As String)

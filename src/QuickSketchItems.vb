@@ -195,3 +195,108 @@ Public Class QuickSketchItem_Pen
     End Sub
 
 End Class
+
+''' <summary>
+''' Base of every sketch tool: a start and an end point, a colour, a line width and a text.
+''' </summary>
+Public MustInherit Class QuickSketchItem
+    Protected m_ptStart As System.Drawing.Point
+    Protected m_ptEnd As System.Drawing.Point
+    Protected m_Color As System.Drawing.Color
+    Protected m_Width As Integer
+    Protected m_Text As String
+
+    Public Sub New(ByVal ptStart As System.Drawing.Point, ByVal ptEnd As System.Drawing.Point, ByVal C As System.Drawing.Color, ByVal nLineWidth As Integer, ByVal szText As String)
+        m_ptStart = ptStart
+        m_ptEnd = ptEnd
+        m_Color = C
+        m_Width = nLineWidth
+        m_Text = szText
+    End Sub
+
+    Public MustOverride ReadOnly Property IsDegenerate() As Boolean
+
+    Public MustOverride Sub Render(ByRef G As System.Drawing.Graphics)
+
+    Public Overridable Property EndPoint() As Point
+        Get
+            Return (Me.m_ptEnd)
+        End Get
+        Set(ByVal Value As Point)
+            Me.m_ptEnd = Value
+        End Set
+    End Property
+
+    Public Sub DebugInfo()
+        Debug.WriteLine(String.Format("{0}: {1} - {2}", Me.GetType().Name, m_ptStart, m_ptEnd))
+    End Sub
+End Class
+
+Public Class QuickSketchItem_Rectangle
+    Inherits QuickSketchItem
+
+    Public Sub New(ByVal ptStart As System.Drawing.Point, ByVal ptEnd As System.Drawing.Point, ByVal C As System.Drawing.Color, ByVal nLineWidth As Integer, ByVal szText As String)
+        MyBase.New(ptStart, ptEnd, C, nLineWidth, szText)
+    End Sub
+
+    Public Overrides ReadOnly Property IsDegenerate() As Boolean
+        Get
+            Return (m_ptStart.Equals(m_ptEnd))
+        End Get
+    End Property
+
+    Public Overrides Sub Render(ByRef G As System.Drawing.Graphics)
+        Dim pen As Pen = New Pen(Me.m_Color, m_Width)
+        G.SmoothingMode = SmoothingMode.AntiAlias
+        ' Corners are normalised so the user can drag in any direction.
+        G.DrawRectangle(pen, Rectangle.FromLTRB(Math.Min(m_ptStart.X, m_ptEnd.X), Math.Min(m_ptStart.Y, m_ptEnd.Y), Math.Max(m_ptStart.X, m_ptEnd.X), Math.Max(m_ptStart.Y, m_ptEnd.Y)))
+
+        pen.Dispose()
+    End Sub
+End Class
+
+Public Class QuickSketchItem_Line
+    Inherits QuickSketchItem
+
+    Public Sub New(ByVal ptStart As System.Drawing.Point, ByVal ptEnd As System.Drawing.Point, ByVal C As System.Drawing.Color, ByVal nLineWidth As Integer, ByVal szText As String)
+        MyBase.New(ptStart, ptEnd, C, nLineWidth, szText)
+    End Sub
+
+    Public Overrides ReadOnly Property IsDegenerate() As Boolean
+        Get
+            Return (m_ptStart.Equals(m_ptEnd))
+        End Get
+    End Property
+
+    Public Overrides Sub Render(ByRef G As System.Drawing.Graphics)
+        Dim pen As Pen = New Pen(Me.m_Color, m_Width)
+        pen.StartCap = LineCap.Round
+        pen.EndCap = LineCap.Round
+        G.SmoothingMode = SmoothingMode.AntiAlias
+        G.DrawLine(pen, Me.m_ptStart, Me.m_ptEnd)
+        pen.Dispose()
+    End Sub
+End Class
+
+Public Class QuickSketchItem_Arrow
+    Inherits QuickSketchItem
+
+    Public Sub New(ByVal ptStart As System.Drawing.Point, ByVal ptEnd As System.Drawing.Point, ByVal C As System.Drawing.Color, ByVal nLineWidth As Integer, ByVal szText As String)
+        MyBase.New(ptStart, ptEnd, C, nLineWidth, szText)
+    End Sub
+
+    Public Overrides ReadOnly Property IsDegenerate() As Boolean
+        Get
+            Return (m_ptStart.Equals(m_ptEnd))
+        End Get
+    End Property
+
+    Public Overrides Sub Render(ByRef G As System.Drawing.Graphics)
+        Dim pen As Pen = New Pen(Me.m_Color, m_Width)
+        ' The arrow head sits at the end point, the place the drag finished.
+        pen.CustomEndCap = New AdjustableArrowCap(4, 4)
+        G.SmoothingMode = SmoothingMode.AntiAlias
+        G.DrawLine(pen, Me.m_ptStart, Me.m_ptEnd)
+        pen.Dispose()
+    End Sub
+End Class

@@ -24,7 +24,7 @@ Module STARTUP
         With host_info
 
 
-            bConnected = LanletraHelper.ParseCommandLineArguments(.m_szLanletra_Host, _
+            bConnected = Lanletra.ParseCommandLineArguments(.m_szLanletra_Host, _
                                                                 .m_nLanletra_Port, _
                                                                 .m_szLanletra_USER, _
                                                                 .m_szLanletra_PASS, _

@@ -81,13 +81,13 @@ Public Class StartupFormThread
         Dim sb As New StringBuilder(4096)
 
         If m_StartupParam.m_bDoParsley Then
-            If Not LanletraHelper.ParsleyEx(m_StartupParam.m_AppData.ServerHostname, m_StartupParam.m_AppData.ServerPort, szError) Then
+            If Not WebTMS.Lanletra.ParsleyEx(m_StartupParam.m_AppData.ServerHostname, m_StartupParam.m_AppData.ServerPort, szError) Then
                 m_StartupParam.m_AppData.m_szLastError = (String.Format("Error Connecting To Server{0}{0}{1}", vbNewLine, szError))
                 Exit Function
             End If
         End If
 
-        Dim lanletra As New LanletraHelper(m_StartupParam.m_AppData.ServerHostname, m_StartupParam.m_AppData.ServerPort, m_StartupParam.m_AppData.ServerUsername, m_StartupParam.m_AppData.ServerPassword)
+        Dim lanletra As New Lanletra(m_StartupParam.m_AppData.ServerHostname, m_StartupParam.m_AppData.ServerPort, m_StartupParam.m_AppData.ServerUsername, m_StartupParam.m_AppData.ServerPassword)
 
         If m_StartupParam.m_bCheckVersion Then
             'validate version

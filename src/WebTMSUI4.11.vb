@@ -318,8 +318,8 @@ Partial Public Class WebTMSUI4
 		End If
 	End Sub
 
-	Private Sub UPDATE_CLIPBOARD_FOR_OFFLINE_RESPONSE(ByRef objOLR As WebTMS.File.COfflineResponse)
-		Dim objCTicket As WebTMS.File.CClipboardTicket = m_AppData.m_CLIPBOARD.GetClipboardTicket(objOLR.TID)
+	Private Sub UPDATE_CLIPBOARD_FOR_OFFLINE_RESPONSE(ByRef objOLR As COfflineResponse)
+		Dim objCTicket As CClipboardTicket = m_AppData.m_CLIPBOARD.GetClipboardTicket(objOLR.TID)
 
 		' Responses for tickets that are not on the clipboard leave the clipboard alone.
 		If objCTicket Is Nothing Then Exit Sub
@@ -374,7 +374,7 @@ Partial Public Class WebTMSUI4
 		Dim Form_POP As FormPostOfflineResponseProcess
 		Dim LIST_IR_RESP As System.Collections.ArrayList = Nothing
 		Dim LIST_REMOVE As System.Collections.ArrayList = Nothing
-		Dim RESP As WebTMS.File.COfflineResponse
+		Dim RESP As COfflineResponse
 
 		Try
 			Form_POP = New FormPostOfflineResponseProcess()

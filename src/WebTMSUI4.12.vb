@@ -445,9 +445,10 @@ Partial Public Class WebTMSUI4
 
 
     Private Sub Map_MenuItem_Zoom1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Map_MenuItem_Zoom10.Click, Map_MenuItem_Zoom9.Click, Map_MenuItem_Zoom8.Click, Map_MenuItem_Zoom7.Click, Map_MenuItem_Zoom6.Click, Map_MenuItem_Zoom5.Click, Map_MenuItem_Zoom4.Click, Map_MenuItem_Zoom3.Click, Map_MenuItem_Zoom2.Click, Map_MenuItem_Zoom1.Click
-        ' All ten zoom menu items share this handler and zoom to level 5, whichever item was
-        ' clicked.
-        Me.MAP_HELPER_ZoomToLevel(5)
+        ' All ten zoom menu items share this handler. Each zooms to its own level: Zoom1 to
+        ' level 1 ... Zoom10 to level 10.
+        Dim Items() As MenuItem = {Map_MenuItem_Zoom1, Map_MenuItem_Zoom2, Map_MenuItem_Zoom3, Map_MenuItem_Zoom4, Map_MenuItem_Zoom5, Map_MenuItem_Zoom6, Map_MenuItem_Zoom7, Map_MenuItem_Zoom8, Map_MenuItem_Zoom9, Map_MenuItem_Zoom10}
+        Me.MAP_HELPER_ZoomToLevel(Array.IndexOf(Items, sender) + 1)
     End Sub
 
 

@@ -548,14 +548,14 @@ Partial Public Class WebTMSUI4
                     MapPoly = New MapPoly(CStr(drShape.Item("shapestring")))
                     drTicketShape = CType(HASH_TICKETS_DATAROW(nTID), DataRow)
 
-                    mapLayerWriter.Item("TID") = CInt(drTicketShape.Item("tid")).ToString
-                    mapLayerWriter.Item("ticket") = CStr(drTicketShape.Item("ticket"))
-                    mapLayerWriter.Item("revision") = CStr(drTicketShape.Item("revision"))
-                    mapLayerWriter.Item("type") = CStr(drTicketShape.Item("type"))
-                    mapLayerWriter.Item("priority") = CStr(drTicketShape.Item("priority"))
-                    mapLayerWriter.Item("category") = CStr(drTicketShape.Item("category"))
-                    mapLayerWriter.Item("state") = CStr(drTicketShape.Item("state"))
-                    mapLayerWriter.Item("county") = CStr(drTicketShape.Item("county"))
+                    mapLayerWriter.attrib("TID") = CInt(drTicketShape.Item("tid")).ToString
+                    mapLayerWriter.attrib("ticket") = CStr(drTicketShape.Item("ticket"))
+                    mapLayerWriter.attrib("revision") = CStr(drTicketShape.Item("revision"))
+                    mapLayerWriter.attrib("type") = CStr(drTicketShape.Item("type"))
+                    mapLayerWriter.attrib("priority") = CStr(drTicketShape.Item("priority"))
+                    mapLayerWriter.attrib("category") = CStr(drTicketShape.Item("category"))
+                    mapLayerWriter.attrib("state") = CStr(drTicketShape.Item("state"))
+                    mapLayerWriter.attrib("county") = CStr(drTicketShape.Item("county"))
 
                     ' Ring orientation is normalised before each record is added, because
                     ' shapefile readers treat clockwise rings as outer boundaries.
@@ -573,7 +573,7 @@ Partial Public Class WebTMSUI4
 
             ' The projection file is written only after the layer has closed without error, and it
             ' shares the layer's base name.
-            WriteProjectionFile(szFilename & ".prj")
+            HelperFunc.WriteProjectionFile(szFilename & ".prj")
 
             MsgBox("Polygon Export completed successfully.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "Export")
 

@@ -84,6 +84,23 @@ Partial Public Class WebTMSUI4
   End Sub
 
   Private Sub btnMapSelectedTickets_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMapSelectedTickets.Click
+    ' The button shows how many tickets the select tool picked. It lists them, and the chosen one
+    ' is opened as a click on it in ticket mode would.
+    Dim listTickets As New ArrayList(m_nMapSelectedTickets)
+    For Each de As DictionaryEntry In m_MAP_SOURCE_DATA
+      If CType(de.Value, CMapViewDisplayData).Selected Then listTickets.Add(CType(de.Value, CMapViewDisplayData).m_DataRow)
+    Next
+    If listTickets.Count = 0 Then Exit Sub
+
+    Dim drFinal As DataRow = Nothing
+    Dim TicketSelector As New FormMapSelectTicket
+    TicketSelector.m_AppData = m_AppData
+    TicketSelector.m_TICKETS = listTickets
+    m_bHoldAutoRefresh = True
+    If TicketSelector.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then drFinal = TicketSelector.m_SELECTED_TICKET
+    TicketSelector.Dispose()
+    If Not drFinal Is Nothing Then VIEW_TICKET_IR(drFinal, "MAP")
+    m_bHoldAutoRefresh = False
   End Sub
 
   Private Sub SET_MAP_MODE_CHECKED(ByVal mode As MenuItem)

@@ -158,7 +158,7 @@ Partial Public Class WebTMSUI4
         ' With fewer than six tables loaded, the summary list is left as it is.
         If (m_AppData.m_DS_TicketData.Tables.Count < 6) Then Return
 
-        Dim dtLocators As DataTable = m_AppData.m_DS_TicketData.Tables(CONST_TABLE_OFFSET + ViewTicketDataSetTable.Users)
+        Dim dtLocators As DataTable = m_AppData.m_DS_TicketData.Tables(5)
         Dim Locator As CLocatorWorkload = Nothing
         Dim dtRow As DataRow
         Dim nLocalAreaID As Integer, LocalArea As CCustomer_LocalAreas
@@ -190,7 +190,7 @@ Partial Public Class WebTMSUI4
 
             ' Make sure that this locator is allowed to be seen by the current operator.
             If (m_AppData.m_UserType = AppData.UserType.Operator) Then
-                If (m_AppData.get_AREA_ID_FILTER_PASS(Locator.m_area_id) = False) Then
+                If (m_AppData.AREA_ID_FILTER_PASS(Locator.m_area_id) = False) Then
                     Locator = Nothing
                     Continue For
                 End If
@@ -408,8 +408,8 @@ Partial Public Class WebTMSUI4
         End If
         ' Column order is written into the user options before the dialog opens, so the options it
         ' works from hold the current layout.
-        m_AppData.USER_OPTION_SET(UserOptionEnum.HEADER_POS_IR, CMUtility.GetListViewColumnOrderString(ListView_IR, True))
-        m_AppData.USER_OPTION_SET(UserOptionEnum.HEADER_POS_AL, CMUtility.GetListViewColumnOrderString(ListView_AL, True))
+        m_AppData.USER_OPTION_SET(UserOptionEnum.COLUMNS_IR_ORDER, CMUtility.GetListViewColumnOrderString(ListView_IR, True))
+        m_AppData.USER_OPTION_SET(UserOptionEnum.COLUMNS_AL_ORDER, CMUtility.GetListViewColumnOrderString(ListView_AL, True))
 
         Dim FormSO As SetupOptions = New SetupOptions
         FormSO.m_AppData = m_AppData

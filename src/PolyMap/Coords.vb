@@ -68,10 +68,11 @@ Public Class MapPoints
         ' Example: 4 points give 3 open or 4 closed. 5 points whose last repeats the first give 4
         ' closed, since Count(True) drops the duplicate. One point, open, gives an empty array.
         ReDim ToLineSegments(Count(Close) - CInt(IIf(Close, 1, 2)))
+        Dim re() As MapLineSegment = ToLineSegments
         N = 0
         For I = 0 To Count(Close) - CInt(IIf(Close, 1, 2))
             LS = New MapLineSegment(LineSegment(I), "")
-            ToLineSegments(N) = LS
+            re(N) = LS
             N += 1
         Next
     End Function
@@ -95,11 +96,12 @@ Public Class MapPoints
         Dim MyPoint As MapPoint
         Dim Point As PointF
         ReDim ToPixPointF(Points.Length - 1)
+        Dim re() As PointF = ToPixPointF
         I = 0
         For Each MyPoint In Points
             Point = Nothing
             Point = MyPoint.ToPixPointF(MapCoord)
-            ToPixPointF(I) = Point
+            re(I) = Point
             I += 1
         Next
     End Function

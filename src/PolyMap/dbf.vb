@@ -67,10 +67,10 @@ Public Class MapLayerWriter
         End If
 
         'just initialise details
-        Dim MLR As New MapLayerReader(filename_to_append_to)
+        Dim MLR As New MapLayerReaderForwardFast(filename_to_append_to)
         MLStruct = MLR.struct
         ReDim RecordAttribs(MLStruct.NumberOfAttributes - 1)
-        fileextent = MLR.extent
+        fileextent = MLR.file_extent
         ' Numbering continues after the existing records.
         recordnumber = MLR.number_of_shapes
         ' This is the current length in bytes, so the next index entry points at the end of the
@@ -218,7 +218,7 @@ Public Class MapLayerWriter
     End Sub
 
    
-    Public Sub add(ByRef mlr As MapLayerReader)
+    Public Sub add(ByRef mlr As MapLayerReaderForwardFast)
         ' Setting shape also takes its bounds as the record extent.
         shape = mlr.shape
         Dim i As Integer
@@ -475,6 +475,39 @@ Public Class MapLayerReaderForwardFast
             End If
 
             Return Me.attrib(index) 'call the integer access function
+        End Get
+    End Property
+
+    'reads a record's attribute by row and column
+    Default Public ReadOnly Property attrib(ByVal row As Integer, ByVal col As Integer) As String
+        Get
+            findrecnum(row)
+            Return Me.attrib(col)
+        End Get
+    End Property
+
+    Public Function getattribcol(ByVal name As String) As Integer
+        Return dbhdr.FindAttribIndex(name)
+    End Function
+
+    'the shape as a MapPoint, MapLine, MapPoly or MapPoints; Nothing for a null shape
+    Public ReadOnly Property shape() As Object
+        Get
+            Select Case recordshapetype
+                Case shapetypes.point : Return New MapPoint(recordshapestring, "")
+                Case shapetypes.polyline : Return New MapLine(recordshapestring, "")
+                Case shapetypes.polygon : Return New MapPoly(recordshapestring, "")
+                Case shapetypes.multipoint : Return New MapLine(recordshapestring, "").ToMapPoints
+            End Select
+            Return Nothing
+        End Get
+    End Property
+
+    'the extent of all shapes, from the shape file header; Nothing for an empty layer
+    Public ReadOnly Property file_extent() As MapRect
+        Get
+            If number_of_shapes = 0 Then Return Nothing
+            Return New MapRect(shapehdr.ymax, shapehdr.ymin, shapehdr.xmin, shapehdr.xmax, "")
         End Get
     End Property
 

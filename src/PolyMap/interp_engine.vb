@@ -33,7 +33,7 @@ Public Class interp_engine
         ie0.print()
     End Function
 
-    Public Function eval(ByRef sf As Shapefiles, ByVal row As Integer) As Boolean
+    Public Function eval(ByRef sf As MapLayerReaderForwardFast, ByVal row As Integer) As Boolean
         Return ie0.eval(sf, row)
     End Function
 

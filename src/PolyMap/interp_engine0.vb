@@ -173,7 +173,7 @@ Public Class interp_engine0
   ''' Resolves every term's attribute name to a column index and returns false if any name is not
   ''' found (index -1). And, not AndAlso, is used so both sides are resolved even when one fails.
   ''' </summary>
-  Public Function setattribindexes(ByRef sf As Shapefiles) As Boolean
+  Public Function setattribindexes(ByRef sf As MapLayerReaderForwardFast) As Boolean
     parse_success = True
     Select Case logical_op
       Case IE_logical_op.op_term
@@ -207,7 +207,7 @@ Public Class interp_engine0
   ''' Indexes are resolved on the first call through the root, which also marks every child, so
   ''' later rows skip the lookup.
   ''' </summary>
-  Public Function eval(ByRef sf As Shapefiles, ByVal row As Integer) As Boolean
+  Public Function eval(ByRef sf As MapLayerReaderForwardFast, ByVal row As Integer) As Boolean
     If Not parse_success Then Throw New Exception("Can not evaluate because parse failed")
     If Not attribindexesset Then
       If setattribindexes(sf) Then
