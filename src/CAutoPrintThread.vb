@@ -429,6 +429,9 @@ Public Class CAutoPrintThread
 	End Sub
 	'==
 	Private Sub PrintDocument_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles m_PrintDocument.PrintPage
+		' Mono's libgdiplus prints text as if hundredths of an inch were points, 100/72 too large: a
+		' 0.72 scale puts it right. A preview, drawn on a bitmap, is right already.
+		If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not sender.PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
 		Dim bEOF As Boolean
 		Dim bFirstSection As Boolean = True
 		'==
@@ -521,9 +524,11 @@ Public Class CAutoPrintThread
 		' The rule sits half a line below row 3. It is drawn twice, one unit apart, to make a
 		' thicker line.
 		nCurrentY = nTopOfPage + iLineNo * fontHeight + fontHeight / 2
-		'=
+		'= Lines need no Mono text scale.
+		Dim textScale As Drawing2D.Matrix = e.Graphics.Transform : e.Graphics.ResetTransform()
 		e.Graphics.DrawLine(m_BlackPen, CSng(e.MarginBounds.Left), (nCurrentY), CSng(e.MarginBounds.Right), (nCurrentY))
 		e.Graphics.DrawLine(m_BlackPen, CSng(e.MarginBounds.Left), (nCurrentY + 1), CSng(e.MarginBounds.Right), (nCurrentY + 1))
+		e.Graphics.Transform = textScale
 		'==
 		iLineNo = 4
 		' Rows 0 to 3 are the header and rule, which repeat on every page, so body text starts at

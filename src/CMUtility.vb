@@ -360,11 +360,11 @@ Public Class CMUtility
 
 	''' <summary>
 	''' The file name must be "server port account OFFLINE.dat", separated by single spaces, with at
-	''' least one backslash in the path. Example: "C:\x\host 8080 acct OFFLINE.dat" gives
+	''' least one backslash (or slash) in the path. Example: "C:\x\host 8080 acct OFFLINE.dat" gives
 	''' "host:8080" and "acct". On False, the ByRef outputs are left untouched.
 	''' </summary>
 	Public Shared Function ValidateOfflineFilename(ByVal szPath As String, ByRef szServerSpec As String, ByRef szAccount As String) As Boolean
-		Dim parts() As String = szPath.Split(New Char() {"\"c})
+		Dim parts() As String = szPath.Split(New Char() {"\"c, "/"c})
 		If parts.Length <= 1 Then
 			Return False
 		End If

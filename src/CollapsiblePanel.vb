@@ -129,13 +129,19 @@ Namespace Forms.Controls
         ''' Repositions the panels from index nIndex on (-1 or 0: all of them).
         ''' </summary>
         Public Sub UpdatePositions(ByVal nIndex As Integer)
+            Dim nTotal As Integer = Spacing
+            For Each ctrl As Control In Controls
+                If TypeOf ctrl Is CollapsiblePanel AndAlso ctrl.Visible Then nTotal += ctrl.Height + Spacing
+            Next
+            ' The panels fill the width, less the vertical scroll bar when they are taller than the bar.
+            Dim nWidth As Integer = Width - 2 * Spacing
+            If nTotal > Height Then nWidth -= SystemInformation.VerticalScrollBarWidth
+
             Dim nTop As Integer = Spacing + AutoScrollPosition.Y
             Dim i As Integer = 0
             For Each ctrl As Control In Controls
                 If TypeOf ctrl Is CollapsiblePanel AndAlso ctrl.Visible Then
-                    If i >= nIndex Then
-                        ctrl.SetBounds(Spacing, nTop, ClientSize.Width - 2 * Spacing, ctrl.Height)
-                    End If
+                    If i >= nIndex Then ctrl.SetBounds(Spacing, nTop, nWidth, ctrl.Height) Else ctrl.Width = nWidth
                     nTop += ctrl.Height + Spacing
                 End If
                 i += 1

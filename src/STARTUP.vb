@@ -126,12 +126,12 @@ Module STARTUP
 
                     Call LIVE_UPDATE(app_data)
 
-                    If app_data.UpdateRequired Then
+                End If
 
-                        Application.Exit()
-                        Exit Sub
+                If app_data.UpdateRequired Then
 
-                    End If
+                    Application.Exit()
+                    Exit Sub
 
                 End If
 

@@ -288,7 +288,7 @@ Partial Public Class WebTMSUI4
 
                                 ' Emergency alert tracking follows the configured priority list.
                                 ' It does not depend on prop_emer or on any highlight setting.
-                                If bCheckEMER And Array.IndexOf(szEmerPriorities, CStr(dr("priority"))) >= 0 Then
+                                If bCheckEMER AndAlso Array.IndexOf(szEmerPriorities, CStr(dr("priority"))) >= 0 Then
                                     m_EMER_TID.UpdateTID_IR(CInt(dr("tid")))
                                 End If
                             End If

@@ -606,7 +606,8 @@ Partial Public Class WebTMSUI4
         iOldImage.Dispose()
       End If
 
-      m_Map.Image = New Bitmap(m_Map.Width, m_Map.Height, Imaging.PixelFormat.Format24bppRgb)
+      ' 32-bit: under Mono (libgdiplus) a PictureBox shows a 24-bit bitmap as fully transparent.
+      m_Map.Image = New Bitmap(m_Map.Width, m_Map.Height, Imaging.PixelFormat.Format32bppArgb)
 
       If m_MAP_ENABLED Then
         ' State view redraws from the county outlines. County view asks for a new map at the

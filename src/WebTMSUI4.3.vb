@@ -243,6 +243,11 @@ Partial Public Class WebTMSUI4
         Me.Panel_LEFT_MENU_BASE.SuspendLayout()
         Me.Panel_LEFT_MENU_TOP.SuspendLayout()
         Me.Panel_LEFT_MENU_FILL.SuspendLayout()
+        Me.Task_TM_OfflineResponses.SuspendLayout()
+        Me.Task_TM_IR.SuspendLayout()
+        Me.Task_TM_AL.SuspendLayout()
+        Me.Task_TM_Messages.SuspendLayout()
+        Me.Task_TM_Clipboard.SuspendLayout()
         Me.Group_TicketManagement.SuspendLayout()
         Me.Group_StatusEvents.SuspendLayout()
         Me.Group_Admin.SuspendLayout()
@@ -625,12 +630,13 @@ Partial Public Class WebTMSUI4
         '
         'Task_TM_OfflineResponses
         '
+        Me.Task_TM_OfflineResponses.Controls.Add(Me.Label_CounterOfflineResponses)
         Me.Task_TM_OfflineResponses.BackColor = System.Drawing.Color.Transparent
         Me.Task_TM_OfflineResponses.DisabledLinkColor = System.Drawing.Color.Red
         Me.Task_TM_OfflineResponses.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.Task_TM_OfflineResponses.Location = New System.Drawing.Point(12, 56)
         Me.Task_TM_OfflineResponses.Name = "Task_TM_OfflineResponses"
-        Me.Task_TM_OfflineResponses.Size = New System.Drawing.Size(124, 18)
+        Me.Task_TM_OfflineResponses.Size = New System.Drawing.Size(160, 18)
         Me.Task_TM_OfflineResponses.TabIndex = 2
         Me.Task_TM_OfflineResponses.TabStop = True
         Me.Task_TM_OfflineResponses.Text = "Offline Responses"
@@ -638,90 +644,94 @@ Partial Public Class WebTMSUI4
         'Label_CounterOfflineResponses
         '
         Me.Label_CounterOfflineResponses.BackColor = System.Drawing.Color.Transparent
-        Me.Label_CounterOfflineResponses.Location = New System.Drawing.Point(140, 58)
+        Me.Label_CounterOfflineResponses.Location = New System.Drawing.Point(128, 2)
         Me.Label_CounterOfflineResponses.Name = "Label_CounterOfflineResponses"
         Me.Label_CounterOfflineResponses.Size = New System.Drawing.Size(32, 14)
-        Me.Label_CounterOfflineResponses.TabIndex = 3
+        Me.Label_CounterOfflineResponses.TabIndex = 0
         '
         'Task_TM_IR
         '
+        Me.Task_TM_IR.Controls.Add(Me.Label_CounterIR)
         Me.Task_TM_IR.BackColor = System.Drawing.Color.Transparent
         Me.Task_TM_IR.DisabledLinkColor = System.Drawing.Color.Red
         Me.Task_TM_IR.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.Task_TM_IR.Location = New System.Drawing.Point(12, 76)
         Me.Task_TM_IR.Name = "Task_TM_IR"
-        Me.Task_TM_IR.Size = New System.Drawing.Size(124, 18)
-        Me.Task_TM_IR.TabIndex = 4
+        Me.Task_TM_IR.Size = New System.Drawing.Size(160, 18)
+        Me.Task_TM_IR.TabIndex = 3
         Me.Task_TM_IR.TabStop = True
         Me.Task_TM_IR.Text = "IR (Initial Receive)"
         '
         'Label_CounterIR
         '
         Me.Label_CounterIR.BackColor = System.Drawing.Color.Transparent
-        Me.Label_CounterIR.Location = New System.Drawing.Point(140, 78)
+        Me.Label_CounterIR.Location = New System.Drawing.Point(128, 2)
         Me.Label_CounterIR.Name = "Label_CounterIR"
         Me.Label_CounterIR.Size = New System.Drawing.Size(32, 14)
-        Me.Label_CounterIR.TabIndex = 5
+        Me.Label_CounterIR.TabIndex = 0
         '
         'Task_TM_AL
         '
+        Me.Task_TM_AL.Controls.Add(Me.Label_CounterAL)
         Me.Task_TM_AL.BackColor = System.Drawing.Color.Transparent
         Me.Task_TM_AL.DisabledLinkColor = System.Drawing.Color.Red
         Me.Task_TM_AL.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.Task_TM_AL.Location = New System.Drawing.Point(12, 96)
         Me.Task_TM_AL.Name = "Task_TM_AL"
-        Me.Task_TM_AL.Size = New System.Drawing.Size(124, 18)
-        Me.Task_TM_AL.TabIndex = 6
+        Me.Task_TM_AL.Size = New System.Drawing.Size(160, 18)
+        Me.Task_TM_AL.TabIndex = 4
         Me.Task_TM_AL.TabStop = True
         Me.Task_TM_AL.Text = "AL (Assigned)"
         '
         'Label_CounterAL
         '
         Me.Label_CounterAL.BackColor = System.Drawing.Color.Transparent
-        Me.Label_CounterAL.Location = New System.Drawing.Point(140, 98)
+        Me.Label_CounterAL.Location = New System.Drawing.Point(128, 2)
         Me.Label_CounterAL.Name = "Label_CounterAL"
         Me.Label_CounterAL.Size = New System.Drawing.Size(32, 14)
-        Me.Label_CounterAL.TabIndex = 7
+        Me.Label_CounterAL.TabIndex = 0
         '
         'Task_TM_Messages
         '
+        Me.Task_TM_Messages.Controls.Add(Me.Label_CounterMessages)
         Me.Task_TM_Messages.BackColor = System.Drawing.Color.Transparent
         Me.Task_TM_Messages.DisabledLinkColor = System.Drawing.Color.Red
         Me.Task_TM_Messages.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.Task_TM_Messages.Location = New System.Drawing.Point(12, 116)
         Me.Task_TM_Messages.Name = "Task_TM_Messages"
-        Me.Task_TM_Messages.Size = New System.Drawing.Size(124, 18)
-        Me.Task_TM_Messages.TabIndex = 8
+        Me.Task_TM_Messages.Size = New System.Drawing.Size(160, 18)
+        Me.Task_TM_Messages.TabIndex = 5
         Me.Task_TM_Messages.TabStop = True
         Me.Task_TM_Messages.Text = "Messages"
         '
         'Label_CounterMessages
         '
         Me.Label_CounterMessages.BackColor = System.Drawing.Color.Transparent
-        Me.Label_CounterMessages.Location = New System.Drawing.Point(140, 118)
+        Me.Label_CounterMessages.Location = New System.Drawing.Point(128, 2)
         Me.Label_CounterMessages.Name = "Label_CounterMessages"
         Me.Label_CounterMessages.Size = New System.Drawing.Size(32, 14)
-        Me.Label_CounterMessages.TabIndex = 9
+        Me.Label_CounterMessages.TabIndex = 0
         '
         'Task_TM_Clipboard
         '
+        Me.Task_TM_Clipboard.Controls.Add(Me.Label_CounterClipboard)
         Me.Task_TM_Clipboard.BackColor = System.Drawing.Color.Transparent
         Me.Task_TM_Clipboard.DisabledLinkColor = System.Drawing.Color.Red
         Me.Task_TM_Clipboard.LinkBehavior = System.Windows.Forms.LinkBehavior.HoverUnderline
         Me.Task_TM_Clipboard.Location = New System.Drawing.Point(12, 136)
         Me.Task_TM_Clipboard.Name = "Task_TM_Clipboard"
-        Me.Task_TM_Clipboard.Size = New System.Drawing.Size(108, 18)
-        Me.Task_TM_Clipboard.TabIndex = 10
+        Me.Task_TM_Clipboard.Size = New System.Drawing.Size(160, 18)
+        Me.Task_TM_Clipboard.TabIndex = 6
         Me.Task_TM_Clipboard.TabStop = True
         Me.Task_TM_Clipboard.Text = "Clipboard"
         '
         'Label_CounterClipboard
         '
         Me.Label_CounterClipboard.BackColor = System.Drawing.Color.Transparent
-        Me.Label_CounterClipboard.Location = New System.Drawing.Point(124, 137)
+        Me.Label_CounterClipboard.Location = New System.Drawing.Point(112, 1)
         Me.Label_CounterClipboard.Name = "Label_CounterClipboard"
         Me.Label_CounterClipboard.Size = New System.Drawing.Size(48, 16)
-        Me.Label_CounterClipboard.TabIndex = 11
+        Me.Label_CounterClipboard.TabIndex = 0
         '
         'Label_HLINE2
         '
@@ -729,7 +739,7 @@ Partial Public Class WebTMSUI4
         Me.Label_HLINE2.Location = New System.Drawing.Point(12, 158)
         Me.Label_HLINE2.Name = "Label_HLINE2"
         Me.Label_HLINE2.Size = New System.Drawing.Size(160, 2)
-        Me.Label_HLINE2.TabIndex = 12
+        Me.Label_HLINE2.TabIndex = 7
         '
         'Task_TM_TicketSearch
         '
@@ -739,7 +749,7 @@ Partial Public Class WebTMSUI4
         Me.Task_TM_TicketSearch.Location = New System.Drawing.Point(12, 162)
         Me.Task_TM_TicketSearch.Name = "Task_TM_TicketSearch"
         Me.Task_TM_TicketSearch.Size = New System.Drawing.Size(160, 18)
-        Me.Task_TM_TicketSearch.TabIndex = 13
+        Me.Task_TM_TicketSearch.TabIndex = 8
         Me.Task_TM_TicketSearch.TabStop = True
         Me.Task_TM_TicketSearch.Text = "Ticket Search"
         '
@@ -751,7 +761,7 @@ Partial Public Class WebTMSUI4
         Me.Task_TM_Map.Location = New System.Drawing.Point(12, 182)
         Me.Task_TM_Map.Name = "Task_TM_Map"
         Me.Task_TM_Map.Size = New System.Drawing.Size(160, 18)
-        Me.Task_TM_Map.TabIndex = 14
+        Me.Task_TM_Map.TabIndex = 9
         Me.Task_TM_Map.TabStop = True
         Me.Task_TM_Map.Text = "Map"
         '
@@ -761,7 +771,7 @@ Partial Public Class WebTMSUI4
         Me.Label_HLINE3.Location = New System.Drawing.Point(12, 204)
         Me.Label_HLINE3.Name = "Label_HLINE3"
         Me.Label_HLINE3.Size = New System.Drawing.Size(160, 2)
-        Me.Label_HLINE3.TabIndex = 15
+        Me.Label_HLINE3.TabIndex = 10
         '
         'Task_TM_Options
         '
@@ -771,7 +781,7 @@ Partial Public Class WebTMSUI4
         Me.Task_TM_Options.Location = New System.Drawing.Point(12, 208)
         Me.Task_TM_Options.Name = "Task_TM_Options"
         Me.Task_TM_Options.Size = New System.Drawing.Size(160, 18)
-        Me.Task_TM_Options.TabIndex = 16
+        Me.Task_TM_Options.TabIndex = 11
         Me.Task_TM_Options.TabStop = True
         Me.Task_TM_Options.Text = "My Options"
         '
@@ -780,15 +790,10 @@ Partial Public Class WebTMSUI4
         Me.Group_TicketManagement.Controls.Add(Me.Task_TM_Welcome)
         Me.Group_TicketManagement.Controls.Add(Me.Label_HLINE1)
         Me.Group_TicketManagement.Controls.Add(Me.Task_TM_OfflineResponses)
-        Me.Group_TicketManagement.Controls.Add(Me.Label_CounterOfflineResponses)
         Me.Group_TicketManagement.Controls.Add(Me.Task_TM_IR)
-        Me.Group_TicketManagement.Controls.Add(Me.Label_CounterIR)
         Me.Group_TicketManagement.Controls.Add(Me.Task_TM_AL)
-        Me.Group_TicketManagement.Controls.Add(Me.Label_CounterAL)
         Me.Group_TicketManagement.Controls.Add(Me.Task_TM_Messages)
-        Me.Group_TicketManagement.Controls.Add(Me.Label_CounterMessages)
         Me.Group_TicketManagement.Controls.Add(Me.Task_TM_Clipboard)
-        Me.Group_TicketManagement.Controls.Add(Me.Label_CounterClipboard)
         Me.Group_TicketManagement.Controls.Add(Me.Label_HLINE2)
         Me.Group_TicketManagement.Controls.Add(Me.Task_TM_TicketSearch)
         Me.Group_TicketManagement.Controls.Add(Me.Task_TM_Map)
@@ -2467,6 +2472,11 @@ Partial Public Class WebTMSUI4
         Me.Panel_LEFT_MENU_BASE.ResumeLayout(False)
         Me.Panel_LEFT_MENU_TOP.ResumeLayout(False)
         Me.Panel_LEFT_MENU_FILL.ResumeLayout(False)
+        Me.Task_TM_OfflineResponses.ResumeLayout(False)
+        Me.Task_TM_IR.ResumeLayout(False)
+        Me.Task_TM_AL.ResumeLayout(False)
+        Me.Task_TM_Messages.ResumeLayout(False)
+        Me.Task_TM_Clipboard.ResumeLayout(False)
         Me.Group_TicketManagement.ResumeLayout(False)
         Me.Group_StatusEvents.ResumeLayout(False)
         Me.Group_Admin.ResumeLayout(False)

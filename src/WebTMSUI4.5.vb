@@ -76,8 +76,10 @@ Partial Public Class WebTMSUI4
         End If
 
         ' The workers are only flagged to stop. Nothing here waits for them, so they may still be
-        ' running while the saves below execute.
+        ' running while the saves below execute. The auto-print worker is let go, so its Stopped
+        ' event no longer reaches this closing window.
         m_Thread_AutoPrintTickets_Param.m_bSTOP = True
+        m_Thread_AutoPrintTickets = Nothing
         m_Thread_OnlineMonitor.m_bSTOP = True
 
         '---------

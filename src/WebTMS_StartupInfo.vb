@@ -18,9 +18,9 @@ Public Class WebTMS_StartupInfo
         m_szStartupFolder = Environment.CurrentDirectory()
         ' Element 0 of GetCommandLineArgs is the program name, used as the executable path.
         m_szApplicationEXE = m_CommandLineArgs(0)
-        ' Folder is the text before the last backslash, so "C:\App\Client.exe" gives "C:\App" with
-        ' no trailing backslash; a path with no backslash makes Substring throw.
-        m_szApplicationFolder = m_szApplicationEXE.Substring(0, m_szApplicationEXE.LastIndexOf("\"))
+        ' Folder is the text before the last backslash (slash under Mono), so "C:\App\Client.exe"
+        ' gives "C:\App" with no trailing backslash; a path with neither makes Substring throw.
+        m_szApplicationFolder = m_szApplicationEXE.Substring(0, m_szApplicationEXE.LastIndexOfAny("\/".ToCharArray()))
         m_szApplicationVersion = Assembly.GetExecutingAssembly().GetName().Version.ToString()
         ' Stays empty until set through ApplicationVersionOnServer.
         m_szApplicationVersionOnServer = ""

@@ -62,8 +62,8 @@ Public Module Program
                     ReplyText(ctx, 200, Commands.Execute(body), "text/plain")
                 Case "/parsley"
                     ReplyText(ctx, 200, DateTime.UtcNow.ToString("r", Globalization.CultureInfo.InvariantCulture), "text/plain")
-                Case "/lanletraweb/webtms.exe"
-                    Dim szExe As String = Settings.ClientExe
+                Case "/lanletraweb/webtms.exe", "/lanletraweb/liveupdate.exe"
+                    Dim szExe As String = If(szPath.ToLowerInvariant().EndsWith("/webtms.exe"), Settings.ClientExe, Settings.UpdaterExe)
                     If File.Exists(szExe) Then
                         ReplyBytes(ctx, 200, File.ReadAllBytes(szExe), "application/octet-stream")
                     Else

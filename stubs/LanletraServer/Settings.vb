@@ -4,6 +4,8 @@ Imports System.IO
 Public Class ServerSettings
 
     Public ClientExe As String
+    ''' <summary>The live-update program served at /LanletraWeb/LiveUpdate.exe (the updater stand-in).</summary>
+    Public UpdaterExe As String
     Public DatabaseName As String
     Public MaxClockSkewMinutes As Integer = 5
     ''' <summary>The [GetIni] lines, as sent to the client.</summary>
@@ -15,6 +17,7 @@ Public Class ServerSettings
         Dim szSection As String = ""
         Dim sb As New Text.StringBuilder()
         S.ClientExe = Path.GetFullPath(Path.Combine(szDir, "../../src/bin/Debug/net48/WebTMS.exe"))
+        S.UpdaterExe = Path.GetFullPath(Path.Combine(szDir, "../Updater/bin/Debug/net48/LiveUpdate.exe"))
         S.DatabaseName = "WebTMS"
 
         For Each szRaw As String In File.ReadAllLines(szFile)
@@ -32,6 +35,7 @@ Public Class ServerSettings
                 Case "server"
                     Select Case szKey
                         Case "client_exe" : S.ClientExe = Path.GetFullPath(Path.Combine(szDir, szValue))
+                        Case "updater_exe" : S.UpdaterExe = Path.GetFullPath(Path.Combine(szDir, szValue))
                         Case "database_name" : S.DatabaseName = szValue
                         Case "max_clock_skew_minutes" : S.MaxClockSkewMinutes = Integer.Parse(szValue)
                     End Select

@@ -132,7 +132,8 @@ SELECT CASE WHEN changes() = 1 THEN 1 ELSE 0 END AS result_code, CASE WHEN chang
 
 -- Assigns one member response to a locator. Unless @ignore_rules, a locator on hold, on vacation,
 -- at the ticket limit or set to force his alternate refuses the ticket; the alternate (if any) is
--- offered back with alt_try = 1 and the client retries with it.
+-- offered back with alt_try = 1 and the client retries with it. The ticket is queued for printing
+-- by each user who has auto-print on (AUTO_PRINT_AL = 1).
 -- PROCEDURE WTM_IR_AssignLocator @cid, @login, @tid, @response_id, @member_code, @locator, @ignore_rules, @note
 DELETE FROM proc_assign;
 INSERT INTO proc_assign (result_code, result_text, alt_try, alt_locator)
@@ -166,7 +167,8 @@ INSERT INTO Ticket_History (cid, tid, posted, posted_by, description)
 INSERT INTO Ticket_Notes (cid, tid, ticket_note, created, created_by, updated, updated_by)
  SELECT @cid, @tid, @note, @now, @login, @now, @login FROM proc_assign WHERE result_code = 1 AND @note <> '';
 INSERT INTO Queue_Print (cid, account, tid, printed, loc_account, queued)
- SELECT @cid, U.account, @tid, 0, U.account, @now FROM proc_assign P JOIN Users U ON U.cid = @cid AND U.account = @locator WHERE P.result_code = 1;
+ SELECT @cid, O.account, @tid, 0, U.account, @now FROM proc_assign P JOIN Users U ON U.cid = @cid AND U.account = @locator
+ JOIN User_Options O ON O.cid = @cid AND O.opt_name = 'AUTO_PRINT_AL' AND O.opt_value = '1' WHERE P.result_code = 1;
 INSERT INTO Queue_Messages (cid, tid, queued_date, delivered, failed_attempts, account, subject)
  SELECT @cid, @tid, @now, 0, 0, U.account, 'Ticket ' || T.ticket || '-' || T.revision || ' assigned (' || @member_code || ')'
  FROM proc_assign P JOIN Users U ON U.cid = @cid AND U.account = @locator JOIN Tickets T ON T.cid = @cid AND T.tid = @tid

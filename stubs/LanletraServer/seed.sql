@@ -41,10 +41,10 @@ INSERT INTO User_OptionsCatalog (opt_name, def_value, opt_desc) VALUES
  ('COLUMNS_AL', '1,2,3,4,5,6,8,9,10', 'AL list columns'), ('COLUMNS_AL_ORDER', '', 'AL list column order'),
  ('COLUMNS_IR', '1,2,3,4,5,6,8,9,10', 'IR list columns'), ('COLUMNS_IR_ORDER', '', 'IR list column order'),
  ('HIGHLIGHT_DUE', '1', 'Highlight tickets due soon'), ('HIGHLIGHT_DUE_COLOR', '-256', 'Due colour (ARGB)'), ('HIGHLIGHT_DUE_HOURS', '24', 'Due within hours'),
- ('HIGHLIGHT_EMER', '1', 'Highlight emergencies'), ('HIGHLIGHT_EMER_COLOR', '-32640', 'Emergency colour (ARGB)'),
+ ('HIGHLIGHT_EMER', '1', 'Highlight emergencies'), ('HIGHLIGHT_EMER_COLOR', '-1015680', 'Emergency colour (ARGB)'),
  ('HIGHLIGHT_MEET', '0', 'Highlight meets'), ('HIGHLIGHT_MEET_COLOR', '-4144960', 'Meet colour (ARGB)'),
  ('HIGHLIGHT_RUSH', '1', 'Highlight rush tickets'), ('HIGHLIGHT_RUSH_COLOR', '-23296', 'Rush colour (ARGB)'),
- ('HIGHLIGHT_SHRT', '1', 'Highlight short notice'), ('HIGHLIGHT_SHRT_COLOR', '-8323200', 'Short notice colour (ARGB)'),
+ ('HIGHLIGHT_SHRT', '1', 'Highlight short notice'), ('HIGHLIGHT_SHRT_COLOR', '-7278960', 'Short notice colour (ARGB)'),
  ('SORT_EMER_TOP', '1', 'Emergencies on top'), ('STARTUP_VIEW', '0', 'Startup view (0 welcome, 1 IR, 2 AL)'),
  ('USER_RESP_BUTTON_F1_CODE', '', ''), ('USER_RESP_BUTTON_F1_TEXT', '', ''), ('USER_RESP_BUTTON_F2_CODE', '', ''), ('USER_RESP_BUTTON_F2_TEXT', '', ''),
  ('USER_RESP_BUTTON_F3_CODE', '', ''), ('USER_RESP_BUTTON_F3_TEXT', '', ''), ('USER_RESP_BUTTON_F4_CODE', '', ''), ('USER_RESP_BUTTON_F4_TEXT', '', ''),
@@ -107,7 +107,7 @@ INSERT INTO Customer_LocalAreas (cid, area_id, name, description, created, creat
 INSERT INTO Customer_PosRespMapping (cid, center_id, resp_code, pos_resp_code) VALUES (1001, 10, '10', '10'), (1001, 10, '20', '20'), (1001, 10, '30', '30'), (1001, 10, '99', '99');
 INSERT INTO Customer_PosRespAccounts (cid, center_id, member_code, account, password, resp_member_code) VALUES (1001, 10, 'EXGAS01', 'exgas', 'secret', 'EXGAS01');
 INSERT INTO Customer_Email_Supplemental (cid, type, area_id, name, email, send_times, send_days, member_code) VALUES
- (1001, 'EMER', 1, 'Gas on-call', 'oncall@example.com', '0000-2359', 'MTWTFSS', 'EXGAS01');
+ (1001, 'EMER', 1, 'Gas on-call', 'oncall@example.com', '6:30am-5:15pm', 'NYYYYYN', 'EXGAS01');
 
 INSERT INTO AreaAssign (cid, area_id, weight, center_id, member_code, keyword, meet, state, county, place, subdivision, street, ticket_priority, ticket_type,
   created, created_by, updated, updated_by) VALUES
@@ -232,7 +232,7 @@ INSERT INTO Queue_Messages (cid, tid, queued_date, delivered, delivered_date, de
 INSERT INTO Queue_PositiveResponse (cid, tid, queued, member_code, response_code, response_by, failed_attempts, last_error, last_attempt) VALUES
  (1001, 4, strftime('%Y-%m-%d %H:%M:%f','now','localtime','-2 days'), 'EXGAS01', '10', 'locator1', 0, NULL, NULL);
 INSERT INTO Queue_Print (cid, account, tid, printed, loc_account, queued) VALUES
- (1001, 'locator1', 2, 0, 'locator1', strftime('%Y-%m-%d %H:%M:%f','now','localtime','-22 hours'));
+ (1001, 'operator', 2, 0, 'locator1', strftime('%Y-%m-%d %H:%M:%f','now','localtime','-22 hours'));
 INSERT INTO Report_Queue (cid, account, queued, run_at, status, email_report, report_id, report_name, report_title, report_input, report_format, report_filename,
   report_output, processed, processed_date) VALUES
  (1001, 'admin', strftime('%Y-%m-%d %H:%M:%f','now','localtime','-1 days'), strftime('%Y-%m-%d %H:%M:%f','now','localtime','-1 days'), 'DONE', 0, 'R100',
