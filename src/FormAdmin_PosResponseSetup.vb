@@ -214,16 +214,6 @@ Partial Public Class FormAdmin_PosResponseSetup
             End If
         Next
         '
-        ' Check for +Response Accounts Not Mapped to a Specific Member 
-        ' do this by searching reversing roles of member and account
-        '
-        For Each ACCOUNT In m_DATA_CUSTOMER_POS_RESP_ACCOUNTS
-            If ACCOUNT.m_center_id = TM_CENTER.m_center_id Then
-                item = ListViewTranslation.Items.Add("")
-                '
-            End If
-        Next
-        '
         Call CMUtility.ResizeListViewColumnsToFit(ListViewAccounts)
         '
     End Sub

@@ -7,57 +7,10 @@ Imports System.Reflection
 Public Class MainWindowTests
     Implements IClassFixture(Of LanletraServerFixture)
 
-    Private Const NonPublic As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
     Private ReadOnly m_Server As LanletraServerFixture
 
     Public Sub New(ByVal server As LanletraServerFixture)
         m_Server = server
-    End Sub
-
-    ''' <summary>Runs the startup load as StartupForm does, lets <paramref name="prepare"/> change the
-    ''' loaded options, then shows the main window.</summary>
-    Private Function Open(ByVal szAccount As String, ByVal szPassword As String, Optional ByVal prepare As Action(Of AppData) = Nothing) As WebTMSUI4
-        Dim A As New AppData()
-        A.m_STARTUP_INFO = New WebTMS_StartupInfo()
-        A.SetConnectionInfo("127.0.0.1", New LanletraHostInfo With {.m_szLanletra_Host = "127.0.0.1", .m_nLanletra_Port = m_Server.Port, .m_szLanletra_USER = szAccount, .m_szLanletra_PASS = szPassword})
-        A.m_szAppDataFolder = Path.Combine(Path.GetTempPath(), "webtms-ui-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(A.m_szAppDataFolder)
-
-        Dim T As New StartupFormThread()
-        Dim bOK As Boolean = False
-        Dim evDone As New Threading.ManualResetEvent(False)
-        AddHandler T.Stopped, Sub(b As Boolean)
-                                  bOK = b
-                                  evDone.Set()
-                              End Sub
-        T.Start(New WebTMS_STARTUP_PARAM With {.m_AppData = A, .m_bLoadTickets = True})
-        Assert.True(evDone.WaitOne(60000) AndAlso bOK, T.GetLastError() & A.m_szLastError)
-        If prepare IsNot Nothing Then prepare(A)
-
-        Dim UI As New WebTMSUI4 With {.m_AppData = A}
-        UI.Show()
-        Application.DoEvents()
-        Return UI
-    End Function
-
-    ''' <summary>Stops the window's two worker threads (its Closing handler would ask to confirm) and disposes it.</summary>
-    Private Shared Sub Close(ByVal UI As WebTMSUI4)
-        Member(Of CAutoPrintThreadParam)(UI, "m_Thread_AutoPrintTickets_Param").m_bSTOP = True
-        Member(Of COnlineMonitorThread)(UI, "m_Thread_OnlineMonitor").m_bSTOP = True
-        UI.Dispose()
-    End Sub
-
-    ''' <summary>A control, menu item or field of the window, by its name in the code.</summary>
-    Private Shared Function Member(Of T)(ByVal UI As WebTMSUI4, ByVal szName As String) As T
-        Dim P As PropertyInfo = GetType(WebTMSUI4).GetProperty(szName, NonPublic)
-        If P IsNot Nothing Then Return CType(P.GetValue(UI, Nothing), T)
-        Return CType(GetType(WebTMSUI4).GetField(szName, NonPublic).GetValue(UI), T)
-    End Function
-
-    Private Shared Sub ClickTask(ByVal UI As WebTMSUI4, ByVal szLink As String)
-        Dim L As LinkLabel = Member(Of LinkLabel)(UI, szLink)
-        GetType(LinkLabel).GetMethod("OnLinkClicked", NonPublic).Invoke(L, New Object() {New LinkLabelLinkClickedEventArgs(L.Links(0))})
-        Application.DoEvents()
     End Sub
 
     Private Shared Function VisibleTools(ByVal UI As WebTMSUI4) As String()
@@ -65,12 +18,12 @@ Public Class MainWindowTests
     End Function
 
     Private Shared Function Lv(ByVal UI As WebTMSUI4, ByVal szName As String) As ListView
-        Return Member(Of ListView)(UI, szName)
+        Return Field(Of ListView)(UI, szName)
     End Function
 
     <Fact>
     Public Sub TaskLinks_ShowTheirPageAndOnlyTheirTools()
-        Dim UI As WebTMSUI4 = Open("admin", "Admin#1")
+        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
             Dim cases = New Object()() {
                 New Object() {"Task_TM_Welcome", "Tab_TM_Welcome", New String() {"Refresh"}},
@@ -80,72 +33,72 @@ Public Class MainWindowTests
                 New Object() {"Task_STATUS_EOD_Audit", "Tab_STATUS_EODAudit", New String() {"Refresh", "View"}}}
             For Each c As Object() In cases
                 ClickTask(UI, CStr(c(0)))
-                Dim L As LinkLabel = Member(Of LinkLabel)(UI, CStr(c(0)))
-                Assert.Same(Member(Of TabPage)(UI, CStr(c(1))), Member(Of TabControl)(UI, "TabControl1").SelectedTab)
+                Dim L As LinkLabel = Field(Of LinkLabel)(UI, CStr(c(0)))
+                Assert.Same(Field(Of TabPage)(UI, CStr(c(1))), Field(Of TabControl)(UI, "TabControl1").SelectedTab)
                 Assert.False(L.Enabled)
                 Dim expected As String() = New String() {"<<<", L.Text}.Concat(CType(c(2), String())).ToArray()
                 Assert.Equal(expected.OrderBy(Function(s) s), VisibleTools(UI).OrderBy(Function(s) s))
             Next
 
             ' The pane's groups collapse to their caption and open again; "<<<" hides the whole pane.
-            Dim G As Global.WebTMS.Forms.Controls.CollapsiblePanel = Member(Of Global.WebTMS.Forms.Controls.CollapsiblePanel)(UI, "Group_Admin")
+            Dim G As Global.WebTMS.Forms.Controls.CollapsiblePanel = Field(Of Global.WebTMS.Forms.Controls.CollapsiblePanel)(UI, "Group_Admin")
             G.PanelState = PanelState.Expanded
-            Dim LastLink As LinkLabel = Member(Of LinkLabel)(UI, "Task_ADMIN_AutoAssignGrids")
+            Dim LastLink As LinkLabel = Field(Of LinkLabel)(UI, "Task_ADMIN_AutoAssignGrids")
             Assert.True(G.Height >= LastLink.Bottom)
             G.PanelState = PanelState.Collapsed
-            Assert.True(G.Height < Member(Of Label)(UI, "Label_PrimarySetup").Bottom)
-            Member(Of MenuItem)(UI, "Toolbar_Tool_ShowTaskPane").PerformClick()
-            Assert.False(Member(Of Panel)(UI, "Panel_LEFT_MENU_BASE").Visible)
-            Member(Of MenuItem)(UI, "Toolbar_Tool_ShowTaskPane").PerformClick()
-            Assert.True(Member(Of Panel)(UI, "Panel_LEFT_MENU_BASE").Visible)
+            Assert.True(G.Height < Field(Of Label)(UI, "Label_PrimarySetup").Bottom)
+            Field(Of MenuItem)(UI, "Toolbar_Tool_ShowTaskPane").PerformClick()
+            Assert.False(Field(Of Panel)(UI, "Panel_LEFT_MENU_BASE").Visible)
+            Field(Of MenuItem)(UI, "Toolbar_Tool_ShowTaskPane").PerformClick()
+            Assert.True(Field(Of Panel)(UI, "Panel_LEFT_MENU_BASE").Visible)
         Finally
-            Close(UI)
+            CloseUI(UI)
         End Try
     End Sub
 
     <Fact>
     Public Sub Roles_HideTheGroupsAndTasksTheyMayNotUse()
-        Dim UI As WebTMSUI4 = Open("locator1", "Loc#3")
+        Dim UI As WebTMSUI4 = OpenUI(m_Server, "locator1", "Loc#3")
         Try
-            Assert.False(Member(Of Control)(UI, "Group_Admin").Visible)
-            Assert.False(Member(Of Control)(UI, "Group_StatusEvents").Visible)
-            Assert.False(Member(Of Control)(UI, "Task_TM_IR").Visible)
-            Assert.True(Member(Of Control)(UI, "Task_TM_AL").Visible)
-            Assert.Equal("Reassign Locator", Member(Of MenuItem)(UI, "Toolbar_Tool_AssignLocator").Text)
+            Assert.False(Field(Of Control)(UI, "Group_Admin").Visible)
+            Assert.False(Field(Of Control)(UI, "Group_StatusEvents").Visible)
+            Assert.False(Field(Of Control)(UI, "Task_TM_IR").Visible)
+            Assert.True(Field(Of Control)(UI, "Task_TM_AL").Visible)
+            Assert.Equal("Reassign Locator", Field(Of MenuItem)(UI, "Toolbar_Tool_AssignLocator").Text)
         Finally
-            Close(UI)
+            CloseUI(UI)
         End Try
-        UI = Open("operator", "Oper#2")
+        UI = OpenUI(m_Server, "operator", "Oper#2")
         Try
-            Assert.False(Member(Of Control)(UI, "Group_Admin").Visible)
-            Assert.True(Member(Of Control)(UI, "Group_StatusEvents").Visible)
-            Assert.True(Member(Of Control)(UI, "Task_TM_IR").Visible)
+            Assert.False(Field(Of Control)(UI, "Group_Admin").Visible)
+            Assert.True(Field(Of Control)(UI, "Group_StatusEvents").Visible)
+            Assert.True(Field(Of Control)(UI, "Task_TM_IR").Visible)
         Finally
-            Close(UI)
+            CloseUI(UI)
         End Try
     End Sub
 
     <Fact>
     Public Sub Welcome_ShowsTheOverviewAndFiltersLocatorsByArea()
-        Dim UI As WebTMSUI4 = Open("admin", "Admin#1")
+        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
             ClickTask(UI, "Task_TM_Welcome")
-            Assert.Equal("Example Utilities Co", Member(Of Label)(UI, "Label_OVERVIEW_CustomerName").Text)
-            Assert.NotNull(Member(Of PictureBox)(UI, "PictureBoxSystemOverview").Image)
+            Assert.Equal("Example Utilities Co", Field(Of Label)(UI, "Label_OVERVIEW_CustomerName").Text)
+            Assert.NotNull(Field(Of PictureBox)(UI, "PictureBoxSystemOverview").Image)
             Dim Summary As ListView = Lv(UI, "ListViewSummary")
             Assert.Equal({"locator1", "locator2"}, Summary.Items.Cast(Of ListViewItem).Select(Function(I) I.Text).OrderBy(Function(s) s))
 
-            Dim Areas As ComboBox = Member(Of ComboBox)(UI, "ComboBox_Welcome_LocalAreaFilter")
+            Dim Areas As ComboBox = Field(Of ComboBox)(UI, "ComboBox_Welcome_LocalAreaFilter")
             Areas.SelectedItem = Areas.Items.Cast(Of Object).First(Function(o) o.ToString().Contains("NORTH"))
             Assert.Equal({"locator1"}, Summary.Items.Cast(Of ListViewItem).Select(Function(I) I.Text))
         Finally
-            Close(UI)
+            CloseUI(UI)
         End Try
     End Sub
 
     <Fact>
     Public Sub Refresh_RefillsTheListsFromTheServer()
-        Dim UI As WebTMSUI4 = Open("admin", "Admin#1")
+        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
             ClickTask(UI, "Task_TM_AL")
             Dim Lists As String() = {"ListView_IR", "ListView_AL", "ListView_MSG"}
@@ -155,24 +108,24 @@ Public Class MainWindowTests
                 Lv(UI, n).Items.Clear()
             Next
 
-            Member(Of MenuItem)(UI, "Toolbar_Tool_Refresh").PerformClick()
+            Field(Of MenuItem)(UI, "Toolbar_Tool_Refresh").PerformClick()
             Assert.Equal(Loaded, Lists.Select(Function(n) Lv(UI, n).Items.Count).ToArray())
-            Assert.Equal(String.Format("{0} Tickets", Loaded(1)), Member(Of Label)(UI, "Label_Tickets_AL").Text)
-            Assert.Equal("Ready", Member(Of StatusBarPanel)(UI, "Panel_Status").Text)
+            Assert.Equal(String.Format("{0} Tickets", Loaded(1)), Field(Of Label)(UI, "Label_Tickets_AL").Text)
+            Assert.Equal("Ready", Field(Of StatusBarPanel)(UI, "Panel_Status").Text)
         Finally
-            Close(UI)
+            CloseUI(UI)
         End Try
     End Sub
 
     <Fact>
     Public Sub Filters_NarrowTheIRAndALLists()
-        Dim UI As WebTMSUI4 = Open("admin", "Admin#1")
+        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
             ' IR: only tickets with an IR response for the chosen member code.
             ClickTask(UI, "Task_TM_IR")
             Dim IR As ListView = Lv(UI, "ListView_IR")
             Dim nAll As Integer = IR.Items.Count
-            Dim Members As ComboBox = Member(Of ComboBox)(UI, "ComboBoxMemberCode_IR")
+            Dim Members As ComboBox = Field(Of ComboBox)(UI, "ComboBoxMemberCode_IR")
             Members.SelectedItem = Members.Items.Cast(Of Object).First(Function(o) TypeOf o Is CCustomer_MemberCodes AndAlso CType(o, CCustomer_MemberCodes).m_member_code = "EXGAS01")
             Assert.InRange(IR.Items.Count, 1, nAll - 1)
             For Each I As ListViewItem In IR.Items
@@ -185,21 +138,21 @@ Public Class MainWindowTests
             ClickTask(UI, "Task_TM_AL")
             Dim AL As ListView = Lv(UI, "ListView_AL")
             nAll = AL.Items.Count
-            Dim Locators As ComboBox = Member(Of ComboBox)(UI, "ComboBoxLocator_AL")
+            Dim Locators As ComboBox = Field(Of ComboBox)(UI, "ComboBoxLocator_AL")
             Locators.SelectedItem = Locators.Items.Cast(Of Object).First(Function(o) TypeOf o Is CUsers AndAlso CType(o, CUsers).m_account = "locator2")
             Assert.InRange(AL.Items.Count, 1, nAll - 1)
             For Each I As ListViewItem In AL.Items
                 Assert.Contains(CType(I.Tag, DataRow).GetChildRows("RESPONSES"), Function(R) CStr(R("locator")) = "locator2")
             Next
         Finally
-            Close(UI)
+            CloseUI(UI)
         End Try
     End Sub
 
     <Fact>
     Public Sub SavedColumnOrder_IsShownAndKeptAcrossARefresh()
         Dim szOrder As String = Nothing
-        Dim UI As WebTMSUI4 = Open("admin", "Admin#1",
+        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1",
                                    Sub(A)
                                        Dim n As Integer = A.USER_OPTION_GET(UserOptionEnum.COLUMNS_IR).Split(","c).Count(Function(s) s.Length > 0)
                                        szOrder = String.Join(",", {1, 0}.Concat(Enumerable.Range(2, n - 2)))
@@ -210,29 +163,29 @@ Public Class MainWindowTests
             Assert.Equal(0, IR.Columns(1).DisplayIndex)
             Assert.Equal(1, IR.Columns(0).DisplayIndex)
             ClickTask(UI, "Task_TM_IR")
-            Member(Of MenuItem)(UI, "Toolbar_Tool_Refresh").PerformClick()
+            Field(Of MenuItem)(UI, "Toolbar_Tool_Refresh").PerformClick()
             Assert.Equal(szOrder, UI.m_AppData.USER_OPTION_GET(UserOptionEnum.COLUMNS_IR_ORDER))
             Assert.Equal(0, IR.Columns(1).DisplayIndex)
         Finally
-            Close(UI)
+            CloseUI(UI)
         End Try
     End Sub
 
     <Fact>
     Public Sub EmergencyTicket_ShowsTheAlertButtonUntilAcknowledged()
-        Dim UI As WebTMSUI4 = Open("admin", "Admin#1",
+        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1",
                                    Sub(A)
                                        A.USER_OPTION_SET(UserOptionEnum.ALERT_EMER_ENABLED, "1")
                                        A.USER_OPTION_SET(UserOptionEnum.ALERT_EMER_AREA, "BOTH")
                                        A.USER_OPTION_SET(UserOptionEnum.ALERT_EMER_NEW_ONLY, "0")
                                    End Sub)
         Try
-            Dim B As Button = Member(Of Button)(UI, "Tool_EMERGENCY")
+            Dim B As Button = Field(Of Button)(UI, "Tool_EMERGENCY")
             Assert.True(B.Visible)
             B.PerformClick()
             Assert.False(B.Visible)
         Finally
-            Close(UI)
+            CloseUI(UI)
         End Try
     End Sub
 
