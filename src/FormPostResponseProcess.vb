@@ -236,7 +236,7 @@ Public Class FormPostResponseProcessThread
     Public Shared Function POST_RESPONSE(ByVal theAppData As AppData, ByVal nTID As Integer, ByVal nResponseID As Integer, ByVal szMemberCode As String, ByVal szResponseCode As String, ByVal dtLocated As DateTime, ByVal szLocator As String, ByVal szWorkDone As String, ByVal szContacted As String, ByVal szRemarks As String, ByVal szNote As String, ByVal szWorkDoneType As String, ByVal nWorkDoneFeet As Integer, ByVal nWorkDoneCount As Integer, ByRef szTS_Stage As String, ByRef szTR_Stage As String, ByRef szResult As String) As Boolean
         Dim szError As String = ""
         Dim SQL As String = String.Format("EXEC WTM_Ticket_Response_POST {0}, '{1}', {2}, {3}, '{4}', '{5}', '{6}', '{7}', '{8}', '{9}', '{10}', '{11}', '{12}', {13}, {14}", _
-            theAppData.CID, Q(theAppData.ServerUsername), nTID, nResponseID, Q(szMemberCode), Q(szResponseCode), dtLocated.ToString("yyyy-MM-dd HH:mm:ss"), _
+            theAppData.CID, Q(theAppData.ServerUsername), nTID, nResponseID, Q(szMemberCode), Q(szResponseCode), dtLocated.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture), _
             Q(szLocator), Q(szWorkDone), Q(szContacted), Q(szRemarks), Q(szNote), Q(szWorkDoneType), nWorkDoneFeet, nWorkDoneCount)
         Dim ds As DataSet = theAppData.LANLETRA_GetDataSet(SQL, False, szError)
         If Not CMUtility.ValidateDataset(ds) OrElse ds.Tables(0).Rows.Count = 0 Then

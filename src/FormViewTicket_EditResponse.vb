@@ -16,6 +16,9 @@ Public Class FormViewTicket_EditResponse
     Public m_DR_Response As DataRow = Nothing
     Public m_nTicketCenterID As Integer
     Public m_szTicketStatus_stage As String = ""
+    Private m_bType As Boolean
+    Private m_bFeet As Boolean
+    Private m_bCount As Boolean
 
     Private Sub FormViewTicket_EditResponse_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = String.Format("Edit Response: {0}", m_DR_Response("member_code"))
@@ -38,18 +41,18 @@ Public Class FormViewTicket_EditResponse
         End If
 
         ' The optional work-done rows show only where the customer turned them on.
-        Label_WORK_TYPE.Visible = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_TYPE) = "1"
-        ComboBox_WORK_TYPE.Visible = Label_WORK_TYPE.Visible
+        m_bType = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_TYPE) = "1"
+        m_bFeet = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_FEET) = "1"
+        m_bCount = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_COUNT) = "1"
+        Label_WORK_TYPE.Visible = m_bType : ComboBox_WORK_TYPE.Visible = m_bType
+        Label_WORK_FEET.Visible = m_bFeet : TextBox_WORK_FEET.Visible = m_bFeet
+        Label_WORK_COUNT.Visible = m_bCount : TextBox_WORK_COUNT.Visible = m_bCount
         Label_WORK_TYPE.Text = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_TYPE_LABEL)
+        Label_WORK_FEET.Text = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_FEET_LABEL)
+        Label_WORK_COUNT.Text = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_COUNT_LABEL)
         ComboBox_WORK_TYPE.Items.AddRange(New Object() {"Site Visit", "Located Property", "None"})
         ComboBox_WORK_TYPE.SelectedItem = CStr(m_DR_Response("work_done_type"))
-        Label_WORK_FEET.Visible = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_FEET) = "1"
-        TextBox_WORK_FEET.Visible = Label_WORK_FEET.Visible
-        Label_WORK_FEET.Text = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_FEET_LABEL)
         TextBox_WORK_FEET.Text = CStr(m_DR_Response("work_done_feet"))
-        Label_WORK_COUNT.Visible = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_COUNT) = "1"
-        TextBox_WORK_COUNT.Visible = Label_WORK_COUNT.Visible
-        Label_WORK_COUNT.Text = m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_COUNT_LABEL)
         TextBox_WORK_COUNT.Text = CStr(m_DR_Response("work_done_count"))
 
         txtWorkDone.Text = CStr(m_DR_Response("work_done"))
@@ -66,11 +69,11 @@ Public Class FormViewTicket_EditResponse
         Dim szProblem As String = ""
         If RC Is Nothing Then
             szProblem = "Select Response Code"
-        ElseIf ComboBox_WORK_TYPE.Visible AndAlso ComboBox_WORK_TYPE.Text.Trim.Length = 0 Then
+        ElseIf m_bType AndAlso ComboBox_WORK_TYPE.Text.Trim.Length = 0 Then
             szProblem = String.Format("Specify {0}", Label_WORK_TYPE.Text)
-        ElseIf TextBox_WORK_FEET.Visible AndAlso Not CMUtility.VerifyFieldNumeric(TextBox_WORK_FEET.Text.Trim) Then
+        ElseIf m_bFeet AndAlso Not CMUtility.VerifyFieldNumeric(TextBox_WORK_FEET.Text.Trim) Then
             szProblem = String.Format("Specify {0}, or enter Zero (0).", Label_WORK_FEET.Text)
-        ElseIf TextBox_WORK_COUNT.Visible AndAlso Not CMUtility.VerifyFieldNumeric(TextBox_WORK_COUNT.Text.Trim) Then
+        ElseIf m_bCount AndAlso Not CMUtility.VerifyFieldNumeric(TextBox_WORK_COUNT.Text.Trim) Then
             szProblem = String.Format("Specify {0}, or enter Zero (0).", Label_WORK_COUNT.Text)
         ElseIf txtContacted.Text.Trim.Length = 0 AndAlso m_AppData.GET_Contacted_Field_Required(m_nTicketCenterID, RC.m_response_code) Then
             szProblem = "Contacted field required for selected response code."
@@ -83,8 +86,8 @@ Public Class FormViewTicket_EditResponse
         Dim szLocator As String = ""
         If ComboBoxLocator.SelectedIndex > 0 Then szLocator = CType(ComboBoxLocator.SelectedItem, CUsers).m_account
         Dim szType As String = ComboBox_WORK_TYPE.Text.Trim
-        Dim nFeet As Integer = IIf(TextBox_WORK_FEET.Visible, Val(TextBox_WORK_FEET.Text), -1)
-        Dim nCount As Integer = IIf(TextBox_WORK_COUNT.Visible, Val(TextBox_WORK_COUNT.Text), -1)
+        Dim nFeet As Integer = IIf(m_bFeet, Val(TextBox_WORK_FEET.Text), -1)
+        Dim nCount As Integer = IIf(m_bCount, Val(TextBox_WORK_COUNT.Text), -1)
         Dim szTS_Stage As String = "", szTR_Stage As String = "", szResult As String = ""
 
         Me.Cursor = Cursors.WaitCursor
