@@ -1705,7 +1705,7 @@ ILOAD_NEXTLINE:
 	End Function
 
 	Public Function QueueFileAttachment_GetQFolder() As String
-		Dim szQFolder As String = Me.m_szAppDataFolder & "\AttachmentQueue\"
+		Dim szQFolder As String = (Me.m_szAppDataFolder & "\AttachmentQueue\").Replace("\"c, IO.Path.DirectorySeparatorChar)
 		If Not IO.Directory.Exists(szQFolder) Then
 			IO.Directory.CreateDirectory(szQFolder)
 		End If

@@ -214,7 +214,14 @@ Public MustInherit Class QuickSketchItem
         m_Text = szText
     End Sub
 
-    Public MustOverride ReadOnly Property IsDegenerate() As Boolean
+    ''' <summary>
+    ''' An item whose corners are identical draws nothing and is not kept.
+    ''' </summary>
+    Public Overridable ReadOnly Property IsDegenerate() As Boolean
+        Get
+            Return (m_ptStart.Equals(m_ptEnd))
+        End Get
+    End Property
 
     Public MustOverride Sub Render(ByRef G As System.Drawing.Graphics)
 
@@ -239,12 +246,6 @@ Public Class QuickSketchItem_Rectangle
         MyBase.New(ptStart, ptEnd, C, nLineWidth, szText)
     End Sub
 
-    Public Overrides ReadOnly Property IsDegenerate() As Boolean
-        Get
-            Return (m_ptStart.Equals(m_ptEnd))
-        End Get
-    End Property
-
     Public Overrides Sub Render(ByRef G As System.Drawing.Graphics)
         Dim pen As Pen = New Pen(Me.m_Color, m_Width)
         G.SmoothingMode = SmoothingMode.AntiAlias
@@ -262,12 +263,6 @@ Public Class QuickSketchItem_Line
         MyBase.New(ptStart, ptEnd, C, nLineWidth, szText)
     End Sub
 
-    Public Overrides ReadOnly Property IsDegenerate() As Boolean
-        Get
-            Return (m_ptStart.Equals(m_ptEnd))
-        End Get
-    End Property
-
     Public Overrides Sub Render(ByRef G As System.Drawing.Graphics)
         Dim pen As Pen = New Pen(Me.m_Color, m_Width)
         pen.StartCap = LineCap.Round
@@ -284,12 +279,6 @@ Public Class QuickSketchItem_Arrow
     Public Sub New(ByVal ptStart As System.Drawing.Point, ByVal ptEnd As System.Drawing.Point, ByVal C As System.Drawing.Color, ByVal nLineWidth As Integer, ByVal szText As String)
         MyBase.New(ptStart, ptEnd, C, nLineWidth, szText)
     End Sub
-
-    Public Overrides ReadOnly Property IsDegenerate() As Boolean
-        Get
-            Return (m_ptStart.Equals(m_ptEnd))
-        End Get
-    End Property
 
     Public Overrides Sub Render(ByRef G As System.Drawing.Graphics)
         Dim pen As Pen = New Pen(Me.m_Color, m_Width)

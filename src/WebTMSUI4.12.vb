@@ -307,10 +307,10 @@ Partial Public Class WebTMSUI4
             If SaveFile.ShowDialog(Me) = DialogResult.OK Then
                 '--- user has chosen a file to save
                 Dim szSaveName As String = SaveFile.FileName
-                ' This splits at the last backslash, and the folder keeps its trailing backslash.
+                ' This splits at the last path separator, and the folder keeps its trailing one.
                 ' For example, "C:\Data\tickets.shp" gives "C:\Data\" and "tickets.shp".
-                Dim szSaveDir As String = szSaveName.Substring(0, szSaveName.LastIndexOf("\") + 1)
-                Dim szSaveFile As String = szSaveName.Substring(szSaveName.LastIndexOf("\") + 1)
+                Dim szSaveDir As String = szSaveName.Substring(0, szSaveName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
+                Dim szSaveFile As String = szSaveName.Substring(szSaveName.LastIndexOf(IO.Path.DirectorySeparatorChar) + 1)
                 ' The export takes a base name without ".shp", because a shapefile is a set of
                 ' files sharing one base name. The check ignores case, so "X.SHP" also becomes
                 ' "X".

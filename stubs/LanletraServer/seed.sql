@@ -82,7 +82,7 @@ INSERT INTO Users (id, cid, account, password, created, created_by, updated, upd
   '1 Main St', 'Pineville', 'CO', '80001', '555-0101', 'admin@example.com', 1, '', 1, 0, 0, '', 0, 0, 0, 0, NULL, NULL,
   '2020-01-01 00:00:00.000', '2050-01-01 13:00:00.000', '1900-01-01 00:00:00.000', 1),
  (2, 1001, 'operator', 'Ovgx#2', '2020-01-01 00:00:00.000', 'admin', '2020-01-01 00:00:00.000', 'admin', 'Olive Operator', 'Operator', 'Example Utilities Co',
-  '1 Main St', 'Pineville', 'CO', '80001', '555-0102', 'operator@example.com', 1, '', 0, 0, 0, '', 0, 0, 0, 0, NULL, NULL,
+  '1 Main St', 'Pineville', 'CO', '80001', '555-0102', 'operator@example.com', 1, '', 0, 1, 0, '', 0, 0, 0, 0, NULL, NULL,
   '2020-01-01 00:00:00.000', '2050-01-01 13:00:00.000', '1900-01-01 00:00:00.000', 0),
  (3, 1001, 'locator1', 'Mvf#4', '2020-01-01 00:00:00.000', 'admin', '2020-01-01 00:00:00.000', 'admin', 'Lee Locator', 'Locator', 'Example Utilities Co',
   '', 'Pineville', 'CO', '80001', '555-0103', 'locator1@example.com', 1, 'North crew', 1, 1, 10, 'locator2', 0, 1, 0, 0, NULL, NULL,
