@@ -663,23 +663,23 @@ Partial Public Class FormViewTicket_IR
     ''' the text runs out.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
+        ' Mono's libgdiplus prints text as if hundredths of an inch were points, 100/72 too large: a
+        ' 0.72 scale puts it right. A preview, drawn on a bitmap, is right already.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not sender.PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
         Dim nLinesCount As Integer = 0
         Dim strLine As String
         Dim Printfont As New Font("Courier New", 10, FontStyle.Regular, GraphicsUnit.Point)
         Dim PrintBrush As New SolidBrush(Color.Black)
         Dim fLineHeight As Single = Printfont.GetHeight(e.Graphics)
 
-        e.HasMorePages = True
         Do While nLinesCount < e.MarginBounds.Height / fLineHeight
             strLine = m_PrintTicketParam.m_StringReader.ReadLine()
-            If strLine Is Nothing Then
-                e.HasMorePages = False
-                m_PrintTicketParam.m_StringReader.Close()
-                Exit Do
-            End If
+            If strLine Is Nothing Then Exit Do
             e.Graphics.DrawString(strLine, Printfont, PrintBrush, e.MarginBounds.Left, e.MarginBounds.Top + (nLinesCount * fLineHeight), New StringFormat())
             nLinesCount += 1
         Loop
+        ' A text that ends on the page's last line asks for no empty page after it.
+        e.HasMorePages = (m_PrintTicketParam.m_StringReader.Peek() >= 0)
 
         Printfont.Dispose()
         PrintBrush.Dispose()
