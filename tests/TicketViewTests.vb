@@ -350,6 +350,13 @@ Public Class TicketViewTests
             Assert.False(layer.m_bLayerVisible)
             Ctl(Of CheckBox)(F, "CheckBoxShowLocalLayers").Checked = False
             Assert.Null(field("m_LOCAL_Shapefiles_Image"))
+
+            ' The view flashes each find on the map for 1.5 s from a thread of its own; it ends before the view closes.
+            Dim until As DateTime = DateTime.Now.AddSeconds(2)
+            While DateTime.Now < until
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
         End Using
     End Sub
 
