@@ -2,6 +2,14 @@ Imports System.Drawing.Printing
 
 
 Public Class CMUtility
+
+	''' <summary>
+	''' Mono's libgdiplus prints text as if hundredths of an inch were points, 100/72 too large: a
+	''' 0.72 scale of the page puts it right. A preview, drawn on a bitmap, is right already.
+	''' </summary>
+	Public Shared Sub ScalePrintTextForMono(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+		If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not CType(sender, System.Drawing.Printing.PrintDocument).PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
+	End Sub
 	Public Shared Sub ResizeListViewColumnsToFit(ByRef LV As ListView)
 		For Each CH As ColumnHeader In LV.Columns
 			CH.Width = -2

@@ -209,9 +209,7 @@ Public Class FormPrintTicketsThread
 	End Function
 
 	Private Sub m_PrintDocument_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles m_PrintDocument.PrintPage
-		' Mono's libgdiplus prints text as if hundredths of an inch were points, 100/72 too large: a
-		' 0.72 scale puts it right. A preview, drawn on a bitmap, is right already.
-		If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not sender.PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
+		CMUtility.ScalePrintTextForMono(sender, e)
 		Dim nPageCount As Integer
 		Dim nPageLimit As Single
 		Dim yPos As Single

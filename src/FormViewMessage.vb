@@ -54,9 +54,7 @@ Public Class FormViewMessage
     'The following is the code for the print page event
     'In this code the event fires until there are no more lines to print
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Mono's libgdiplus prints text as if hundredths of an inch were points, 100/72 too large: a
-        ' 0.72 scale puts it right. A preview, drawn on a bitmap, is right already.
-        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not sender.PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
+        CMUtility.ScalePrintTextForMono(sender, e)
         Dim nLinesCount As Integer = 0
         Dim fLineLeft As Single = e.MarginBounds.Left
         Dim fLineTop As Single = 0.0

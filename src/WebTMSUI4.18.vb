@@ -670,9 +670,7 @@ Partial Public Class WebTMSUI4
         m_bHoldAutoRefresh = False
     End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Mono's libgdiplus prints text as if hundredths of an inch were points, 100/72 too large: a
-        ' 0.72 scale puts it right. A preview, drawn on a bitmap, is right already.
-        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not sender.PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
+        CMUtility.ScalePrintTextForMono(sender, e)
         Dim linesPerPage As Single = 0
         Dim count As Integer = 0
         Dim leftMargin As Single = e.MarginBounds.Left
