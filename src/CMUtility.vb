@@ -10,6 +10,17 @@ Public Class CMUtility
 	Public Shared Sub ScalePrintTextForMono(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 		If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not CType(sender, System.Drawing.Printing.PrintDocument).PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
 	End Sub
+	''' <summary>
+	''' Opens a web address in the browser. Mono hands no URL to the system, so on Unix it goes to
+	''' xdg-open.
+	''' </summary>
+	Public Shared Sub OpenURL(ByVal szURL As String)
+		If Environment.OSVersion.Platform = PlatformID.Unix Then
+			Process.Start("xdg-open", """" & szURL & """")
+		Else
+			Process.Start(szURL)
+		End If
+	End Sub
 	Public Shared Sub ResizeListViewColumnsToFit(ByRef LV As ListView)
 		For Each CH As ColumnHeader In LV.Columns
 			CH.Width = -2

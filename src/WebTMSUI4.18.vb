@@ -533,7 +533,7 @@ Partial Public Class WebTMSUI4
             ' into "+".
             szAddress = szAddress.Replace(" ", "+")
             Dim szURL As String = String.Format("http://www.google.com/maps?hl=en&tab=wl&q={0}", szAddress)
-            Process.Start(szURL)
+            CMUtility.OpenURL(szURL)
 
         ElseIf n_selected = 2 Then
             'GoogleMap does not currently show Intersections, so show directions between the two addresses.
@@ -548,7 +548,7 @@ Partial Public Class WebTMSUI4
             Dim strAddress2 As String = tkt2.GetTicketAddress().Replace("&", "-")
 
             Dim szURL As String = String.Format("http://www.google.com/maps?f=d&hl=en&saddr={0}&daddr={1}", strAddress1, strAddress2)
-            Process.Start(szURL)
+            CMUtility.OpenURL(szURL)
         End If
     End Sub
 

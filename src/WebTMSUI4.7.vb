@@ -177,7 +177,7 @@ Partial Public Class WebTMSUI4
             Else
                 szURL = String.Format("http://{0}/", m_AppData.m_szServerHostname)
             End If
-            Process.Start(szURL)
+            CMUtility.OpenURL(szURL)
             ' Keeps the wait cursor up while the browser starts; the UI thread is blocked for that
             ' time.
             System.Threading.Thread.Sleep(1500)

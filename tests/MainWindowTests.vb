@@ -182,6 +182,16 @@ Public Class MainWindowTests
         Try
             Dim B As Button = Field(Of Button)(UI, "Tool_EMERGENCY")
             Assert.True(B.Visible)
+            ' The tick's alert sounds, and its sound plays and returns the thread it took.
+            Dim nBefore, nFree, nIO As Integer
+            Threading.ThreadPool.GetAvailableThreads(nBefore, nIO)
+            Field(Of CEmergencyAlert)(UI, "m_EMER_ALERT").OnAlert()
+            Dim until As DateTime = DateTime.Now.AddSeconds(10)
+            Do
+                Threading.Thread.Sleep(250)
+                Threading.ThreadPool.GetAvailableThreads(nFree, nIO)
+            Loop Until nFree >= nBefore OrElse DateTime.Now > until
+            Assert.True(nFree >= nBefore, "the alert sound did not return")
             B.PerformClick()
             Assert.False(B.Visible)
         Finally

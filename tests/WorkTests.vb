@@ -110,6 +110,43 @@ Public Class WorkTests
         End Try
     End Sub
 
+    ' Jobs 22 and 33: Google Map on the clipboard (one ticket: its address; two: directions) and the
+    ' Reports link hand their web address to the browser, here BROWSER through xdg-open.
+    <Fact>
+    Public Sub WebPages_OpenInTheBrowser()
+        Dim szOut As String = Path.GetTempFileName()
+        File.WriteAllText(szOut & ".sh", "echo ""$1"" >> " & szOut)
+        Environment.SetEnvironmentVariable("BROWSER", "sh " & szOut & ".sh")
+        Dim opened = Function(n As Integer)
+                         Dim until As DateTime = DateTime.Now.AddSeconds(20)
+                         While File.ReadAllLines(szOut).Length < n AndAlso DateTime.Now < until
+                             Threading.Thread.Sleep(200)
+                         End While
+                         Return File.ReadAllLines(szOut).Last()
+                     End Function
+        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
+        Try
+            ClickTask(UI, "Task_TM_IR")
+            Dim IR As ListView = Field(Of ListView)(UI, "ListView_IR")
+            SelectRow(IR, 0, "A000100001-000")
+            IR.Items.Cast(Of ListViewItem).First(Function(I) I.Text = "A000100004-001").Selected = True
+            Run(Sub() ClickTool(UI, "Toolbar_Tool_Clipboard"))
+            ClickTask(UI, "Task_TM_Clipboard")
+            Dim List As ListView = Field(Of ListView)(UI, "ListView_Clipboard")
+            SelectRow(List, 0, "A000100001-000")
+            Field(Of Button)(UI, "btnClipboard_GoogleMap").PerformClick()
+            Assert.Equal("http://www.google.com/maps?hl=en&tab=wl&q=120+Main+St,+PINEVILLE,+CO", opened(1))
+            List.Items.Cast(Of ListViewItem).First(Function(I) I.Text = "A000100004-001").Selected = True
+            Field(Of Button)(UI, "btnClipboard_GoogleMap").PerformClick()
+            Assert.Equal("http://www.google.com/maps?f=d&hl=en&saddr=120 Main St, PINEVILLE, CO&daddr=150 Main St, PINEVILLE, CO", opened(2))
+            ClickLink(Field(Of LinkLabel)(UI, "Task_RPT_Run"))
+            Assert.Equal(String.Format("http://127.0.0.1:{0}/", m_Server.Port), opened(3))
+        Finally
+            Environment.SetEnvironmentVariable("BROWSER", Nothing)
+            CloseUI(UI)
+        End Try
+    End Sub
+
     ' Job 27: the selected AL tickets' polygons are exported where the save dialog says, with a
     ' projection file, and read back with their ticket attributes and areas.
     <Fact>
