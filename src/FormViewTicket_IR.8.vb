@@ -458,9 +458,10 @@ Partial Public Class FormViewTicket_IR
 
                 ' Nothing in Points means the two segments do not cross.
                 If Not I.Points Is Nothing Then ' has at least one intersection
-                    ' A pair counts only when the second colon field of the street name equals the
-                    ' cross name, ignoring case, and the two lines are not Same.
-                    If (CStr(IIf(Not L1.Name.IndexOf(":") = -1, L1.Name.ToLower.Split(":")(1), L1.Name.ToLower)) = L2.Name.ToLower) And
+                    ' A pair counts only when the second colon field of the street name (its full
+                    ' name) differs from the cross name, ignoring case, and the two lines are not
+                    ' Same, so a road is never listed as crossing itself.
+                    If Not (CStr(IIf(Not L1.Name.IndexOf(":") = -1, L1.Name.ToLower.Split(":")(1), L1.Name.ToLower)) = L2.Name.ToLower) And
                         (Not L1.[Same](L2, 0, False)) Then
 
                         ' Streets are ok but they are not equally

@@ -360,4 +360,31 @@ Public Class TicketViewTests
         End Using
     End Sub
 
+    ' Job 48: Intersection Find on the map tab lists where the street and the cross street cross and
+    ' draws both; two streets that don't cross list nothing.
+    <Fact>
+    Public Sub IntersectionFindListsTheCrossing()
+        Dim A As AppData = Login("operator", "Oper#2", AppData.UserType.Operator)
+        Using F As FormViewTicket_IR = Open(A, 1, "IR")
+            Dim found As ListBox = Ctl(Of ListBox)(F, "ListBoxIntersections")
+            Dim drawn = Function(szField As String) CType(GetType(FormViewTicket_IR).GetField(szField, NonPublic).GetValue(F), Collection).Cast(Of PolyMap.MapLine).Select(Function(L) L.Name).Distinct().ToArray()
+            Dim find = Sub(szStreet As String, szCross As String)
+                           Ctl(Of TextBox)(F, "txtSearch_Street").Text = szStreet
+                           Ctl(Of TextBox)(F, "txtSearch_Cross").Text = szCross
+                           Click(F, "btnMapSearch_IntersectionFind", AnswerMono("MessageBoxForm"))
+                       End Sub
+            Run(F, Sub() Reveal(Ctl(Of PictureBox)(F, "PictureBoxMap")))
+            find("Oak Ave", "Main St")
+            Assert.Matches("^1\) Oak Ave.* & Main St$", Assert.Single(found.Items).ToString())
+            Assert.Matches("^Oak Ave", Assert.Single(drawn("m_AllOfStreet")))
+            Assert.Equal({"Main St"}, drawn("m_AllOfCross"))
+            find("Elm Rd", "Oak Ave")
+            Assert.Empty(found.Items)
+            Assert.Empty(drawn("m_AllOfCross"))
+
+            ' The found crossing flashes for 0.6 s from a thread of its own; it ends before the view closes.
+            For i As Integer = 1 To 50 : Application.DoEvents() : Threading.Thread.Sleep(20) : Next
+        End Using
+    End Sub
+
 End Class
