@@ -105,8 +105,8 @@ Partial Public Class FormAdmin_PosResponseSetup
 #Region " UPDATE UI CONTROLS "
     Private Sub UpdateUI()
         ' Edit is enabled only with exactly one selection, matching the Count <> 1 guard in each
-        ' click handler.
-        btnEditTranslation.Enabled = (ListViewTranslation.SelectedItems.Count = 1)
+        ' click handler, and not on the blank rows of unmapped accounts, which hold no response code.
+        btnEditTranslation.Enabled = (ListViewTranslation.SelectedItems.Count = 1) AndAlso ListViewTranslation.SelectedItems(0).Tag IsNot Nothing
         btnEditAccount.Enabled = (ListViewAccounts.SelectedItems.Count = 1)
         '
     End Sub
@@ -211,6 +211,16 @@ Partial Public Class FormAdmin_PosResponseSetup
                 ' btnEditAccount_Click casts this Tag back to CCustomer_MemberCodes, so it must
                 ' stay a member code object.
                 item.Tag = MEMBER_CODE
+            End If
+        Next
+        '
+        ' Check for +Response Accounts Not Mapped to a Specific Member 
+        ' do this by searching reversing roles of member and account
+        '
+        For Each ACCOUNT In m_DATA_CUSTOMER_POS_RESP_ACCOUNTS
+            If ACCOUNT.m_center_id = TM_CENTER.m_center_id Then
+                item = ListViewTranslation.Items.Add("")
+                '
             End If
         Next
         '

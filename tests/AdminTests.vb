@@ -535,14 +535,17 @@ Public Class AdminTests
     End Sub
 
     ' Job 39: a response code's +response translation is changed, and a member's +response account
-    ' saved (a missing password refused); the translation list holds one row per response code.
+    ' saved (a missing password refused); the translation list holds one row per response code and
+    ' a blank row, which Edit can't open, per +response account of the center.
     <Fact>
     Public Sub PositiveResponseSetup_TranslationAndAccount()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
             Run(Sub() ClickTask(UI, "Task_ADMIN_PosRespCodes"),
                 [On](Of FormAdmin_PosResponseSetup)(Sub(F)
-                                                        Assert.Equal(4, Ctl(Of ListView)(F, "ListViewTranslation").Items.Count)
+                                                        Assert.Equal(5, Ctl(Of ListView)(F, "ListViewTranslation").Items.Count)
+                                                        SelectRow(Ctl(Of ListView)(F, "ListViewTranslation"), 0, "")
+                                                        Assert.False(Ctl(Of Button)(F, "btnEditTranslation").Enabled)
                                                         SelectRow(Ctl(Of ListView)(F, "ListViewTranslation"), 0, "30")
                                                         Click(F, "btnEditTranslation")
                                                     End Sub),
