@@ -24,22 +24,10 @@ Public Class FormLogin
         If szAccount.Length > 0 Then Me.ActiveControl = txtPassword
     End Sub
 
-    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click, btnOffline.Click
         Dim szError As String = String.Empty
         Me.Cursor = Cursors.WaitCursor
-        Dim bResult As Boolean = LOGIN_ONLINE(szError)
-        Me.Cursor = Cursors.Default
-        If bResult Then
-            Me.DialogResult = DialogResult.OK
-        Else
-            MsgBox(szError, MsgBoxStyle.Exclamation, "WebTMS Login")
-        End If
-    End Sub
-
-    Private Sub btnOffline_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOffline.Click
-        Dim szError As String = String.Empty
-        Me.Cursor = Cursors.WaitCursor
-        Dim bResult As Boolean = LOGIN_OFFLINE(szError)
+        Dim bResult As Boolean = If(sender Is btnOffline, LOGIN_OFFLINE(szError), LOGIN_ONLINE(szError))
         Me.Cursor = Cursors.Default
         If bResult Then
             Me.DialogResult = DialogResult.OK
