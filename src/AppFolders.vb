@@ -447,14 +447,9 @@ Public Class Win32API
 
         Dim i, x As Int32, res As IntPtr
         x = LV.Columns.Count
-        If columns Is Nothing OrElse columns.Length < x Then Return False
-        Try
-            For i = 0 To x - 1
-                LV.Columns(columns(i)).DisplayIndex = i
-            Next
-        Catch ex As ArgumentException
-            Return False 'Not an order of these columns.
-        End Try
+        For i = 0 To x - 1
+            LV.Columns(columns(i)).DisplayIndex = i
+        Next
         Return True
 
     End Function
