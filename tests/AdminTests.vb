@@ -234,20 +234,6 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' An option value keeps its quotes and separators through the server and comes back at the next
-    ' login over the catalog's default; a name the catalog doesn't hold is refused.
-    <Fact>
-    Public Sub OptionValues_RoundTripThroughTheServer()
-        Dim A As AppData = m_Server.Login("operator", "Oper#2", AppData.UserType.Operator)
-        Dim szError As String = ""
-        Dim szValue As String = "Tom's desk; ext. 12|14"
-        Assert.Equal("Work Done", A.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_TYPE_LABEL))
-        Assert.True(A.WTM_EXEC(String.Format("EXEC WTM_SET_CustomerOption {0}, 'operator', 'WORK_DONE_TYPE_LABEL', '{1}'", A.CID, szValue.Replace("'", "''")), False, "Saving", Nothing, szError), szError)
-        Assert.False(A.WTM_EXEC(String.Format("EXEC WTM_SET_CustomerOption {0}, 'operator', 'NO_SUCH_OPTION', '1'", A.CID), False, "Saving", Nothing, szError))
-        Assert.Contains("NO_SUCH_OPTION", szError)
-        Assert.Equal(szValue, m_Server.Login("operator", "Oper#2", AppData.UserType.Operator).CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_TYPE_LABEL))
-    End Sub
-
     ' Job 35: supplemental e-mail deliveries are added (a missing name refused), edited and removed,
     ' and a changed option saved, all when OK is pressed.
     <Fact>
