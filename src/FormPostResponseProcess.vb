@@ -105,7 +105,7 @@ Public Class FormPostResponseProcess
     ' The worker raises its events on its own thread; each handler runs on the form's thread.
     '******************************************************************************
     Private Sub OnThread_Stopped(ByVal bSuccess As Boolean) Handles m_THREAD.Stopped
-        If Me.InvokeRequired Then Me.Invoke(New Action(Of Boolean)(AddressOf OnThread_Stopped), bSuccess) : Exit Sub
+        If Me.InvokeRequired Then Me.Invoke(New FormPostResponseProcessThread.StoppedEventHandler(AddressOf OnThread_Stopped), bSuccess) : Exit Sub
 
         APPLY_RESULTS()
 
@@ -128,7 +128,7 @@ Public Class FormPostResponseProcess
     End Sub
     '******************************************************************************
     Private Sub OnThread_StatusUpdate(ByVal nItem As Integer, ByVal nItemsTotal As Integer, ByVal szStatus As String) Handles m_THREAD.StatusUpdate
-        If Me.InvokeRequired Then Me.Invoke(New Action(Of Integer, Integer, String)(AddressOf OnThread_StatusUpdate), nItem, nItemsTotal, szStatus) : Exit Sub
+        If Me.InvokeRequired Then Me.Invoke(New FormPostResponseProcessThread.StatusUpdateEventHandler(AddressOf OnThread_StatusUpdate), nItem, nItemsTotal, szStatus) : Exit Sub
         Me.Label_Processing.Text = String.Format("{0} of {1}", nItem, nItemsTotal)
         ' The bar shows the responses already finished.
         Me.ProgressBar1.Value = nItem - 1
@@ -136,7 +136,7 @@ Public Class FormPostResponseProcess
     End Sub
     '******************************************************************************
     Private Sub OnThread_ProcessLog(ByVal bPosted As Boolean, ByVal szTicket As String, ByVal szMemberCode As String, ByVal szLogString As String) Handles m_THREAD.ProcessLog
-        If Me.InvokeRequired Then Me.Invoke(New Action(Of Boolean, String, String, String)(AddressOf OnThread_ProcessLog), bPosted, szTicket, szMemberCode, szLogString) : Exit Sub
+        If Me.InvokeRequired Then Me.Invoke(New FormPostResponseProcessThread.ProcessLogEventHandler(AddressOf OnThread_ProcessLog), bPosted, szTicket, szMemberCode, szLogString) : Exit Sub
         Dim item As ListViewItem = ListViewLog.Items.Add(szTicket)
         item.SubItems.Add(szMemberCode)
         item.SubItems.Add(szLogString)
@@ -166,10 +166,17 @@ End Class
 ''' </summary>
 Public Class FormPostResponseProcessThread
 
-    Public Event Started()
-    Public Event ProcessLog(ByVal bPosted As Boolean, ByVal szTicket As String, ByVal szMemberCode As String, ByVal szLogString As String)
-    Public Event Stopped(ByVal bSuccess As Boolean)
-    Public Event StatusUpdate(ByVal nItem As Integer, ByVal nItemsTotal As Integer, ByVal szStatus As String)
+    Public Delegate Sub StartedEventHandler()
+    Public Event Started As StartedEventHandler
+
+    Public Delegate Sub ProcessLogEventHandler(ByVal bPosted As Boolean, ByVal szTicket As String, ByVal szMemberCode As String, ByVal szLogString As String)
+    Public Event ProcessLog As ProcessLogEventHandler
+
+    Public Delegate Sub StoppedEventHandler(ByVal bSuccess As Boolean)
+    Public Event Stopped As StoppedEventHandler
+
+    Public Delegate Sub StatusUpdateEventHandler(ByVal nItem As Integer, ByVal nItemsTotal As Integer, ByVal szStatus As String)
+    Public Event StatusUpdate As StatusUpdateEventHandler
 
     Dim m_Thread As System.Threading.Thread
     Dim m_AppData As AppData = Nothing
