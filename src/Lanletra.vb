@@ -31,42 +31,28 @@ Public Class Lanletra
 #Region "Startup Checks"
 
     ''' <summary>
-    ''' Reads a web launch from the command line the way LoginFromWeb does: host, port, account,
-    ''' password, login time and program. False with no arguments, and False with the error text for
-    ''' credentials older than the 120-hour limit or made for another program.
+    ''' Reads a web launch from the command line with LoginFromWeb's own reading: host, port,
+    ''' account, password, login time and program. False with no arguments, and False with the error
+    ''' text for credentials older than the 120-hour limit, made for another program or unreadable.
     ''' </summary>
     Public Shared Function ParseCommandLineArguments(ByRef szHost As String, ByRef nPort As Integer, ByRef szUser As String, ByRef szPass As String, ByRef szTime As String, ByRef szApp As String, ByRef szErr As String) As Boolean
-        Dim sArgs() As String = Environment.GetCommandLineArgs
-        If sArgs.Length < 2 Then Return False
+        If Environment.GetCommandLineArgs.Length < 2 Then Return False
 
-        Dim sLogin() As String
-        Dim sData As String
+        Dim theLogin As New LanletraCommands
         Try
-            sLogin = Split(sArgs(1), "?")
-            sLogin = Split(sLogin(1), "#")
-            sData = Crypto.HexToAsc(sLogin(0))
-            sData = Crypto.f(sData.Substring(0, 6), False, sData.Substring(6))
-            sLogin = sData.Split(",")
-
-            If DateDiff(DateInterval.Hour, DateTime.Parse(sLogin(4)), Now) >= 120 Then
-                szErr = "Login credentials are more than 120 hours old, log in again!"
-                Return False
-            End If
-            If Not sLogin(5).ToLower = (System.Reflection.Assembly.GetExecutingAssembly.GetName.Name & ".exe").ToLower Then
-                szErr = "Login credentials are incorrect, log in again!"
-                Return False
-            End If
-
-            szHost = sLogin(0)
-            nPort = CInt(sLogin(1))
-            szUser = sLogin(2)
-            szPass = sLogin(3)
-            szTime = sLogin(4)
-            szApp = sLogin(5)
+            szErr = theLogin.ReadLoginFromWeb()
         Catch ex As Exception
-            szErr = "Login credentials are incorrect, log in again!"
-            Return False
+            szErr = "ERR - Login credentials are incorrect, log in again!"
         End Try
+        If szErr <> "OK" Then Return False
+
+        szErr = String.Empty
+        szHost = theLogin.web_host
+        nPort = theLogin.web_port
+        szUser = theLogin.account
+        szPass = theLogin.password
+        szTime = theLogin.login_time.ToString()
+        szApp = theLogin.web_name
         Return True
     End Function
 

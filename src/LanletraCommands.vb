@@ -246,14 +246,16 @@ Imports System.Text
         End Try
     End Sub
 
-    Public Function LoginFromWeb(Optional ByVal AppName As String = "") As String
+    ''' <summary>
+    ''' Reads the web launch on the command line into this object's host, port, account, password,
+    ''' login time and program: "OK", or the ERR text for credentials too old or made for another
+    ''' program. A command line that isn't a web launch throws.
+    ''' </summary>
+    Public Function ReadLoginFromWeb(Optional ByVal AppName As String = "") As String
         Dim sLogin() As String
         Dim sData As String
         Dim sAccount As String
-        Dim tLocal As Date
-        Dim sResult As String
         Dim sWebMap() As String
-        Dim e As Exception
 
         sWebMap = Environment.GetCommandLineArgs
 
@@ -281,6 +283,17 @@ Imports System.Text
         If Not sAccount.ToLower = web_name.ToLower And Not AppName.ToLower & ".exe" = web_name.ToLower Then
             Return "ERR - Login credentials are incorrect, log in again!"
         End If
+
+        Return "OK"
+    End Function
+
+    Public Function LoginFromWeb(Optional ByVal AppName As String = "") As String
+        Dim tLocal As Date
+        Dim sResult As String
+        Dim e As Exception
+
+        sResult = ReadLoginFromWeb(AppName)
+        If sResult <> "OK" Then Return sResult
 
         SetProxy()
 
