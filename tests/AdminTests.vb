@@ -84,14 +84,32 @@ Friend Module UserActions
 
     ''' <summary>Clicks the named button, bringing its tab page forward first.</summary>
     Friend Sub Click(ByVal F As Control, ByVal szButton As String)
-        Dim B As Button = Ctl(Of Button)(F, szButton)
-        Dim P As Control = B.Parent
+        Reveal(Ctl(Of Button)(F, szButton)).PerformClick()
+    End Sub
+
+    ''' <summary>Selects the tabs the control is on, so that it shows.</summary>
+    Friend Function Reveal(Of T As Control)(ByVal C As T) As T
+        Dim P As Control = C.Parent
         While P IsNot Nothing
             If TypeOf P Is TabPage Then CType(P.Parent, TabControl).SelectedTab = CType(P, TabPage)
             P = P.Parent
         End While
-        B.PerformClick()
-    End Sub
+        Return C
+    End Function
+
+    ''' <summary>A step for a Mono file dialog, answered with the file: its name box is its editable
+    ''' combo, and its accept button opens or saves what that names.</summary>
+    Friend Function FileDialog(ByVal szFile As String) As [Step]
+        Return New [Step] With {.FormType = "DialogForm", .Act = Sub(F)
+                                                                     Dim box As ComboBox = AllControls(F).OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown)
+                                                                     box.Text = szFile
+                                                                     F.AcceptButton.PerformClick()
+                                                                 End Sub}
+    End Function
+
+    Private Function AllControls(ByVal C As Control) As IEnumerable(Of Control)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(AllControls(X)))
+    End Function
 
     Friend Sub ClickLink(ByVal L As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", AnyMember).Invoke(L, New Object() {New LinkLabelLinkClickedEventArgs(L.Links(0))})

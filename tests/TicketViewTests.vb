@@ -3,8 +3,8 @@ Imports System.Linq
 Imports System.Reflection
 
 ' The ticket view FormViewTicket_IR (jobs 13-17 and 48-52) on tickets of the Lanletra stand-in, opened
-' the way the main window's VIEW_TICKET_IR opens it. The dialogs its buttons open are answered by a
-' timer while the click runs.
+' the way the main window's VIEW_TICKET_IR opens it. Its buttons are clicked and their dialogs answered
+' as UserActions does it.
 Public Class TicketViewTests
     Implements IClassFixture(Of LanletraServerFixture)
 
@@ -34,88 +34,6 @@ Public Class TicketViewTests
         F.Show()
         Application.DoEvents()
         Return F
-    End Function
-
-    Private Shared Function Ctl(Of T As Control)(ByVal F As Form, ByVal szName As String) As T
-        Return CType(F.Controls.Find(szName, True)(0), T)
-    End Function
-
-    ''' <summary>Selects the tabs the control is on, so that it shows.</summary>
-    Private Shared Function Reveal(Of T As Control)(ByVal C As T) As T
-        Dim P As Control = C.Parent
-        While P IsNot Nothing
-            If TypeOf P Is TabPage Then CType(P.Parent, TabControl).SelectedTab = CType(P, TabPage)
-            P = P.Parent
-        End While
-        Return C
-    End Function
-
-    Private Function Query(ByVal A As AppData, ByVal szSQL As String) As DataTable
-        Dim szError As String = ""
-        Dim ds As DataSet = A.LANLETRA_GetDataSet(szSQL, False, szError)
-        Assert.True(ds IsNot Nothing, szError)
-        Return ds.Tables(0)
-    End Function
-
-    ''' <summary>Clicks the button; each dialog that opens meanwhile goes to the first answer that takes
-    ''' it. A dialog still open after a minute is cancelled, so a missed one fails the test.</summary>
-    Private Shared Sub Click(ByVal F As Form, ByVal szButton As String, ByVal ParamArray answers() As Func(Of Form, Boolean))
-        Run(F, Sub() Reveal(Ctl(Of Button)(F, szButton)).PerformClick(), answers)
-    End Sub
-
-    ''' <summary>Runs the action as Click runs a click.</summary>
-    Private Shared Sub Run(ByVal F As Form, ByVal act As Action, ByVal ParamArray answers() As Func(Of Form, Boolean))
-        Dim handled As New HashSet(Of Form)
-        Dim until As DateTime = DateTime.Now.AddSeconds(60)
-        Using tm As New Timer With {.Interval = 50}
-            ' A tick does not come again while its handler runs, so the answers run after it returns:
-            ' a dialog that an answer opens can then be answered too.
-            AddHandler tm.Tick, Sub()
-                                    For Each D As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                        ' Other test classes may show forms meanwhile, on their own threads.
-                                        If D Is F OrElse Not D.Visible OrElse D.InvokeRequired Then Continue For
-                                        If DateTime.Now > until Then D.DialogResult = DialogResult.Cancel : Continue For
-                                        If Not handled.Add(D) Then Continue For
-                                        D.BeginInvoke(New MethodInvoker(Sub() If Not answers.Any(Function(respond) respond(D)) Then handled.Remove(D)))
-                                    Next
-                                End Sub
-            tm.Start()
-            act()
-        End Using
-    End Sub
-
-    ''' <summary>An answer for dialogs of type T: runs the action, then closes the dialog with OK.</summary>
-    Private Shared Function Answer(Of T As Form)(Optional ByVal act As Action(Of T) = Nothing) As Func(Of Form, Boolean)
-        Return Function(D As Form)
-                   If Not TypeOf D Is T Then Return False
-                   If act IsNot Nothing Then act(CType(D, T))
-                   D.DialogResult = DialogResult.OK
-                   Return True
-               End Function
-    End Function
-
-    ''' <summary>Answers with OK the Mono form of the given name: "MessageBoxForm", or "DialogForm" of
-    ''' the common dialogs.</summary>
-    Private Shared Function AnswerMono(ByVal szName As String) As Func(Of Form, Boolean)
-        Return Function(D As Form) D.GetType().Name = szName AndAlso Answer(Of Form)()(D)
-    End Function
-
-    ''' <summary>Answers a Mono file dialog with the file: its name box is its editable combo, and its
-    ''' accept button opens or saves what that names.</summary>
-    Private Shared Function FileDialog(ByVal szFile As String) As Func(Of Form, Boolean)
-        Return Function(D As Form)
-                   Dim all As New List(Of Control)({D})
-                   Dim i As Integer = 0
-                   While i < all.Count
-                       all.AddRange(all(i).Controls.Cast(Of Control))
-                       i += 1
-                   End While
-                   Dim box = all.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                   If box Is Nothing OrElse D.AcceptButton Is Nothing Then Return False
-                   box.Text = szFile
-                   D.AcceptButton.PerformClick()
-                   Return True
-               End Function
     End Function
 
     ' Job 13: every tab shows the ticket's rows from the server; a locator's view hides the
@@ -149,7 +67,7 @@ Public Class TicketViewTests
         Dim szFile As String = Path.Combine(A.m_szAppDataFolder, "site.png")
         Using F As FormViewTicket_IR = Open(A, 2, "AL")
             Reveal(Ctl(Of ListView)(F, "ListViewAttachments")).Items(0).Selected = True
-            Click(F, "btnAttachmentDownload", FileDialog(szFile))
+            Run(Sub() Click(F, "btnAttachmentDownload"), FileDialog(szFile))
         End Using
         Assert.Equal(CType(Query(A, "SELECT [data] FROM [Ticket_Attachments] WHERE [tid] = 2 ORDER BY [id]").Rows(0)(0), Byte()), File.ReadAllBytes(szFile))
     End Sub
@@ -165,17 +83,25 @@ Public Class TicketViewTests
             Assert.Equal(0, list.Items.Count)
             Assert.False(Ctl(Of Button)(F, "btnNoteEdit").Enabled)
 
-            Click(F, "btnNoteNew", Answer(Of FormTicketNote)(Sub(D) D.Controls("txtNote").Text = "Call before digging"))
+            Run(Sub() Click(F, "btnNoteNew"),
+                [On](Of FormTicketNote)(Sub(D)
+                                            D.Controls("txtNote").Text = "Call before digging"
+                                            Click(D, "btnOK")
+                                        End Sub))
             Assert.Equal("Call before digging", notes().Rows(0)(0))
             Assert.Equal(1, list.Items.Count)
             Assert.Equal("Call before digging", Ctl(Of TextBox)(F, "txtNote").Text)
             Assert.True(Ctl(Of Button)(F, "btnNoteEdit").Enabled AndAlso Ctl(Of Button)(F, "btnNoteDelete").Enabled)
 
-            Click(F, "btnNoteEdit", Answer(Of FormTicketNote)(Sub(D) D.Controls("txtNote").Text = "Call the day before"))
+            Run(Sub() Click(F, "btnNoteEdit"),
+                [On](Of FormTicketNote)(Sub(D)
+                                            D.Controls("txtNote").Text = "Call the day before"
+                                            Click(D, "btnOK")
+                                        End Sub))
             Assert.Equal("Call the day before", notes().Rows(0)(0))
             Assert.Equal("Call the day before", list.Items(0).SubItems(1).Text)
 
-            Click(F, "btnNoteDelete", AnswerMono("MessageBoxForm"))
+            Run(Sub() Click(F, "btnNoteDelete"), Msg("Delete the selected note?"))
             Assert.Equal(0, notes().Rows.Count)
             Assert.Equal(0, list.Items.Count)
         End Using
@@ -192,8 +118,20 @@ Public Class TicketViewTests
             Dim list As ListView = Ctl(Of ListView)(F, "ListViewAttachments")
             Assert.Equal(1, list.Items.Count)
 
-            Click(F, "btnAttachmentAdd", FileDialog(szFile), Answer(Of FormTicketAttachmentAdd)(Sub(D) Ctl(Of TextBox)(D, "txtAttachmentInfo_Comment").Text = "Front yard"))
-            Click(F, "btnSketchAdd", Answer(Of FormQuickSketch)(Sub(D) D.m_Image = New Bitmap(40, 30)), Answer(Of FormTicketAttachmentAdd)(Sub(D) Ctl(Of TextBox)(D, "txtAttachmentInfo_filename").Text = "Gas line"))
+            Run(Sub() Click(F, "btnAttachmentAdd"), FileDialog(szFile),
+                [On](Of FormTicketAttachmentAdd)(Sub(D)
+                                                     Ctl(Of TextBox)(D, "txtAttachmentInfo_Comment").Text = "Front yard"
+                                                     Click(D, "btnOK")
+                                                 End Sub))
+            Run(Sub() Click(F, "btnSketchAdd"),
+                [On](Of FormQuickSketch)(Sub(D)
+                                             D.m_Image = New Bitmap(40, 30)
+                                             D.DialogResult = DialogResult.OK
+                                         End Sub),
+                [On](Of FormTicketAttachmentAdd)(Sub(D)
+                                                     Ctl(Of TextBox)(D, "txtAttachmentInfo_filename").Text = "Gas line"
+                                                     Click(D, "btnOK")
+                                                 End Sub))
 
             Dim queued = A.QueueFileAttachment_GetQ("A000100002").Cast(Of CTicket_Attachments).ToArray()
             Assert.Equal(2, queued.Length)
@@ -208,7 +146,7 @@ Public Class TicketViewTests
 
         ' Sent from the main window (job 51), both are stored on the server for this ticket.
         Using U As New FormQueueAttachmentsUpload With {.m_AppData = A}
-            Run(Nothing, Sub() U.ShowDialog())
+            Run(Sub() U.ShowDialog())
         End Using
         Assert.Empty(A.QueueFileAttachment_GetQ())
         Dim stored = Query(A, "SELECT [filename], [comment], [length] FROM [Ticket_Attachments] WHERE [tid] = 2 ORDER BY [id]").Rows
@@ -223,22 +161,20 @@ Public Class TicketViewTests
         Dim A As AppData = Login("admin", "Admin#1", AppData.UserType.Administrator)
         A.USER_OPTION_SET(UserOptionEnum.USER_RESP_BUTTON_F1_CODE, "20")
         A.USER_OPTION_SET(UserOptionEnum.USER_RESP_BUTTON_F1_TEXT, "Clear")
-        Dim posted As Func(Of Form, Boolean) = Function(D As Form)
-                                                   If Not TypeOf D Is FormPostResponseProcess OrElse D.Controls.Find("btnCancel", True)(0).Text <> "&OK" Then Return False
-                                                   D.Close()
-                                                   Return True
-                                               End Function
+        ' The posting dialog closes itself once all is posted.
+        A.USER_OPTION_SET(UserOptionEnum.CLOSE_RESPPOSTDLG_ON_SUCCESS, "1")
         Using F As FormViewTicket_IR = Open(A, 5, "IR")
             Assert.Equal("Clear", Ctl(Of Button)(F, "btnIR_F1").Text)
             Assert.False(Ctl(Of Button)(F, "btnIR_F2").Visible)
-            Dim allMembers As Action(Of FormPostResponse) = Sub(D)
-                                                                 Dim members As CheckedListBox = Ctl(Of CheckedListBox)(D, "CheckedListBoxMembers")
-                                                                 For i As Integer = 0 To members.Items.Count - 1 : members.SetItemChecked(i, True) : Next
-                                                                 Ctl(Of ComboBox)(D, "ComboBox_WORK_TYPE").Text = "NONE"
-                                                                 Ctl(Of TextBox)(D, "TextBox_WORK_FEET").Text = "0"
-                                                                 Ctl(Of TextBox)(D, "TextBox_WORK_COUNT").Text = "0"
-                                                             End Sub
-            Click(F, "btnIR_F1", Answer(allMembers), posted)
+            Run(Sub() Click(F, "btnIR_F1"),
+                [On](Of FormPostResponse)(Sub(D)
+                                              Dim members As CheckedListBox = Ctl(Of CheckedListBox)(D, "CheckedListBoxMembers")
+                                              For i As Integer = 0 To members.Items.Count - 1 : members.SetItemChecked(i, True) : Next
+                                              Ctl(Of ComboBox)(D, "ComboBox_WORK_TYPE").Text = "NONE"
+                                              Ctl(Of TextBox)(D, "TextBox_WORK_FEET").Text = "0"
+                                              Ctl(Of TextBox)(D, "TextBox_WORK_COUNT").Text = "0"
+                                              Click(D, "btnOK")
+                                          End Sub))
             Assert.Equal("CT", Ctl(Of Label)(F, "Label_TicketStage").Text)
             Dim responses As ListView = Ctl(Of ListView)(F, "ListViewResponses")
             Assert.Equal(1, responses.Items.Count)
@@ -253,7 +189,7 @@ Public Class TicketViewTests
     Public Sub PrintPagesTheTicketText()
         Dim A As AppData = Login("admin", "Admin#1", AppData.UserType.Administrator)
         Using F As FormViewTicket_IR = Open(A, 3, "IR")
-            Dim doc As Printing.PrintDocument = CType(GetType(FormViewTicket_IR).GetProperty("PrintDocument1", NonPublic).GetValue(F), Printing.PrintDocument)
+            Dim doc As Printing.PrintDocument = Field(Of Printing.PrintDocument)(F, "PrintDocument1")
             Dim nLinesPerPage As Integer = 0
             AddHandler doc.PrintPage, Sub(s, e)
                                           Using font As New Font("Courier New", 10, FontStyle.Regular, GraphicsUnit.Point)
@@ -263,7 +199,7 @@ Public Class TicketViewTests
             Dim pages = Function(nLines As Integer) As Integer
                             F.m_DS_TicketData.Tables(1).Rows(0)("ticket_body") = String.Join(vbCrLf, Enumerable.Range(1, nLines).Select(Function(i) "line " & i))
                             doc.PrintController = New Printing.PreviewPrintController
-                            Click(F, "btnPrint", AnswerMono("DialogForm"))
+                            Run(Sub() Click(F, "btnPrint"), New [Step] With {.FormType = "DialogForm", .Act = Sub(D) D.DialogResult = DialogResult.OK})
                             Return CType(doc.PrintController, Printing.PreviewPrintController).GetPreviewPageInfo().Length
                         End Function
             Assert.Equal(1, pages(3))
@@ -309,33 +245,40 @@ Public Class TicketViewTests
         A.CUSTOMER_OPTION_SET(CustomerOptionEnum.USER_MAP_LAYERS_01, New UserMapLayerData With {.m_szLayerName = "pipes", .m_szLayerType = "Line", .m_szLabelAttributeField = "NAME"}.ToString())
 
         Using F As FormViewTicket_IR = Open(A, 1, "IR")
-            Dim field = Function(szName As String) GetType(FormViewTicket_IR).GetField(szName, NonPublic).GetValue(F)
             Dim map As PictureBox = Ctl(Of PictureBox)(F, "PictureBoxMap")
             Dim info As Label = Ctl(Of Label)(F, "Label_Map_Info")
             Dim clickAt = Sub(lon As Double, lat As Double)
-                              Dim p As PointF = New PolyMap.MapPoint(lon, lat, "").ToPixPointF(CType(field("m_MapCoords"), PolyMap.MapCoordinates))
+                              Dim p As PointF = New PolyMap.MapPoint(lon, lat, "").ToPixPointF(Field(Of PolyMap.MapCoordinates)(F, "m_MapCoords"))
                               Cursor.Position = map.PointToScreen(Point.Round(p))
-                              Run(F, Sub() GetType(Control).GetMethod("OnClick", NonPublic).Invoke(map, {EventArgs.Empty}))
+                              Run(Sub() GetType(Control).GetMethod("OnClick", NonPublic).Invoke(map, {EventArgs.Empty}))
                           End Sub
-            Run(F, Sub() Reveal(map))
+            Run(Sub() Reveal(map))
             Assert.NotNull(map.Image)
             Dim layers As ListView = Ctl(Of ListView)(F, "ListViewLayers")
             Dim layer As CShapefileLayer = CType(layers.Items(0).Tag, CShapefileLayer)
             Assert.Equal("pipes", layers.Items(0).Text)
-            Assert.NotNull(field("m_LOCAL_Shapefiles_Image"))
+            Assert.NotNull(Field(Of Object)(F, "m_LOCAL_Shapefiles_Image"))
 
-            Click(F, "btnMAP_Zoom2")
-            Assert.Equal(2000, field("m_nAltitude"))
-            Click(F, "btnMAP_MODE_Place")
+            Run(Sub() Click(F, "btnMAP_Zoom2"))
+            Assert.Equal(2000, Field(Of Integer)(F, "m_nAltitude"))
+            Run(Sub() Click(F, "btnMAP_MODE_Place"))
             clickAt(-105.0125, 39.102)
             Assert.Equal("PINEVILLE", info.Text)
 
-            Click(F, "btnMAP_MODE_Near", Answer(Of FormNearTargetSelect)(Sub(D) Ctl(Of ListBox)(D, "ListBoxTargets").SelectedIndex = 1))
-            Assert.Same(layer, field("m_NEAR_Target"))
+            Run(Sub() Click(F, "btnMAP_MODE_Near"),
+                [On](Of FormNearTargetSelect)(Sub(D)
+                                                  Ctl(Of ListBox)(D, "ListBoxTargets").SelectedIndex = 1
+                                                  Click(D, "btnOK")
+                                              End Sub))
+            Assert.Same(layer, Field(Of Object)(F, "m_NEAR_Target"))
             clickAt(-105.01, 39.1012)
             Assert.Equal("GAS MAIN 7", info.Text)
-            Click(F, "btnMAP_MODE_Near", Answer(Of FormNearTargetSelect)(Sub(D) Ctl(Of ListBox)(D, "ListBoxTargets").SelectedIndex = 0))
-            Assert.Null(field("m_NEAR_Target"))
+            Run(Sub() Click(F, "btnMAP_MODE_Near"),
+                [On](Of FormNearTargetSelect)(Sub(D)
+                                                  Ctl(Of ListBox)(D, "ListBoxTargets").SelectedIndex = 0
+                                                  Click(D, "btnOK")
+                                              End Sub))
+            Assert.Null(Field(Of Object)(F, "m_NEAR_Target"))
             clickAt(-105.05, 39.1002)
             Assert.StartsWith("Main St", info.Text)
 
@@ -349,7 +292,7 @@ Public Class TicketViewTests
             layers.Items(0).Checked = False
             Assert.False(layer.m_bLayerVisible)
             Ctl(Of CheckBox)(F, "CheckBoxShowLocalLayers").Checked = False
-            Assert.Null(field("m_LOCAL_Shapefiles_Image"))
+            Assert.Null(Field(Of Object)(F, "m_LOCAL_Shapefiles_Image"))
 
             ' The view flashes each find on the map for 1.5 s from a thread of its own; it ends before the view closes.
             Dim until As DateTime = DateTime.Now.AddSeconds(2)

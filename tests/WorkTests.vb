@@ -16,19 +16,6 @@ Public Class WorkTests
         Return items.Cast(Of Object).Select(Function(o) If(TypeOf o Is ListViewItem, CType(o, ListViewItem).Text, If(TypeOf o Is CUsers, CType(o, CUsers).m_account, o.ToString()))).ToArray()
     End Function
 
-    ' A Mono file dialog answered with the file: its name box is its editable combo.
-    Private Shared Function SaveAs(ByVal szFile As String) As [Step]
-        Return New [Step] With {.FormType = "DialogForm", .Act = Sub(F)
-                                                                     Dim box As ComboBox = AllControls(F).OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown)
-                                                                     box.Text = szFile
-                                                                     F.AcceptButton.PerformClick()
-                                                                 End Sub}
-    End Function
-
-    Private Shared Function AllControls(ByVal C As Control) As IEnumerable(Of Control)
-        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(AllControls(X)))
-    End Function
-
     ' Job 20: an administrator reassigns an AL ticket from its locator, offered as the source, to
     ' another; the server then holds the new locator and the ticket's history tells of it.
     <Fact>
@@ -121,7 +108,7 @@ Public Class WorkTests
             Dim AL As ListView = Field(Of ListView)(UI, "ListView_AL")
             SelectRow(AL, 0, "A000100002-000")
             AL.Items.Cast(Of ListViewItem).First(Function(I) I.Text = "A000100003-000").Selected = True
-            Run(Sub() ClickTool(UI, "Toolbar_Tool_ExportPoly"), SaveAs(szBase & ".shp"), Msg("Polygon Export completed successfully."))
+            Run(Sub() ClickTool(UI, "Toolbar_Tool_ExportPoly"), FileDialog(szBase & ".shp"), Msg("Polygon Export completed successfully."))
             Dim Seed As DataTable = Query(UI.m_AppData, "SELECT [tid], [shapestring] FROM [Ticket_Polygons] WHERE [tid] IN (2, 3)")
             Assert.True(File.Exists(szBase & ".prj"))
             Dim R As New PolyMap.MapLayerReaderForwardFast(szBase)
