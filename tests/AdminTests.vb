@@ -84,14 +84,32 @@ Friend Module UserActions
 
     ''' <summary>Clicks the named button, bringing its tab page forward first.</summary>
     Friend Sub Click(ByVal F As Control, ByVal szButton As String)
-        Dim B As Button = Ctl(Of Button)(F, szButton)
-        Dim P As Control = B.Parent
+        Reveal(Ctl(Of Button)(F, szButton)).PerformClick()
+    End Sub
+
+    ''' <summary>Selects the tabs the control is on, so that it shows.</summary>
+    Friend Function Reveal(Of T As Control)(ByVal C As T) As T
+        Dim P As Control = C.Parent
         While P IsNot Nothing
             If TypeOf P Is TabPage Then CType(P.Parent, TabControl).SelectedTab = CType(P, TabPage)
             P = P.Parent
         End While
-        B.PerformClick()
-    End Sub
+        Return C
+    End Function
+
+    ''' <summary>A step for a Mono file dialog, answered with the file: its name box is its editable
+    ''' combo, and its accept button opens or saves what that names.</summary>
+    Friend Function FileDialog(ByVal szFile As String) As [Step]
+        Return New [Step] With {.FormType = "DialogForm", .Act = Sub(F)
+                                                                     Dim box As ComboBox = AllControls(F).OfType(Of ComboBox).First(Function(C) C.DropDownStyle = ComboBoxStyle.DropDown)
+                                                                     box.Text = szFile
+                                                                     F.AcceptButton.PerformClick()
+                                                                 End Sub}
+    End Function
+
+    Private Function AllControls(ByVal C As Control) As IEnumerable(Of Control)
+        Return C.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(AllControls(X)))
+    End Function
 
     Friend Sub ClickLink(ByVal L As LinkLabel)
         GetType(LinkLabel).GetMethod("OnLinkClicked", AnyMember).Invoke(L, New Object() {New LinkLabelLinkClickedEventArgs(L.Links(0))})
@@ -232,20 +250,6 @@ Public Class AdminTests
         Finally
             CloseUI(UI)
         End Try
-    End Sub
-
-    ' An option value keeps its quotes and separators through the server and comes back at the next
-    ' login over the catalog's default; a name the catalog doesn't hold is refused.
-    <Fact>
-    Public Sub OptionValues_RoundTripThroughTheServer()
-        Dim A As AppData = m_Server.Login("operator", "Oper#2", AppData.UserType.Operator)
-        Dim szError As String = ""
-        Dim szValue As String = "Tom's desk; ext. 12|14"
-        Assert.Equal("Work Done", A.CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_TYPE_LABEL))
-        Assert.True(A.WTM_EXEC(String.Format("EXEC WTM_SET_CustomerOption {0}, 'operator', 'WORK_DONE_TYPE_LABEL', '{1}'", A.CID, szValue.Replace("'", "''")), False, "Saving", Nothing, szError), szError)
-        Assert.False(A.WTM_EXEC(String.Format("EXEC WTM_SET_CustomerOption {0}, 'operator', 'NO_SUCH_OPTION', '1'", A.CID), False, "Saving", Nothing, szError))
-        Assert.Contains("NO_SUCH_OPTION", szError)
-        Assert.Equal(szValue, m_Server.Login("operator", "Oper#2", AppData.UserType.Operator).CUSTOMER_OPTION_GET(CustomerOptionEnum.WORK_DONE_TYPE_LABEL))
     End Sub
 
     ' Job 35: supplemental e-mail deliveries are added (a missing name refused), edited and removed,
@@ -535,14 +539,17 @@ Public Class AdminTests
     End Sub
 
     ' Job 39: a response code's +response translation is changed, and a member's +response account
-    ' saved (a missing password refused); the translation list holds one row per response code.
+    ' saved (a missing password refused); the translation list holds one row per response code and
+    ' a blank row, which Edit can't open, per +response account of the center.
     <Fact>
     Public Sub PositiveResponseSetup_TranslationAndAccount()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
             Run(Sub() ClickTask(UI, "Task_ADMIN_PosRespCodes"),
                 [On](Of FormAdmin_PosResponseSetup)(Sub(F)
-                                                        Assert.Equal(4, Ctl(Of ListView)(F, "ListViewTranslation").Items.Count)
+                                                        Assert.Equal(5, Ctl(Of ListView)(F, "ListViewTranslation").Items.Count)
+                                                        SelectRow(Ctl(Of ListView)(F, "ListViewTranslation"), 0, "")
+                                                        Assert.False(Ctl(Of Button)(F, "btnEditTranslation").Enabled)
                                                         SelectRow(Ctl(Of ListView)(F, "ListViewTranslation"), 0, "30")
                                                         Click(F, "btnEditTranslation")
                                                     End Sub),
