@@ -311,17 +311,17 @@ Public Class TicketViewTests
         Using F As FormViewTicket_IR = Open(A, 1, "IR")
             Dim found As ListBox = Ctl(Of ListBox)(F, "ListBoxIntersections")
             Dim drawn = Function(szField As String) CType(GetType(FormViewTicket_IR).GetField(szField, NonPublic).GetValue(F), Collection).Cast(Of PolyMap.MapLine).Select(Function(L) L.Name).Distinct().ToArray()
-            Dim find = Sub(szStreet As String, szCross As String)
+            Dim find = Sub(szStreet As String, szCross As String, answers() As [Step])
                            Ctl(Of TextBox)(F, "txtSearch_Street").Text = szStreet
                            Ctl(Of TextBox)(F, "txtSearch_Cross").Text = szCross
-                           Click(F, "btnMapSearch_IntersectionFind", AnswerMono("MessageBoxForm"))
+                           Run(Sub() Click(F, "btnMapSearch_IntersectionFind"), answers)
                        End Sub
-            Run(F, Sub() Reveal(Ctl(Of PictureBox)(F, "PictureBoxMap")))
-            find("Oak Ave", "Main St")
+            Run(Sub() Reveal(Ctl(Of PictureBox)(F, "PictureBoxMap")))
+            find("Oak Ave", "Main St", {})
             Assert.Matches("^1\) Oak Ave.* & Main St$", Assert.Single(found.Items).ToString())
             Assert.Matches("^Oak Ave", Assert.Single(drawn("m_AllOfStreet")))
             Assert.Equal({"Main St"}, drawn("m_AllOfCross"))
-            find("Elm Rd", "Oak Ave")
+            find("Elm Rd", "Oak Ave", {Msg("No intersections found.")})
             Assert.Empty(found.Items)
             Assert.Empty(drawn("m_AllOfCross"))
 
