@@ -10,6 +10,17 @@ Public Class CMUtility
 	Public Shared Sub ScalePrintTextForMono(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
 		If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not CType(sender, System.Drawing.Printing.PrintDocument).PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
 	End Sub
+	''' <summary>
+	''' Mono places a button's caption 4 px inside each edge and paints it only where its whole line
+	''' fits, so a button lower than the line plus 8 px (22 px at 8.25 pt) shows no caption. The button
+	''' grows about its middle.
+	''' </summary>
+	Public Shared Sub FitButtonHeightToCaption(ByVal ParamArray buttons() As Button)
+		For Each B As Button In buttons
+			Dim nHeight As Integer = Math.Max(B.Height, TextRenderer.MeasureText(B.Text, B.Font).Height + 8)
+			B.SetBounds(B.Left, B.Top - (nHeight - B.Height) \ 2, B.Width, nHeight)
+		Next
+	End Sub
 	Public Shared Sub ResizeListViewColumnsToFit(ByRef LV As ListView)
 		For Each CH As ColumnHeader In LV.Columns
 			CH.Width = -2

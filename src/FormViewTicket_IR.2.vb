@@ -86,6 +86,11 @@ Partial Public Class FormViewTicket_IR
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        ' Mono's auto-scaling (AutoScaleBaseSize) sizes TabControlMain's pages to the scaled form
+        ' before it scales their controls, so a page laid out then moves its right-anchored buttons by
+        ' the growth, the scaling moves them again and they stay off the page. The pages are laid out
+        ' in Load, after the scaling.
+        For Each P As TabPage In TabControlMain.TabPages : P.SuspendLayout() : Next
 
     End Sub
     'Form overrides dispose to clean up the component list.

@@ -5,6 +5,7 @@ Partial Public Class FormViewTicket_IR
     Private Sub FormViewTicket_IR_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim TID As Integer
 
+        For Each P As TabPage In TabControlMain.TabPages : P.ResumeLayout() : Next
         'set checkbox for keeping on clipboard
         TID = CInt(m_DR_Ticket("tid"))
         ' The keep-on-clipboard box is shown only for tickets already on the clipboard, and
@@ -122,6 +123,7 @@ Partial Public Class FormViewTicket_IR
                 BUTTONS(i - 1).Left = pos
                 BUTTONS(i - 1).Width = ButtonWidth
                 BUTTONS(i - 1).Text = szButtonText
+                CMUtility.FitButtonHeightToCaption(BUTTONS(i - 1))
                 BUTTONS(i - 1).Enabled = True
                 BUTTONS(i - 1).Visible = True
 

@@ -33,6 +33,7 @@ Partial Public Class SetupOptions
         ' ==========================================================================
         ' TAB: ALERTS
         Call InitTabAlerts()
+        CMUtility.FitButtonHeightToCaption(btnOPT_TestSound, btnOPT_BrowseWaveFile)
 
         ' Auto-emergency alerts options are enabled if auto-emergency alerts is checked
         Call CheckBox_OPT_EmergencyAlertEnabled_CheckedChanged(Nothing, Nothing)

@@ -142,6 +142,18 @@ Public Class TicketViewTests
         End Using
     End Sub
 
+    ' Job 13: under Mono's auto-scaling of the view each shown button of a tab, right-anchored ones too,
+    ' lies inside its page, so that a mouse reaches it.
+    <Fact>
+    Public Sub TabButtonsLieInsideTheirPages()
+        Dim A As AppData = Login("admin", "Admin#1", AppData.UserType.Administrator)
+        Using F As FormViewTicket_IR = Open(A, 1, "IR")
+            Dim buttons = Ctl(Of TabControl)(F, "TabControlMain").TabPages.Cast(Of TabPage).SelectMany(Function(P) P.Controls.OfType(Of Button)).Where(Function(B) Reveal(B).Visible).ToArray()
+            Assert.Equal(5, buttons.Length)
+            Assert.All(buttons, Sub(B) Assert.True(Reveal(B).Parent.ClientRectangle.Contains(B.Bounds), String.Format("{0} {1} outside {2}", B.Name, B.Bounds, B.Parent.ClientRectangle)))
+        End Using
+    End Sub
+
     ' Job 49: Download saves the stored attachment's bytes where the save dialog says.
     <Fact>
     Public Sub DownloadSavesTheAttachment()
