@@ -31,7 +31,7 @@ Public Module Program
         End While
 
         Settings = ServerSettings.Load(szSettings, nPort)
-        Db = New Database(szDb, Path.GetDirectoryName(szSettings))
+        Db = New Database(szDb, ProjectDir())
 
         Dim listener As New HttpListener()
         listener.Prefixes.Add(String.Format("http://127.0.0.1:{0}/", nPort))

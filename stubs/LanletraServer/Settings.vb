@@ -16,8 +16,8 @@ Public Class ServerSettings
         Dim szDir As String = Path.GetDirectoryName(szFile)
         Dim szSection As String = ""
         Dim sb As New Text.StringBuilder()
-        S.ClientExe = Path.GetFullPath(Path.Combine(szDir, "../../src/bin/Debug/net48/WebTMS.exe"))
-        S.UpdaterExe = Path.GetFullPath(Path.Combine(szDir, "../Updater/bin/Debug/net48/LiveUpdate.exe"))
+        S.ClientExe = Path.GetFullPath(Path.Combine(Program.ProjectDir(), "../../src/bin/Debug/net48/WebTMS.exe"))
+        S.UpdaterExe = Path.GetFullPath(Path.Combine(Program.ProjectDir(), "../Updater/bin/Debug/net48/LiveUpdate.exe"))
         S.DatabaseName = "WebTMS"
 
         For Each szRaw As String In File.ReadAllLines(szFile)
