@@ -85,12 +85,12 @@ Public Class Database
         End SyncLock
     End Function
 
-    ''' <summary>Rejects a request whose time (UTC, client culture text) is too far from the server's clock.</summary>
+    ''' <summary>Rejects a request whose time (UTC, client culture text) is more than 5 minutes from the server's clock.</summary>
     Public Shared Sub CheckClock(ByVal szTime As String)
         Dim t As DateTime
         If Not TryParseClientDate(szTime, t) Then Throw New LanletraException("Invalid request time")
-        If Math.Abs((DateTime.UtcNow - t).TotalMinutes) > Program.Settings.MaxClockSkewMinutes Then
-            Throw New LanletraException(String.Format("Request time differs from the server time by more than {0} minutes; correct the computer's clock", Program.Settings.MaxClockSkewMinutes))
+        If Math.Abs((DateTime.UtcNow - t).TotalMinutes) > 5 Then
+            Throw New LanletraException("Request time differs from the server time by more than 5 minutes; correct the computer's clock")
         End If
     End Sub
 

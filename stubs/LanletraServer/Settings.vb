@@ -7,7 +7,6 @@ Public Class ServerSettings
     ''' <summary>The live-update program served at /LanletraWeb/LiveUpdate.exe (the updater stand-in).</summary>
     Public UpdaterExe As String
     Public DatabaseName As String
-    Public MaxClockSkewMinutes As Integer = 5
     ''' <summary>The [GetIni] lines, as sent to the client.</summary>
     Public ClientIni As String
 
@@ -37,7 +36,6 @@ Public Class ServerSettings
                         Case "client_exe" : S.ClientExe = Path.GetFullPath(Path.Combine(szDir, szValue))
                         Case "updater_exe" : S.UpdaterExe = Path.GetFullPath(Path.Combine(szDir, szValue))
                         Case "database_name" : S.DatabaseName = szValue
-                        Case "max_clock_skew_minutes" : S.MaxClockSkewMinutes = Integer.Parse(szValue)
                     End Select
                 Case "getini"
                     sb.Append(szLine.Substring(0, n).Trim()).Append("=")
