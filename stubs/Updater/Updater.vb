@@ -18,7 +18,7 @@ Module Updater
             Return 2
         End If
         Dim szURL As String = String.Format("http://{0}:{1}{2}", a(0), a(1), a(4))
-        Dim szExe As String = a(5)
+        Dim szExe As String = Path.GetFullPath(a(5))
         Dim szNew As String = szExe & ".new"
         Dim szOld As String = szExe & ".old"
 
@@ -29,19 +29,13 @@ Module Updater
                 wc.DownloadFile(szURL, szNew)
             End Using
 
-            ' Windows keeps the file of a running program locked: wait (2 minutes at most) until
-            ' WebTMS has ended and the file can be opened alone.
+            ' Wait (2 minutes at most) until no running process is that WebTMS.exe: under Mono the process
+            ' is mono with the program's file mapped, as /proc/<pid>/maps lists it.
             Dim tUntil As DateTime = DateTime.Now.AddMinutes(2)
-            Do
-                Try
-                    Using fs As New FileStream(szExe, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
-                    End Using
-                    Exit Do
-                Catch ex As IOException
-                    If DateTime.Now > tUntil Then Throw
-                    Threading.Thread.Sleep(1000)
-                End Try
-            Loop
+            While Process.GetProcesses().Any(Function(p) IsRunning(p, szExe))
+                If DateTime.Now > tUntil Then Throw New TimeoutException(szExe & " is still running")
+                Threading.Thread.Sleep(1000)
+            End While
 
             If File.Exists(szOld) Then File.Delete(szOld)
             File.Move(szExe, szOld)
@@ -54,6 +48,14 @@ Module Updater
             Return 1
         End Try
         Return 0
+    End Function
+
+    Private Function IsRunning(ByVal p As Process, ByVal szExe As String) As Boolean
+        Try
+            Return File.ReadAllLines("/proc/" & p.Id & "/maps").Any(Function(szLine) szLine.EndsWith(" " & szExe))
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 
 End Module
