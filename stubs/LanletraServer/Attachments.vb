@@ -71,15 +71,15 @@ Public Module Attachments
                     Dim szMime As String = If(fields.ContainsKey("mimetype"), fields("mimetype"), "application/octet-stream")
                     ' A small picture is its own thumbnail; there is no renderer to make one.
                     Dim thumb As Object = If(szMime.StartsWith("image/", StringComparison.OrdinalIgnoreCase) AndAlso U.Data.Length <= 65536, U.Data, DBNull.Value)
-                    Dim extra As New Dictionary(Of String, Object) From {{"thumbnail", thumb}, {"data", U.Data}}
-                    Dim szCall As String = String.Format("NAP_TicketAttachment_COMMIT {0}, {1}, {2}, {3}, {4}, {5}, {6}, {7}, {8}, {9}, {10}, {11}",
-                        S.Cid, CLng(Field(fields, "tid")), Quote(szFid), Quote(S.Account), Quote(Field(fields, "queued")),
-                        Quote(B64(fields, "client_filename")), Quote(B64(fields, "filename")), Quote(B64(fields, "filetype")), Quote(szMime),
-                        U.Data.Length, Quote(B64(fields, "comment")), Quote(If(fields.ContainsKey("attachment_type"), fields("attachment_type"), "")))
+                    Dim extra As New Dictionary(Of String, Object) From {
+                        {"cid", CLng(S.Cid)}, {"tid", CLng(Field(fields, "tid"))}, {"uid", szFid}, {"account", S.Account}, {"queued", Field(fields, "queued")},
+                        {"client_filename", B64(fields, "client_filename")}, {"filename", B64(fields, "filename")}, {"filetype", B64(fields, "filetype")},
+                        {"mimetype", szMime}, {"length", U.Data.Length}, {"comment", B64(fields, "comment")},
+                        {"attachment_type", If(fields.ContainsKey("attachment_type"), fields("attachment_type"), "")}, {"thumbnail", thumb}, {"data", U.Data}}
                     Dim T As DataTable
                     SyncLock Program.Db.Lock
                         Using tx As SqliteTransaction = Program.Db.Conn.BeginTransaction()
-                            T = Program.Db.Procs.Exec(S, szCall, tx, True, extra)
+                            T = Program.Db.Procs.Exec(S, "NAP_TicketAttachment_COMMIT", tx, True, extra)
                             tx.Commit()
                         End Using
                     End SyncLock
@@ -121,7 +121,8 @@ Public Module Attachments
         Dim T As DataTable
         SyncLock Program.Db.Lock
             Using tx As SqliteTransaction = Program.Db.Conn.BeginTransaction()
-                T = Program.Db.Procs.Exec(S, String.Format("NAP_TicketAttachment_GET {0}, {1}, {2}", S.Cid, Quote(q("ticket")), CLng(q("attachment_id"))), tx, True)
+                T = Program.Db.Procs.Exec(S, "NAP_TicketAttachment_GET", tx, True,
+                                          New Dictionary(Of String, Object) From {{"cid", CLng(S.Cid)}, {"ticket", q("ticket")}, {"id", CLng(q("attachment_id"))}})
                 tx.Commit()
             End Using
         End SyncLock
@@ -177,10 +178,6 @@ Public Module Attachments
     Private Function B64(ByVal fields As Dictionary(Of String, String), ByVal szKey As String) As String
         If Not fields.ContainsKey(szKey) OrElse fields(szKey).Length = 0 Then Return ""
         Return Encoding.ASCII.GetString(Convert.FromBase64String(fields(szKey)))
-    End Function
-
-    Private Function Quote(ByVal s As String) As String
-        Return "'" & s.Replace("'", "''") & "'"
     End Function
 
     Private Function Reply(ByVal szResult As String, ParamArray lines() As String) As String

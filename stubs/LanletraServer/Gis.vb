@@ -81,7 +81,7 @@ Public Class Gis
                 If area.Count = 0 OrElse area(0).Count < 3 Then Return "ERR - Invalid polygon"
             Case "instrattribs"
                 If f.Length < 7 OrElse Not s_Attributes.Contains(f(5)) Then Return "ERR - Invalid request!"
-                szWhere = f(5) & " LIKE '" & f(6).Replace("'", "''").Replace("*", "%") & "'"
+                szWhere = f(5) & " LIKE @pattern"
                 szOrder = String.Join(", ", attrs) : bDistinct = True
             Case Else
                 Return "ERR - Invalid request!"
@@ -115,6 +115,7 @@ Public Class Gis
                     cmd.Parameters.AddWithValue("@layer", szLayer)
                     cmd.Parameters.AddWithValue("@state", szState)
                     cmd.Parameters.AddWithValue("@county", szCounty)
+                    If szOp = "instrattribs" Then cmd.Parameters.AddWithValue("@pattern", f(6).Replace("*", "%"))
                     If box IsNot Nothing Then
                         cmd.Parameters.AddWithValue("@top", box(0)) : cmd.Parameters.AddWithValue("@bottom", box(1))
                         cmd.Parameters.AddWithValue("@left", box(2)) : cmd.Parameters.AddWithValue("@right", box(3))
