@@ -14,7 +14,6 @@ End Class
 
 ''' <summary>The authenticated caller of a request.</summary>
 Public Class Session
-    Public UserId As Integer
     Public Cid As Integer
     Public Account As String
 End Class
@@ -76,7 +75,6 @@ Public Class Database
                     If String.CompareOrdinal(szNow, r.GetString(5)) < 0 Then Throw New LanletraException("Account is not valid yet")
                     If String.CompareOrdinal(szNow, r.GetString(6)) >= 0 Then Throw New LanletraException("Account has expired")
                     Dim S As New Session()
-                    S.UserId = CInt(r.GetInt64(0))
                     S.Cid = CInt(r.GetInt64(1))
                     S.Account = r.GetString(2)
                     Return S

@@ -73,10 +73,6 @@ Public Class Procedures
         Return D
     End Function
 
-    Public Function Count() As Integer
-        Return m_Procs.Count
-    End Function
-
     ''' <summary>
     ''' Runs "name arg, arg, ..." for the caller S and returns the procedure's result table.
     ''' Internal procedures (NAP_*) run only when bInternal.
