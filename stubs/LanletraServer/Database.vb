@@ -123,19 +123,7 @@ Public Class Database
         While i < szSql.Length
             Dim c As Char = szSql(i)
             If c = "'"c OrElse c = """"c OrElse c = "["c Then
-                Dim cEnd As Char = If(c = "["c, "]"c, c)
-                Dim j As Integer = i + 1
-                While j < szSql.Length
-                    If szSql(j) = cEnd Then
-                        If j + 1 < szSql.Length AndAlso szSql(j + 1) = cEnd AndAlso c <> "["c Then
-                            j += 2
-                            Continue While
-                        End If
-                        Exit While
-                    End If
-                    j += 1
-                End While
-                j = Math.Min(j, szSql.Length - 1)
+                Dim j As Integer = Math.Min(QuoteEnd(szSql, i), szSql.Length - 1)
                 sb.Append(szSql, i, j - i + 1)
                 i = j + 1
             ElseIf c = "-"c AndAlso i + 1 < szSql.Length AndAlso szSql(i + 1) = "-"c Then
@@ -153,6 +141,26 @@ Public Class Database
         End While
         If sb.ToString().Trim().Length > 0 Then result.Add(sb.ToString().Trim())
         Return result
+    End Function
+
+    ''' <summary>
+    ''' The index of the character that closes the quoted part opening at i ('...', "..." or [...]; a doubled
+    ''' quote inside is one character of it), or the text's length when nothing closes it.
+    ''' </summary>
+    Public Shared Function QuoteEnd(ByVal szSql As String, ByVal i As Integer) As Integer
+        Dim cEnd As Char = If(szSql(i) = "["c, "]"c, szSql(i))
+        Dim j As Integer = i + 1
+        While j < szSql.Length
+            If szSql(j) = cEnd Then
+                If j + 1 < szSql.Length AndAlso szSql(j + 1) = cEnd AndAlso cEnd <> "]"c Then
+                    j += 2
+                    Continue While
+                End If
+                Exit While
+            End If
+            j += 1
+        End While
+        Return j
     End Function
 
 End Class

@@ -84,17 +84,7 @@ Public Class SqlBatch
         While i < szSql.Length
             If szSql(i) = "'"c Then
                 parts.Add(sb.ToString()) : isLit.Add(False) : sb.Clear()
-                Dim j As Integer = i + 1
-                While j < szSql.Length
-                    If szSql(j) = "'"c Then
-                        If j + 1 < szSql.Length AndAlso szSql(j + 1) = "'"c Then
-                            j += 2
-                            Continue While
-                        End If
-                        Exit While
-                    End If
-                    j += 1
-                End While
+                Dim j As Integer = Database.QuoteEnd(szSql, i)
                 parts.Add(szSql.Substring(i, Math.Min(j, szSql.Length - 1) - i + 1)) : isLit.Add(True)
                 i = j + 1
             Else
