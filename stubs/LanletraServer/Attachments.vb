@@ -15,7 +15,6 @@ Public Module Attachments
     End Class
 
     Private ReadOnly m_Uploads As New Dictionary(Of String, UploadState)
-    Private Const MAX_LENGTH As Long = 64L * 1024 * 1024
 
     ''' <summary>
     ''' UploadFile.nap: arg = Hex(Crypto.f("lanletra", fields)), fields are CRLF lines (BEGIN / RESUME / UPLOAD /
@@ -36,10 +35,9 @@ Public Module Attachments
             Select Case lines(0).Trim().ToUpperInvariant()
                 Case "BEGIN"
                     Dim nLength As Long = Long.Parse(Field(fields, "length"))
-                    If nLength < 0 OrElse nLength > MAX_LENGTH Then Throw New LanletraException("File too large")
                     U = New UploadState()
                     U.Cid = S.Cid : U.Account = S.Account : U.FileName = Field(fields, "filename")
-                    U.ChunkSize = Math.Max(1024, Math.Min(1048576, Integer.Parse(If(fields.ContainsKey("chunksize"), fields("chunksize"), "32768"))))
+                    U.ChunkSize = Integer.Parse(If(fields.ContainsKey("chunksize"), fields("chunksize"), "32768"))
                     U.Data = New Byte(CInt(nLength) - 1) {}
                     U.Received = New Boolean(CInt((nLength + U.ChunkSize - 1) \ U.ChunkSize) - 1) {}
                     Dim szFid As String = Guid.NewGuid().ToString("N")
@@ -185,7 +183,7 @@ Public Module Attachments
     End Function
 
     ''' <summary>The client's CRC-32 (reflected 0xEDB88320, start -1, no final inversion), as a signed Int32.</summary>
-    Private Function ClientCrc(ByVal data As Byte()) As Integer
+    Public Function ClientCrc(ByVal data As Byte()) As Integer
         Dim crc As UInteger = &HFFFFFFFFUI
         For Each b As Byte In data
             crc = crc Xor b

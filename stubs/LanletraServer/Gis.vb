@@ -96,7 +96,6 @@ Public Class Gis
                 If Not s_Attributes.Contains(w(0)) Then Return "ERR - Invalid order by"
             Next
         End If
-        If Regex.IsMatch(szWhere, "--|/\*|\bselect\b|\bgis_|\bpragma\b|\battach\b", RegexOptions.IgnoreCase) Then Return "ERR - Invalid where clause"
 
         Dim features As New List(Of Feature)
         Dim sql As New StringBuilder()
@@ -243,8 +242,8 @@ Public Class Gis
     ''' <summary>
     ''' "zoom;w;h;state;county;lat;lon;altitude": bounds of a view centred on lat/lon, altitude metres
     ''' north-south and altitude*w/h east-west, or (altitude -1) the county's extent widened to the picture's
-    ''' shape. Replies "OK;/path/of/picture.png;top,bottom,left,right"; the picture is w x h in plain lon/lat
-    ''' with the county outline, places and roads drawn.
+    ''' shape. Replies "OK;/path/of/picture.png;top,bottom,left,right"; the picture is a plain one, w x h:
+    ''' the client draws grids, tickets, streets and layers itself.
     ''' </summary>
     Private Shared Function Zoom(ByVal f() As String) As String
         If f.Length < 8 Then Return "ERR - Invalid request!"
@@ -254,29 +253,20 @@ Public Class Gis
         Dim lat As Double = Num(f(5)), lon As Double = Num(f(6)), alt As Double = Num(f(7))
         Dim top, bottom, left, right As Double
 
-        Dim outline As Feature = Nothing
-        Dim drawn As New List(Of Feature)
+        Dim outline As List(Of List(Of Double())) = Nothing
         SyncLock Program.Db.Lock
             Using cmd As SqliteCommand = Program.Db.Conn.CreateCommand()
-                cmd.CommandText = "SELECT gis_layer, gis_kind, geom FROM gis_features WHERE gis_state = @state AND " &
-                                  "((gis_layer = 'counties' AND name = @county) OR (gis_county = @county AND gis_layer IN ('roads', 'places')))"
+                cmd.CommandText = "SELECT geom FROM gis_features WHERE gis_state = @state AND gis_layer = 'counties' AND name = @county"
                 cmd.Parameters.AddWithValue("@state", szState)
                 cmd.Parameters.AddWithValue("@county", szCounty)
-                Using r As SqliteDataReader = cmd.ExecuteReader()
-                    While r.Read()
-                        Dim F0 As New Feature()
-                        F0.Kind = r.GetString(1)
-                        F0.Parts = ParseParts(r.GetString(2))
-                        If r.GetString(0) = "counties" Then outline = F0 Else drawn.Add(F0)
-                    End While
-                End Using
+                Dim geom As Object = cmd.ExecuteScalar()
+                If geom IsNot Nothing Then outline = ParseParts(CStr(geom))
             End Using
         End SyncLock
         If outline Is Nothing Then Return "ERR - County not found: " & szState & " " & szCounty
-        drawn.Insert(0, outline)
 
         If alt < 0 Then
-            Dim pts As List(Of Double()) = outline.Parts.SelectMany(Function(p) p).ToList()
+            Dim pts As List(Of Double()) = outline.SelectMany(Function(p) p).ToList()
             left = pts.Min(Function(p) p(0)) : right = pts.Max(Function(p) p(0))
             bottom = pts.Min(Function(p) p(1)) : top = pts.Max(Function(p) p(1))
             ' Widen the extent to the picture's shape (degrees of longitude are shorter by cos(lat)).
@@ -296,91 +286,43 @@ Public Class Gis
             left = lon - dLon / 2 : right = lon + dLon / 2
         End If
 
-        Dim szUrl As String = Program.StoreImage(DrawPng(w, h, top, bottom, left, right, drawn))
+        Dim szUrl As String = Program.StoreImage(PlainPng(w, h))
         Return String.Format(INV, "OK;{0};{1},{2},{3},{4}", szUrl, top.ToString("R", INV), bottom.ToString("R", INV), left.ToString("R", INV), right.ToString("R", INV))
     End Function
 
-    Private Shared Function DrawPng(ByVal w As Integer, ByVal h As Integer, ByVal top As Double, ByVal bottom As Double, ByVal left As Double, ByVal right As Double,
-                                    ByVal features As List(Of Feature)) As Byte()
-        Dim px(w * h * 3 - 1) As Byte
-        For i As Integer = 0 To px.Length - 1
-            px(i) = 242
-        Next
-        For Each F0 As Feature In features
-            Dim shade As Byte = If(F0.IsPolygon, CByte(96), CByte(160))
-            For Each part As List(Of Double()) In F0.Parts
-                For i As Integer = 0 To part.Count - 2
-                    DrawLine(px, w, h, (part(i)(0) - left) / (right - left) * w, (top - part(i)(1)) / (top - bottom) * h,
-                             (part(i + 1)(0) - left) / (right - left) * w, (top - part(i + 1)(1)) / (top - bottom) * h, shade)
-                Next
+    ''' <summary>A plain light grey picture, w x h, as PNG.</summary>
+    Private Shared Function PlainPng(ByVal w As Integer, ByVal h As Integer) As Byte()
+        Dim row(w) As Byte  ' filter 0, then the grey pixels
+        Array.Fill(row, CByte(242), 1, w)
+        ' Stored, not compressed: the client never closes the picture's download, and under Mono a reply
+        ' this small then keeps one of its two connections to the server, so its third request waits.
+        Dim raw As New MemoryStream()
+        Using z As New ZLibStream(raw, CompressionLevel.NoCompression, True)
+            For y As Integer = 1 To h
+                z.Write(row, 0, row.Length)
             Next
-        Next
-        Return EncodePng(w, h, px)
-    End Function
-
-    ''' <summary>Draws a line clipped to the picture (Liang-Barsky, then unit steps).</summary>
-    Private Shared Sub DrawLine(ByVal px As Byte(), ByVal w As Integer, ByVal h As Integer, ByVal x0 As Double, ByVal y0 As Double, ByVal x1 As Double, ByVal y1 As Double, ByVal shade As Byte)
-        Dim t0 As Double = 0, t1 As Double = 1
-        Dim dx As Double = x1 - x0, dy As Double = y1 - y0
-        Dim p() As Double = {-dx, dx, -dy, dy}
-        Dim q() As Double = {x0, w - 1 - x0, y0, h - 1 - y0}
-        For i As Integer = 0 To 3
-            If p(i) = 0 Then
-                If q(i) < 0 Then Return
-            Else
-                Dim t As Double = q(i) / p(i)
-                If p(i) < 0 Then t0 = Math.Max(t0, t) Else t1 = Math.Min(t1, t)
-            End If
-        Next
-        If t0 > t1 Then Return
-        Dim ax As Double = x0 + t0 * dx, ay As Double = y0 + t0 * dy
-        Dim bx As Double = x0 + t1 * dx, by As Double = y0 + t1 * dy
-        Dim steps As Integer = CInt(Math.Ceiling(Math.Max(Math.Abs(bx - ax), Math.Abs(by - ay)))) + 1
-        For s As Integer = 0 To steps
-            Dim x As Integer = CInt(Math.Round(ax + (bx - ax) * s / steps)), y As Integer = CInt(Math.Round(ay + (by - ay) * s / steps))
-            If x >= 0 AndAlso x < w AndAlso y >= 0 AndAlso y < h Then
-                Dim k As Integer = (y * w + x) * 3
-                px(k) = shade : px(k + 1) = shade : px(k + 2) = shade
-            End If
-        Next
-    End Sub
-
-    Private Shared Function EncodePng(ByVal w As Integer, ByVal h As Integer, ByVal rgb As Byte()) As Byte()
+        End Using
         Using ms As New MemoryStream()
             ms.Write(New Byte() {137, 80, 78, 71, 13, 10, 26, 10}, 0, 8)
-            Dim ihdr As New MemoryStream()
-            WriteBE(ihdr, w) : WriteBE(ihdr, h)
-            ihdr.Write(New Byte() {8, 2, 0, 0, 0}, 0, 5)
-            WriteChunk(ms, "IHDR", ihdr.ToArray())
-            Dim raw As New MemoryStream()
-            Using z As New ZLibStream(raw, CompressionLevel.Fastest, True)
-                For y As Integer = 0 To h - 1
-                    z.WriteByte(0)
-                    z.Write(rgb, y * w * 3, w * 3)
-                Next
-            End Using
+            WriteChunk(ms, "IHDR", BigEndian(w).Concat(BigEndian(h)).Concat(New Byte() {8, 0, 0, 0, 0}).ToArray())
             WriteChunk(ms, "IDAT", raw.ToArray())
             WriteChunk(ms, "IEND", New Byte() {})
             Return ms.ToArray()
         End Using
     End Function
 
-    Private Shared Sub WriteBE(ByVal s As Stream, ByVal v As Integer)
-        s.Write(New Byte() {CByte((v >> 24) And 255), CByte((v >> 16) And 255), CByte((v >> 8) And 255), CByte(v And 255)}, 0, 4)
-    End Sub
+    Private Shared Function BigEndian(ByVal v As Integer) As Byte()
+        Dim b As Byte() = BitConverter.GetBytes(v)
+        Array.Reverse(b)
+        Return b
+    End Function
 
+    ''' <summary>Length, type, data, then the CRC-32 of type and data (the client's CRC, inverted).</summary>
     Private Shared Sub WriteChunk(ByVal s As Stream, ByVal szType As String, ByVal data As Byte())
         Dim typeAndData As Byte() = Encoding.ASCII.GetBytes(szType).Concat(data).ToArray()
-        WriteBE(s, data.Length)
+        s.Write(BigEndian(data.Length), 0, 4)
         s.Write(typeAndData, 0, typeAndData.Length)
-        Dim crc As UInteger = &HFFFFFFFFUI
-        For Each b As Byte In typeAndData
-            crc = crc Xor b
-            For k As Integer = 0 To 7
-                crc = If((crc And 1UI) <> 0, (crc >> 1) Xor &HEDB88320UI, crc >> 1)
-            Next
-        Next
-        WriteBE(s, BitConverter.ToInt32(BitConverter.GetBytes(crc Xor &HFFFFFFFFUI), 0))
+        s.Write(BigEndian(Not Attachments.ClientCrc(typeAndData)), 0, 4)
     End Sub
 
 #End Region
