@@ -15,7 +15,6 @@ Public Module Attachments
     End Class
 
     Private ReadOnly m_Uploads As New Dictionary(Of String, UploadState)
-    Private Const MAX_LENGTH As Long = 64L * 1024 * 1024
 
     ''' <summary>
     ''' UploadFile.nap: arg = Hex(Crypto.f("lanletra", fields)), fields are CRLF lines (BEGIN / RESUME / UPLOAD /
@@ -36,10 +35,9 @@ Public Module Attachments
             Select Case lines(0).Trim().ToUpperInvariant()
                 Case "BEGIN"
                     Dim nLength As Long = Long.Parse(Field(fields, "length"))
-                    If nLength < 0 OrElse nLength > MAX_LENGTH Then Throw New LanletraException("File too large")
                     U = New UploadState()
                     U.Cid = S.Cid : U.Account = S.Account : U.FileName = Field(fields, "filename")
-                    U.ChunkSize = Math.Max(1024, Math.Min(1048576, Integer.Parse(If(fields.ContainsKey("chunksize"), fields("chunksize"), "32768"))))
+                    U.ChunkSize = Integer.Parse(If(fields.ContainsKey("chunksize"), fields("chunksize"), "32768"))
                     U.Data = New Byte(CInt(nLength) - 1) {}
                     U.Received = New Boolean(CInt((nLength + U.ChunkSize - 1) \ U.ChunkSize) - 1) {}
                     Dim szFid As String = Guid.NewGuid().ToString("N")
@@ -71,15 +69,15 @@ Public Module Attachments
                     Dim szMime As String = If(fields.ContainsKey("mimetype"), fields("mimetype"), "application/octet-stream")
                     ' A small picture is its own thumbnail; there is no renderer to make one.
                     Dim thumb As Object = If(szMime.StartsWith("image/", StringComparison.OrdinalIgnoreCase) AndAlso U.Data.Length <= 65536, U.Data, DBNull.Value)
-                    Dim extra As New Dictionary(Of String, Object) From {{"thumbnail", thumb}, {"data", U.Data}}
-                    Dim szCall As String = String.Format("NAP_TicketAttachment_COMMIT {0}, {1}, {2}, {3}, {4}, {5}, {6}, {7}, {8}, {9}, {10}, {11}",
-                        S.Cid, CLng(Field(fields, "tid")), Quote(szFid), Quote(S.Account), Quote(Field(fields, "queued")),
-                        Quote(B64(fields, "client_filename")), Quote(B64(fields, "filename")), Quote(B64(fields, "filetype")), Quote(szMime),
-                        U.Data.Length, Quote(B64(fields, "comment")), Quote(If(fields.ContainsKey("attachment_type"), fields("attachment_type"), "")))
+                    Dim extra As New Dictionary(Of String, Object) From {
+                        {"cid", CLng(S.Cid)}, {"tid", CLng(Field(fields, "tid"))}, {"uid", szFid}, {"account", S.Account}, {"queued", Field(fields, "queued")},
+                        {"client_filename", B64(fields, "client_filename")}, {"filename", B64(fields, "filename")}, {"filetype", B64(fields, "filetype")},
+                        {"mimetype", szMime}, {"length", U.Data.Length}, {"comment", B64(fields, "comment")},
+                        {"attachment_type", If(fields.ContainsKey("attachment_type"), fields("attachment_type"), "")}, {"thumbnail", thumb}, {"data", U.Data}}
                     Dim T As DataTable
                     SyncLock Program.Db.Lock
                         Using tx As SqliteTransaction = Program.Db.Conn.BeginTransaction()
-                            T = Program.Db.Procs.Exec(S, szCall, tx, True, extra)
+                            T = Program.Db.Procs.Exec(S, "NAP_TicketAttachment_COMMIT", tx, True, extra)
                             tx.Commit()
                         End Using
                     End SyncLock
@@ -121,7 +119,8 @@ Public Module Attachments
         Dim T As DataTable
         SyncLock Program.Db.Lock
             Using tx As SqliteTransaction = Program.Db.Conn.BeginTransaction()
-                T = Program.Db.Procs.Exec(S, String.Format("NAP_TicketAttachment_GET {0}, {1}, {2}", S.Cid, Quote(q("ticket")), CLng(q("attachment_id"))), tx, True)
+                T = Program.Db.Procs.Exec(S, "NAP_TicketAttachment_GET", tx, True,
+                                          New Dictionary(Of String, Object) From {{"cid", CLng(S.Cid)}, {"ticket", q("ticket")}, {"id", CLng(q("attachment_id"))}})
                 tx.Commit()
             End Using
         End SyncLock
@@ -179,16 +178,12 @@ Public Module Attachments
         Return Encoding.ASCII.GetString(Convert.FromBase64String(fields(szKey)))
     End Function
 
-    Private Function Quote(ByVal s As String) As String
-        Return "'" & s.Replace("'", "''") & "'"
-    End Function
-
     Private Function Reply(ByVal szResult As String, ParamArray lines() As String) As String
         Return "result=" & szResult & vbCrLf & String.Join(vbCrLf, lines) & vbCrLf
     End Function
 
     ''' <summary>The client's CRC-32 (reflected 0xEDB88320, start -1, no final inversion), as a signed Int32.</summary>
-    Private Function ClientCrc(ByVal data As Byte()) As Integer
+    Public Function ClientCrc(ByVal data As Byte()) As Integer
         Dim crc As UInteger = &HFFFFFFFFUI
         For Each b As Byte In data
             crc = crc Xor b

@@ -14,7 +14,6 @@ End Class
 
 ''' <summary>The authenticated caller of a request.</summary>
 Public Class Session
-    Public UserId As Integer
     Public Cid As Integer
     Public Account As String
 End Class
@@ -76,7 +75,6 @@ Public Class Database
                     If String.CompareOrdinal(szNow, r.GetString(5)) < 0 Then Throw New LanletraException("Account is not valid yet")
                     If String.CompareOrdinal(szNow, r.GetString(6)) >= 0 Then Throw New LanletraException("Account has expired")
                     Dim S As New Session()
-                    S.UserId = CInt(r.GetInt64(0))
                     S.Cid = CInt(r.GetInt64(1))
                     S.Account = r.GetString(2)
                     Return S
@@ -85,12 +83,12 @@ Public Class Database
         End SyncLock
     End Function
 
-    ''' <summary>Rejects a request whose time (UTC, client culture text) is too far from the server's clock.</summary>
+    ''' <summary>Rejects a request whose time (UTC, client culture text) is more than 5 minutes from the server's clock.</summary>
     Public Shared Sub CheckClock(ByVal szTime As String)
         Dim t As DateTime
         If Not TryParseClientDate(szTime, t) Then Throw New LanletraException("Invalid request time")
-        If Math.Abs((DateTime.UtcNow - t).TotalMinutes) > Program.Settings.MaxClockSkewMinutes Then
-            Throw New LanletraException(String.Format("Request time differs from the server time by more than {0} minutes; correct the computer's clock", Program.Settings.MaxClockSkewMinutes))
+        If Math.Abs((DateTime.UtcNow - t).TotalMinutes) > 5 Then
+            Throw New LanletraException("Request time differs from the server time by more than 5 minutes; correct the computer's clock")
         End If
     End Sub
 
@@ -125,19 +123,7 @@ Public Class Database
         While i < szSql.Length
             Dim c As Char = szSql(i)
             If c = "'"c OrElse c = """"c OrElse c = "["c Then
-                Dim cEnd As Char = If(c = "["c, "]"c, c)
-                Dim j As Integer = i + 1
-                While j < szSql.Length
-                    If szSql(j) = cEnd Then
-                        If j + 1 < szSql.Length AndAlso szSql(j + 1) = cEnd AndAlso c <> "["c Then
-                            j += 2
-                            Continue While
-                        End If
-                        Exit While
-                    End If
-                    j += 1
-                End While
-                j = Math.Min(j, szSql.Length - 1)
+                Dim j As Integer = Math.Min(QuoteEnd(szSql, i), szSql.Length - 1)
                 sb.Append(szSql, i, j - i + 1)
                 i = j + 1
             ElseIf c = "-"c AndAlso i + 1 < szSql.Length AndAlso szSql(i + 1) = "-"c Then
@@ -155,6 +141,26 @@ Public Class Database
         End While
         If sb.ToString().Trim().Length > 0 Then result.Add(sb.ToString().Trim())
         Return result
+    End Function
+
+    ''' <summary>
+    ''' The index of the character that closes the quoted part opening at i ('...', "..." or [...]; a doubled
+    ''' quote inside is one character of it), or the text's length when nothing closes it.
+    ''' </summary>
+    Public Shared Function QuoteEnd(ByVal szSql As String, ByVal i As Integer) As Integer
+        Dim cEnd As Char = If(szSql(i) = "["c, "]"c, szSql(i))
+        Dim j As Integer = i + 1
+        While j < szSql.Length
+            If szSql(j) = cEnd Then
+                If j + 1 < szSql.Length AndAlso szSql(j + 1) = cEnd AndAlso cEnd <> "]"c Then
+                    j += 2
+                    Continue While
+                End If
+                Exit While
+            End If
+            j += 1
+        End While
+        Return j
     End Function
 
 End Class

@@ -7,7 +7,6 @@ Public Class ServerSettings
     ''' <summary>The live-update program served at /LanletraWeb/LiveUpdate.exe (the updater stand-in).</summary>
     Public UpdaterExe As String
     Public DatabaseName As String
-    Public MaxClockSkewMinutes As Integer = 5
     ''' <summary>The [GetIni] lines, as sent to the client.</summary>
     Public ClientIni As String
 
@@ -16,8 +15,8 @@ Public Class ServerSettings
         Dim szDir As String = Path.GetDirectoryName(szFile)
         Dim szSection As String = ""
         Dim sb As New Text.StringBuilder()
-        S.ClientExe = Path.GetFullPath(Path.Combine(szDir, "../../src/bin/Debug/net48/WebTMS.exe"))
-        S.UpdaterExe = Path.GetFullPath(Path.Combine(szDir, "../Updater/bin/Debug/net48/LiveUpdate.exe"))
+        S.ClientExe = Path.GetFullPath(Path.Combine(Program.ProjectDir(), "../../src/bin/Debug/net48/WebTMS.exe"))
+        S.UpdaterExe = Path.GetFullPath(Path.Combine(Program.ProjectDir(), "../Updater/bin/Debug/net48/LiveUpdate.exe"))
         S.DatabaseName = "WebTMS"
 
         For Each szRaw As String In File.ReadAllLines(szFile)
@@ -37,7 +36,6 @@ Public Class ServerSettings
                         Case "client_exe" : S.ClientExe = Path.GetFullPath(Path.Combine(szDir, szValue))
                         Case "updater_exe" : S.UpdaterExe = Path.GetFullPath(Path.Combine(szDir, szValue))
                         Case "database_name" : S.DatabaseName = szValue
-                        Case "max_clock_skew_minutes" : S.MaxClockSkewMinutes = Integer.Parse(szValue)
                     End Select
                 Case "getini"
                     sb.Append(szLine.Substring(0, n).Trim()).Append("=")
