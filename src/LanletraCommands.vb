@@ -1003,7 +1003,9 @@ myend:
                 wclient.Headers.Clear()
                 wclient.Headers.Add("Cache-Control", "no-cache")
                 ' Copied to a 32-bit bitmap: under Mono (libgdiplus) a PictureBox shows a 24-bit picture as transparent.
-                map.Image = New System.Drawing.Bitmap(System.Drawing.Image.FromStream(wclient.OpenRead(String.Format("http://{0}:{1}{2}", m_web_host, m_web_port, rval(1)))))
+                Using pic As IO.Stream = wclient.OpenRead(String.Format("http://{0}:{1}{2}", m_web_host, m_web_port, rval(1)))
+                    map.Image = New System.Drawing.Bitmap(System.Drawing.Image.FromStream(pic))
+                End Using
             Catch e
                 retdata = "ERR - " & e.Message
                 GoTo myend

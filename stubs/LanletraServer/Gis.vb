@@ -294,10 +294,8 @@ Public Class Gis
     Private Shared Function PlainPng(ByVal w As Integer, ByVal h As Integer) As Byte()
         Dim row(w) As Byte  ' filter 0, then the grey pixels
         Array.Fill(row, CByte(242), 1, w)
-        ' Stored, not compressed: the client never closes the picture's download, and under Mono a reply
-        ' this small then keeps one of its two connections to the server, so its third request waits.
         Dim raw As New MemoryStream()
-        Using z As New ZLibStream(raw, CompressionLevel.NoCompression, True)
+        Using z As New ZLibStream(raw, CompressionLevel.Optimal, True)
             For y As Integer = 1 To h
                 z.Write(row, 0, row.Length)
             Next
