@@ -16,6 +16,17 @@ Public Class WorkTests
         Return items.Cast(Of Object).Select(Function(o) If(TypeOf o Is ListViewItem, CType(o, ListViewItem).Text, If(TypeOf o Is CUsers, CType(o, CUsers).m_account, o.ToString()))).ToArray()
     End Function
 
+    ' Adds the two tickets of the IR or AL list to the clipboard and shows the clipboard's list.
+    Private Shared Function ToClipboard(ByVal UI As WebTMSUI4, ByVal szArea As String, ByVal szFirst As String, ByVal szSecond As String) As ListView
+        ClickTask(UI, "Task_TM_" & szArea)
+        Dim L As ListView = Field(Of ListView)(UI, "ListView_" & szArea)
+        SelectRow(L, 0, szFirst)
+        L.Items.Cast(Of ListViewItem).First(Function(I) I.Text = szSecond).Selected = True
+        Run(Sub() ClickTool(UI, "Toolbar_Tool_Clipboard"))
+        ClickTask(UI, "Task_TM_Clipboard")
+        Return Field(Of ListView)(UI, "ListView_Clipboard")
+    End Function
+
     ' Job 20: an administrator reassigns an AL ticket from its locator, offered as the source, to
     ' another; the server then holds the new locator and the ticket's history tells of it.
     <Fact>
@@ -67,13 +78,7 @@ Public Class WorkTests
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "locator1", "Loc#3")
         Try
             szFolder = UI.m_AppData.m_szAppDataFolder
-            ClickTask(UI, "Task_TM_AL")
-            Dim AL As ListView = Field(Of ListView)(UI, "ListView_AL")
-            SelectRow(AL, 0, "A000100002-000")
-            AL.Items.Cast(Of ListViewItem).First(Function(I) I.Text = "A000100004-001").Selected = True
-            Run(Sub() ClickTool(UI, "Toolbar_Tool_Clipboard"))
-            ClickTask(UI, "Task_TM_Clipboard")
-            Dim List As ListView = Field(Of ListView)(UI, "ListView_Clipboard")
+            Dim List As ListView = ToClipboard(UI, "AL", "A000100002-000", "A000100004-001")
             Assert.Equal({"A000100002-000", "A000100004-001"}, Texts(List.Items))
             SelectRow(List, 0, "A000100004-001")
             Field(Of Button)(UI, "btnClipboard_MoveTop").PerformClick()
@@ -113,13 +118,7 @@ Public Class WorkTests
                      End Function
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
-            ClickTask(UI, "Task_TM_IR")
-            Dim IR As ListView = Field(Of ListView)(UI, "ListView_IR")
-            SelectRow(IR, 0, "A000100001-000")
-            IR.Items.Cast(Of ListViewItem).First(Function(I) I.Text = "A000100004-001").Selected = True
-            Run(Sub() ClickTool(UI, "Toolbar_Tool_Clipboard"))
-            ClickTask(UI, "Task_TM_Clipboard")
-            Dim List As ListView = Field(Of ListView)(UI, "ListView_Clipboard")
+            Dim List As ListView = ToClipboard(UI, "IR", "A000100001-000", "A000100004-001")
             SelectRow(List, 0, "A000100001-000")
             Field(Of Button)(UI, "btnClipboard_GoogleMap").PerformClick()
             Assert.Equal("http://www.google.com/maps?hl=en&tab=wl&q=120+Main+St,+PINEVILLE,+CO", opened(1))
