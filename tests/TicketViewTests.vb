@@ -277,19 +277,16 @@ Public Class TicketViewTests
             clickAt(-105.0125, 39.102)
             Assert.Equal("PINEVILLE", info.Text)
 
-            Run(Sub() Click(F, "btnMAP_MODE_Near"),
-                [On](Of FormNearTargetSelect)(Sub(D)
-                                                  Ctl(Of ListBox)(D, "ListBoxTargets").SelectedIndex = 1
-                                                  Click(D, "btnOK")
-                                              End Sub))
+            Dim nearTo = Sub(nTarget As Integer) Run(Sub() Click(F, "btnMAP_MODE_Near"),
+                                                     [On](Of FormNearTargetSelect)(Sub(D)
+                                                                                       Ctl(Of ListBox)(D, "ListBoxTargets").SelectedIndex = nTarget
+                                                                                       Click(D, "btnOK")
+                                                                                   End Sub))
+            nearTo(1)
             Assert.Same(layer, Field(Of Object)(F, "m_NEAR_Target"))
             clickAt(-105.01, 39.1012)
             Assert.Equal("GAS MAIN 7", info.Text)
-            Run(Sub() Click(F, "btnMAP_MODE_Near"),
-                [On](Of FormNearTargetSelect)(Sub(D)
-                                                  Ctl(Of ListBox)(D, "ListBoxTargets").SelectedIndex = 0
-                                                  Click(D, "btnOK")
-                                              End Sub))
+            nearTo(0)
             Assert.Null(Field(Of Object)(F, "m_NEAR_Target"))
             clickAt(-105.05, 39.1002)
             Assert.StartsWith("Main St", info.Text)
