@@ -75,6 +75,7 @@ Public Class AppData
 	Public ReadOnly Property UpdatedVersion() As Boolean
 		Get
 			Dim execVersion As Version = System.Reflection.Assembly.GetExecutingAssembly.GetName().Version
+			If Me.m_STARTUP_INFO.ApplicationVersionOnServer.Length = 0 Then Return False
 			Dim serverVersion As Version = New Version(Me.m_STARTUP_INFO.ApplicationVersionOnServer)
 			Dim cv As Integer = serverVersion.CompareTo(execVersion)
 			If cv = 0 Then Return False
@@ -410,8 +411,8 @@ Public Class AppData
 			ILOAD_STATES(DS.Tables(0))
 			ILOAD_COUNTIES(DS.Tables(1))
 			ILOAD_TM_CENTERS(DS.Tables(2))
-			ILOAD_TM_CUSTOMER(DS.Tables(5))
-			ILOAD_USER(DS.Tables(6))
+			If Not ILOAD_TM_CUSTOMER(DS.Tables(5)) Then Return False
+			If Not ILOAD_USER(DS.Tables(6)) Then Return False
 			ILOAD_USER_OPTIONS(DS.Tables(7), DS.Tables(3))
 			ILOAD_CUSTOMER_CENTERS(DS.Tables(8))
 			ILOAD_CUSTOMER_MEMBER_CODES(DS.Tables(9))
@@ -964,7 +965,7 @@ Public Class AppData
 			RS.AppendFormat("EXEC WTM_CLIENT_REFRESH_Ticket_Responses {0},{1};{2}", Me.CID, Me.m_USER.m_id, vbCrLf)
 		End If
 
-		RS.AppendFormat("EXEC WTM_CLIENT_REFRESH_Messages {0},'{1}','{2}';", Me.CID, Me.m_Date_Messages_FROM.ToString("g"), Me.m_Date_Messages_TO.ToString("g"))
+		RS.AppendFormat("EXEC WTM_CLIENT_REFRESH_Messages {0},'{1}','{2}';", Me.CID, Me.m_Date_Messages_FROM.ToString("s", System.Globalization.CultureInfo.InvariantCulture), Me.m_Date_Messages_TO.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
 		RS.AppendFormat("EXEC WTM_GET_OVERVIEW_TODAY {0}; ", Me.CID)
 
 		If Me.m_UserType <> UserType.Locator Then
@@ -1654,11 +1655,12 @@ ILOAD_NEXTLINE:
 			Dim szDATA As String
 			Dim FS As StreamReader
 			Dim TA As CTicket_Attachments
-			For nID As Integer = 1 To 250
+			For nID As Integer = 1 To 512
 				szFilenameINFO = szQFolder & "Q_" & nID.ToString & ".info"
 				szFilenameBIN = szQFolder & "Q_" & nID.ToString & ".bin"
 				szFilenameTHUMB = szQFolder & "Q_" & nID.ToString & ".jpg"
 				If IO.File.Exists(szFilenameINFO) AndAlso IO.File.Exists(szFilenameBIN) Then
+					Try
 					'load attachment
 					FS = New StreamReader(szFilenameINFO)
 					szDATA = FS.ReadToEnd
@@ -1682,6 +1684,10 @@ ILOAD_NEXTLINE:
 							End If 'load thumbnail image
 						End If 'VALID FILTERED TICKET NUMBER
 					End If 'FILTER VALID INFO
+					Catch ex As Exception
+						If FS IsNot Nothing Then FS.Close()
+						FS = Nothing
+					End Try
 				End If 'VALID INFO FILE EXISTS
 			Next nID
 		Catch ex As Exception
