@@ -217,10 +217,10 @@ Public Class CAccessDB
         Try
 
             Dim szSELECT As String = String.Format("SELECT [group_id], [newsgroup] FROM [NewsGroups] WHERE [server_id]={0}", nServerID)
-            Dim oCmd As New OleDbCommand(szSELECT)
+            Using oCmd As New OleDbCommand(szSELECT)
             oCmd.Connection = m_DBConnection
 
-            Dim oRDR As OleDbDataReader = oCmd.ExecuteReader()
+            Using oRDR As OleDbDataReader = oCmd.ExecuteReader()
             If (oRDR.HasRows) Then
                 Do While oRDR.Read
 
@@ -231,7 +231,9 @@ Public Class CAccessDB
             End If
 
             oRDR.Close()
+            End Using
             oCmd.Dispose()
+            End Using
 
         Catch oError As Exception
 
@@ -251,10 +253,10 @@ Public Class CAccessDB
 
             ' GetString throws on a NULL name or value, which makes the load return False partway
             ' through.
-            Dim oCmd As New OleDbCommand("SELECT [name], [value] FROM [PowerGrabOptions]")
+            Using oCmd As New OleDbCommand("SELECT [name], [value] FROM [PowerGrabOptions]")
             oCmd.Connection = m_DBConnection
 
-            Dim oRDR As OleDbDataReader = oCmd.ExecuteReader()
+            Using oRDR As OleDbDataReader = oCmd.ExecuteReader()
             If (oRDR.HasRows) Then
                 Do While oRDR.Read
 
@@ -265,7 +267,9 @@ Public Class CAccessDB
             End If
 
             oRDR.Close()
+            End Using
             oCmd.Dispose()
+            End Using
 
         Catch oError As Exception
 

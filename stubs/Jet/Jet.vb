@@ -143,6 +143,8 @@ End Class
 ''' Forward-only rows of one SELECT.
 ''' </summary>
 Public Class OleDbDataReader
+    Implements IDisposable
+
     Private ReadOnly m_CMD As SqliteCommand
     Private ReadOnly m_RDR As SqliteDataReader
 
@@ -172,6 +174,10 @@ Public Class OleDbDataReader
     Public Sub Close()
         m_RDR.Close()
         m_CMD.Dispose()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Close()
     End Sub
 End Class
 
