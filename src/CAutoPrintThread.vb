@@ -189,9 +189,17 @@ Public Class CAutoPrintThread
 				End If
 				'=
 			Catch EX As Exception
+				RaiseEvent PrintThread_STATUS(True, "Error", "Auto-Printing (Error: " & EX.Message & ")")
 				ITERS = 120
 			End Try
 		End While
+
+		m_PrintDocument.Dispose()
+		m_StringFormat.Dispose()
+		m_BlackPen.Dispose()
+		m_PrintHeaderFont.Dispose()
+		m_PrintFont.Dispose()
+		m_PrintBrush.Dispose()
 
 		RaiseEvent PrintThread_STOPPED()
 	End Sub
@@ -285,6 +293,7 @@ Public Class CAutoPrintThread
 			' page events on this thread, so they must be set before the call.
 			m_TEMP_PQE = PQE
 			m_TEMP_TPD = TPD
+			m_TEMP_PrintStringReader = Nothing
 			Thread.Sleep(1250)
 			m_PrintDocument.Print()
 			m_TEMP_PQE = Nothing
@@ -344,6 +353,8 @@ Public Class CAutoPrintThread
 		If Not CMUtility.ValidateDataset(DS_LOADED) Then
 			bSuccess = False
 		ElseIf DS_LOADED.Tables.Count <> 6 Then
+			bSuccess = False
+		ElseIf DS_LOADED.Tables(0).Rows.Count = 0 OrElse DS_LOADED.Tables(1).Rows.Count = 0 OrElse DS_LOADED.Tables(3).Rows.Count = 0 Then
 			bSuccess = False
 		End If
 		'=
