@@ -248,9 +248,12 @@ Public Class CClipboard
 				theCAccessDB = New CAccessDB(szClipboardMDB)
 				If theCAccessDB.Open Then
 					LOAD_CLIPBOARD_MDB_PROCESS(theCAccessDB, theLoaded)
+				Else
+					MsgBox(String.Format("Error Loading Saved Clipboard Ticket(s)!{0}{0}Filename: {1}", vbCrLf, szClipboardMDB), MsgBoxStyle.Exclamation Or MsgBoxStyle.OKOnly)
 				End If
 			End If
 		Catch exThrown As Exception
+			MsgBox(String.Format("Error Loading Saved Clipboard Ticket(s)!{0}{0}Filename: {1}{0}{0}Error: {2}", vbCrLf, szClipboardMDB, exThrown.Message), MsgBoxStyle.Exclamation Or MsgBoxStyle.OKOnly)
 		Finally
 			If theCAccessDB IsNot Nothing AndAlso theCAccessDB.IsOpen Then
 				theCAccessDB.Close()
@@ -293,11 +296,13 @@ Public Class CClipboard
 						CCT.m_bKeepOnClipboard = bSticky
 						CC.AddTicket(CCT)
 					Catch exThrow As Exception
+						MsgBox(String.Format("Error Loading Saved Clipboard Ticket!{0}{0}Ticket ID: {1}{0}{0}Error: {2}", vbCrLf, nTID, exThrow.Message), MsgBoxStyle.Exclamation Or MsgBoxStyle.OKOnly)
 					End Try
 				Next
 
 			End With
 		Catch exThrow As Exception
+			Throw
 		End Try
 	End Sub
 
