@@ -90,9 +90,9 @@ Public Class CCustomer_ResponseCodes
         ' The Boolean is written as 1 or 0, not as True or False.
         SB.AppendFormat("{0}", IIf(m_completes, 1, 0))
         If SB.Length > 0 Then SB.Append(",")
-        ' "g" is the current culture's short date plus short time, with no seconds, e.g. 1/1/1990
-        ' 12:00 AM under en-US. The text changes with the culture.
-        SB.AppendFormat("'{0}'", m_created.ToString("g"))
+        ' ISO 8601 date and time with seconds, e.g. 1990-01-01T00:00:00, the same in every
+        ' culture.
+        SB.AppendFormat("'{0}'", m_created.ToString("yyyy-MM-dd\THH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
         If SB.Length > 0 Then SB.Append(",")
         SB.AppendFormat("'{0}'", m_created_by.Replace("'", "''"))
         Return SB.ToString
