@@ -118,7 +118,7 @@ Public Class CMSystemInformation
     Private Function Win32_PhysicalMemory__CapacityMB() As Integer
         ' Wrapper returns WMI information
         Dim mc As New ManagementClass("Win32_PhysicalMemory")
-        Dim mo As ManagementObject
+        Dim mo As ManagementObject = Nothing
         Dim mcl As ManagementObjectCollection = Nothing
         Dim bGotData As Boolean = False
         Dim nTotalMB As Integer = 0
@@ -143,6 +143,7 @@ Public Class CMSystemInformation
                     ' gives 4096.
                     nCapacityMB = Convert.ToInt32(nCapacityMB / 1024.0)
                     nTotalMB += nCapacityMB
+                    mo.Dispose()
                 Next
                 If bGotData = False Then
                     Return 0
@@ -151,6 +152,10 @@ Public Class CMSystemInformation
         Catch ex As System.Exception
             ' A failure on any module discards the partial sum and reports 0.
             Return 0
+        Finally
+            If (mo IsNot Nothing) Then mo.Dispose()
+            If (mcl IsNot Nothing) Then mcl.Dispose()
+            mc.Dispose()
         End Try
         Return nTotalMB
     End Function 'Win32_PhysicalMemory__CapacityMB
@@ -164,7 +169,7 @@ Public Class CMSystemInformation
         Dim mc As New ManagementClass("Win32_BaseBoard")
         ' Outputs are ByRef and written only on success, so the caller's defaults survive a failed
         ' query.
-        Dim mo As ManagementObject
+        Dim mo As ManagementObject = Nothing
         Dim mcl As ManagementObjectCollection = Nothing
         Dim bGotData As Boolean = False
 
@@ -190,6 +195,10 @@ Public Class CMSystemInformation
             End If
         Catch ex As System.Exception
             Return False
+        Finally
+            If (mo IsNot Nothing) Then mo.Dispose()
+            If (mcl IsNot Nothing) Then mcl.Dispose()
+            mc.Dispose()
         End Try
         Return True
     End Function 'Win32_BaseBoard
@@ -201,7 +210,7 @@ Public Class CMSystemInformation
     Private Function Win32_BIOS(ByRef szManufacturer As String, ByRef szVersion As String) As Boolean
         ' Wrapper returns WMI information
         Dim mc As New ManagementClass("Win32_BIOS")
-        Dim mo As ManagementObject
+        Dim mo As ManagementObject = Nothing
         Dim mcl As ManagementObjectCollection = Nothing
         Dim bGotData As Boolean = False
 
@@ -223,6 +232,10 @@ Public Class CMSystemInformation
             End If
         Catch ex As System.Exception
             Return False
+        Finally
+            If (mo IsNot Nothing) Then mo.Dispose()
+            If (mcl IsNot Nothing) Then mcl.Dispose()
+            mc.Dispose()
         End Try
         Return True
     End Function 'Win32_BIOS
@@ -234,7 +247,7 @@ Public Class CMSystemInformation
     Private Function Win32_Processor(ByRef szName As String, ByRef szVersion As String) As Boolean
         ' Wrapper returns WMI information
         Dim mc As New ManagementClass("Win32_Processor")
-        Dim mo As ManagementObject
+        Dim mo As ManagementObject = Nothing
         Dim mcl As ManagementObjectCollection = Nothing
         Dim bGotData As Boolean = False
 
@@ -258,6 +271,10 @@ Public Class CMSystemInformation
             End If
         Catch ex As System.Exception
             Return False
+        Finally
+            If (mo IsNot Nothing) Then mo.Dispose()
+            If (mcl IsNot Nothing) Then mcl.Dispose()
+            mc.Dispose()
         End Try
         Return True
     End Function 'Win32_Processor
@@ -271,7 +288,7 @@ Public Class CMSystemInformation
         Dim mc As New ManagementClass("Win32_PerfFormattedData_PerfOS_Memory")
         ' Writes the memory fields directly rather than through ByRef outputs. A failure part way
         ' through leaves the earlier fields updated.
-        Dim mo As ManagementObject
+        Dim mo As ManagementObject = Nothing
         Dim mcl As ManagementObjectCollection = Nothing
         Dim bGotData As Boolean = False
 
@@ -296,6 +313,10 @@ Public Class CMSystemInformation
             End If
         Catch ex As System.Exception
             Return False
+        Finally
+            If (mo IsNot Nothing) Then mo.Dispose()
+            If (mcl IsNot Nothing) Then mcl.Dispose()
+            mc.Dispose()
         End Try
         Return True
     End Function 'Win32_PerfOS_Memory
