@@ -169,13 +169,13 @@ Public Class CMUtility
 	''' </summary>
 	Public Shared Function WriteFile(ByVal szFilename As String, ByVal bAppend As Boolean, ByVal bAddCrLf As Boolean, ByRef szText As String) As Boolean
 		Try
-			Dim f As New System.IO.StreamWriter(szFilename, bAppend)
+			Using f As New System.IO.StreamWriter(szFilename, bAppend)
 			If bAddCrLf Then
 				f.WriteLine(szText)
 			Else
 				f.Write(szText)
 			End If
-			f.Close()
+			End Using
 		Catch ex As Exception
 			Return False
 		End Try
@@ -214,7 +214,7 @@ Public Class CMUtility
 		pos = 0
 		Do
 			pos = s1.IndexOf("O'", pos)
-			If pos = -1 OrElse pos + 2 > s1.Length Then
+			If pos = -1 OrElse pos + 2 >= s1.Length Then
 				Exit Do
 			End If
 			s1 = s1.Replace("O'" + s1.Substring(pos + 2, 1), "O'" + s1.Substring(pos + 2, 1).ToUpper)
@@ -491,7 +491,7 @@ Public Class CMUtility
 			Case "gif"
 				szRES = "image/gif"
 			Case "bmp"
-				szRES = "image/x-xbitmap"
+				szRES = "image/bmp"
 			Case "tiff"
 				szRES = "image/tiff"
 			Case "png"
@@ -513,7 +513,7 @@ Public Class CMUtility
 			Case "avi"
 				szRES = "video/avi"
 			Case "mid"
-				szRES = "audio/basic"
+				szRES = "audio/midi"
 			Case "wav"
 				szRES = "audio/wav"
 			Case "mp3"
@@ -708,7 +708,8 @@ Public Class CMUtility
 		iLastNewLine = 0
 		iLastSpace = 0
 
-		For nIndex = 0 To strResult.Length - 1
+		nIndex = 0
+		Do While nIndex < strResult.Length
 
 			bSpace = Char.IsWhiteSpace(strResult.Chars(nIndex))
 			bCR = (strResult.Chars(nIndex) = chCR)
@@ -750,7 +751,8 @@ Public Class CMUtility
 				End If
 			End If
 
-		Next nIndex
+			nIndex += 1
+		Loop
 
 		'Patch up any line breaking chars
 		strResult.Replace(vbCr, vbCrLf & szInterlinePrefix)
