@@ -35,7 +35,7 @@ Public Class CMapViewDisplayData
         m_szGeoGrid = CStr(m_DataRow("geo_grid"))
 
         ' The point and box are set only when geo_grid is non-empty. If it later becomes empty,
-        ' the earlier values are not cleared.
+        ' the earlier values are cleared.
         If (m_szGeoGrid.Length > 0) Then
             ' Longitude is passed before latitude.
             m_GeoPoint = New MapPoint(CType(m_DataRow("geo_long"), Decimal), _
@@ -45,6 +45,9 @@ Public Class CMapViewDisplayData
                                            CType(m_DataRow("long_min"), Decimal), _
                                            CType(m_DataRow("long_max"), Decimal), "")
 
+        Else
+            m_GeoPoint = Nothing
+            m_GeoBoundingBox = Nothing
         End If
 
     End Sub
