@@ -85,8 +85,9 @@ Imports System.Collections
     End Function
 
     ''' <summary>
-    ''' Returns an empty queue if the file is missing, will not open, or any error occurs. When rows
-    ''' share a Response_ID, the first one read wins.
+    ''' Returns an empty queue if the file is missing or will not open. A row that cannot be read is
+    ''' left out and the rows after it still load. When rows share a Response_ID, the first one read
+    ''' wins.
     ''' </summary>
     Public Shared Function LOAD_RESP_QUEUE_MDB(ByRef theAppData As AppData) As COfflineResponseQueue
         Dim theOutputRespQueue As COfflineResponseQueue = Nothing
@@ -107,7 +108,11 @@ Imports System.Collections
                     If (theDataSet IsNot Nothing) AndAlso (theDataSet.Tables.Count = 1) Then
                         Dim theDR As DataRow
                         For Each theDR In theDataSet.Tables(0).Rows
-                            theResp = New COfflineResponse(theDR)
+                            Try
+                                theResp = New COfflineResponse(theDR)
+                            Catch exRow As Exception
+                                Continue For
+                            End Try
                             If (theOutputRespQueue.m_RESP_HASH.ContainsKey(theResp.Response_ID) = False) Then
                                 theOutputRespQueue.m_RESP_HASH.Add(theResp.Response_ID, theResp)
                                 theOutputRespQueue.m_RESP_LIST.Add(theResp)
@@ -121,6 +126,10 @@ Imports System.Collections
             If (theDataSet IsNot Nothing) Then
                 theDataSet.Dispose()
                 theDataSet = Nothing
+            End If
+            If (theMDB IsNot Nothing) Then
+                theMDB.Close()
+                theMDB = Nothing
             End If
         End Try
         Return theOutputRespQueue
