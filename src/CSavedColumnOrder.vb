@@ -105,7 +105,7 @@ Public Class CSavedColumnOrder
         m_szColumn_List = szCommaSeparatedNames
         Dim szNames() As String = m_szColumn_List.Split(",")
         Dim szOrder() As String = m_szColumn_Order.Split(",")
-        If (UBound(szNames) <> UBound(szOrder)) Then
+        If ((m_szColumn_Order.Length = 0) Or (UBound(szNames) <> UBound(szOrder))) Then
             Dim theSB As New System.Text.StringBuilder
             Dim i As Integer
             For i = 0 To UBound(szNames)
