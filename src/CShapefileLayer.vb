@@ -431,6 +431,8 @@ Public Class CShapefileLayer
                     Dim nFit As Integer
                     Dim nLines As Integer
                     m_size = G.MeasureString(uName, MS_FONT, fit_size, SF, nFit, nLines)
+                    MS_FONT.Dispose()
+                    SF.Dispose()
                     Dim length As Single = Math.Sqrt(Math.Pow(p2.X - p1.X, 2) + Math.Pow(p2.Y - p1.Y, 2))
                     ' This is the distance from p1 at which the text must start so it is centred
                     ' on the segment. For example, a 100 px segment and a 40 px wide label start
@@ -457,9 +459,10 @@ Public Class CShapefileLayer
                     ' AddString. The text therefore turns about its own start point.
                     saveMatrix.RotateAt(angle, massPoint, MatrixOrder.Append)
                     Dim gp As GraphicsPath = New GraphicsPath()
+                    Dim ff As FontFamily = New FontFamily("Arial")
 
                     gp.AddString(uName,
-                                 New FontFamily("Arial"),
+                                 ff,
                                  fs,
                                  nFontSize,
                                  massPoint, _
@@ -468,6 +471,8 @@ Public Class CShapefileLayer
                         Debugger.Break()
                     End If
                     gp.Transform(saveMatrix)
+                    ff.Dispose()
+                    saveMatrix.Dispose()
 
 
                     Dim GOOD_SPACE As Boolean = True
@@ -523,8 +528,10 @@ Public Class CShapefileLayer
                         t.rect = gp.GetBounds
                         labels.Add(t)
 
+                        gp.Dispose()
                         Exit For
                     End If
+                    gp.Dispose()
 
                 Next
                 ' At 1000 or below, every line is tried. Above that, line labelling stops once
