@@ -227,9 +227,9 @@ Public Class CTM_Customers
         If s.Length > 0 Then s.Append(",")
         s.AppendFormat("{0}", IIf(m_enable_pro = True, 1, 0))
         If s.Length > 0 Then s.Append(",")
-        ' The "g" format gives the short date and short time of the current culture, so the text
-        ' of this literal depends on the machine's regional settings, and seconds are dropped.
-        s.AppendFormat("'{0}'", (CType(m_created, Date)).ToString("g"))
+        ' The "s" format gives a sortable yyyy-MM-ddTHH:mm:ss literal that does not depend on the
+        ' machine's regional settings and keeps the seconds.
+        s.AppendFormat("'{0}'", (CType(m_created, Date)).ToString("s"))
 
         If s.Length > 0 Then s.Append(",")
         s.AppendFormat("{0}", IIf(m_enable_mapping = True, 1, 0))
