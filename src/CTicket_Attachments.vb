@@ -121,7 +121,9 @@ Imports System.Text
         If IsDBNull(DR("thumbnail")) = False Then
             Dim Buffer As Byte() = DR("thumbnail")
             Dim MyMemoryStream As New System.IO.MemoryStream(Buffer, 0, Buffer.Length)
-            m_thumbnail = Image.FromStream(MyMemoryStream, True)
+            Using StreamImage As Image = Image.FromStream(MyMemoryStream, True)
+                m_thumbnail = New Bitmap(StreamImage)
+            End Using
 
             MyMemoryStream.Close()
             MyMemoryStream = Nothing
@@ -168,8 +170,8 @@ Imports System.Text
         B.Append("ticket=" & m_ticket & vbCrLf)
         B.Append("revision=" & m_revision & vbCrLf)
         B.Append("account=" & m_account & vbCrLf)
-        B.Append("queued=" & m_queued.ToString("yyyy-MM-dd hh:mm:ss tt") & vbCrLf)
-        B.Append("posted=" & m_posted.ToString("yyyy-MM-dd hh:mm:ss tt") & vbCrLf)
+        B.Append("queued=" & m_queued.ToString("yyyy-MM-dd hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture) & vbCrLf)
+        B.Append("posted=" & m_posted.ToString("yyyy-MM-dd hh:mm:ss tt", System.Globalization.CultureInfo.InvariantCulture) & vbCrLf)
         B.Append("client_filename=" & m_client_filename & vbCrLf)
         B.Append("filename=" & m_filename & vbCrLf)
         B.Append("filetype=" & m_filetype & vbCrLf)
