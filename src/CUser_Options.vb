@@ -104,10 +104,9 @@ Imports System.Security.Cryptography
         If (sb.Length > 0) Then sb.Append(",")
         sb.AppendFormat("'{0}'", m_opt_value.Replace("'", "''"))
         If (sb.Length > 0) Then sb.Append(",")
-        ' "g" uses the current culture's short date and short time pattern. Seconds are dropped
-        ' and the day/month order follows that culture. A value read back from this text can
-        ' therefore differ from m_updated, and Identical then returns False.
-        sb.AppendFormat("'{0}'", m_updated.ToString("g"))
+        ' An ISO 8601 pattern with milliseconds, formatted with the invariant culture, keeps
+        ' seconds and a fixed day/month order whatever the server culture.
+        sb.AppendFormat("'{0}'", m_updated.ToString("yyyy-MM-dd'T'HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
         If (sb.Length > 0) Then sb.Append(",")
         sb.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
 
@@ -133,7 +132,7 @@ Imports System.Security.Cryptography
         If (sb.Length > 0) Then sb.Append(",")
         sb.AppendFormat("'{0}'", m_opt_value.Replace("'", "''"))
         If (sb.Length > 0) Then sb.Append(",")
-        sb.AppendFormat("'{0}'", m_updated.ToString("g"))
+        sb.AppendFormat("'{0}'", m_updated.ToString("yyyy-MM-dd'T'HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
         If (sb.Length > 0) Then sb.Append(",")
         sb.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
 
@@ -159,7 +158,7 @@ Imports System.Security.Cryptography
         If (sb.Length > 0) Then sb.Append(",")
         sb.AppendFormat("'{0}'", m_opt_value.Replace("'", "''"))
         If (sb.Length > 0) Then sb.Append(",")
-        sb.AppendFormat("'{0}'", m_updated.ToString("g"))
+        sb.AppendFormat("'{0}'", m_updated.ToString("yyyy-MM-dd'T'HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
         If (sb.Length > 0) Then sb.Append(",")
         sb.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
 
@@ -185,7 +184,7 @@ Imports System.Security.Cryptography
         If (sb.Length > 0) Then sb.Append(",")
         sb.AppendFormat("'{0}'", m_opt_value.Replace("'", "''"))
         If (sb.Length > 0) Then sb.Append(",")
-        sb.AppendFormat("'{0}'", m_updated.ToString("g"))
+        sb.AppendFormat("'{0}'", m_updated.ToString("yyyy-MM-dd'T'HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
         If (sb.Length > 0) Then sb.Append(",")
         sb.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
 
