@@ -302,20 +302,18 @@
         sbuf.AppendFormat("{0}", m_cid)
         If sbuf.Length > 0 Then sbuf.Append(",")
         ' Doubling each single quote keeps the text inside its SQL literal. For example, it's
-        ' becomes 'it''s'. Numbers, 0/1 flags and "g" dates are not passed through Replace.
+        ' becomes 'it''s'. Numbers, 0/1 flags and dates are not passed through Replace.
         sbuf.AppendFormat("'{0}'", m_account.Replace("'", "''"))
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("'{0}'", GetEncryptedPassword().Replace("'", "''"))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        ' "g" is the current culture's short date plus short time, so seconds are dropped. A time
-        ' of 08:15:42 is written as 08:15, and a record saved and reloaded will then fail
-        ' Identical on that field. Under en-US the placeholder becomes '1/1/1990 12:00 AM', and
-        ' the database has to parse dates in that same culture.
-        sbuf.AppendFormat("'{0}'", m_created.ToString("g"))
+        ' Dates are written in the sortable "s" form, such as 1990-01-01T00:00:00, which keeps
+        ' seconds and does not depend on the current culture.
+        sbuf.AppendFormat("'{0}'", m_created.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("'{0}'", m_created_by.Replace("'", "''"))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_updated.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_updated.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
         If sbuf.Length > 0 Then sbuf.Append(",")
@@ -366,17 +364,17 @@
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("{0}", IIf(m_loc_vacation, 1, 0))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_loc_vacation_from.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_loc_vacation_from.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_loc_vacation_to.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_loc_vacation_to.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
         ' m_birth, m_death and m_last_on appear only in this list. The insert and update lists
         ' leave them out.
-        sbuf.AppendFormat("'{0}'", m_birth.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_birth.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_death.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_death.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_last_on.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_last_on.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("{0}", IIf(m_enable_pro, 1, 0))
 
@@ -396,11 +394,11 @@
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("'{0}'", GetEncryptedPassword().Replace("'", "''"))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_created.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_created.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("'{0}'", m_created_by.Replace("'", "''"))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_updated.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_updated.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
         If sbuf.Length > 0 Then sbuf.Append(",")
@@ -450,9 +448,9 @@
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("{0}", IIf(m_loc_vacation, 1, 0))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_loc_vacation_from.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_loc_vacation_from.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_loc_vacation_to.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_loc_vacation_to.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("{0}", IIf(m_enable_pro, 1, 0))
 
@@ -523,9 +521,9 @@
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("{0}", IIf(m_loc_vacation, 1, 0))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_loc_vacation_from.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_loc_vacation_from.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
-        sbuf.AppendFormat("'{0}'", m_loc_vacation_to.ToString("g"))
+        sbuf.AppendFormat("'{0}'", m_loc_vacation_to.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sbuf.Length > 0 Then sbuf.Append(",")
         sbuf.AppendFormat("{0}", IIf(m_enable_pro, 1, 0))
 
