@@ -16,7 +16,7 @@ Public Class Crypto
         Using rng As New RNGCryptoServiceProvider()
             While Password.Length < CInt(sz)
                 rng.GetBytes(buf)
-                Password += x.Substring(CInt(BitConverter.ToUInt32(buf, 0) Mod CUInt(x.Length - 1)), 1)
+                Password += x.Substring(CInt(BitConverter.ToUInt32(buf, 0) Mod CUInt(x.Length)), 1)
             End While
         End Using
     End Function
@@ -85,7 +85,7 @@ Public Class Crypto
         Dim i As Integer
 
         For i = 0 To Len(s) - 1
-            x = Format(Asc(s.Substring(i, 1)), "x")
+            x = Format(Asc(s.Substring(i, 1)), "x2")
             AscToHex += x
         Next
 
