@@ -273,9 +273,9 @@ Public Class CCustomer_LocalAreas
         If Sb.Length > 0 Then Sb.Append(",")
         Sb.AppendFormat("'{0}'", m_description.Replace("'", "''"))
         If Sb.Length > 0 Then Sb.Append(",")
-        ' "g" is the current culture's short date and time pattern. It drops seconds, and its
-        ' layout depends on the culture of the running thread.
-        Sb.AppendFormat("'{0}'", m_created.ToString("g"))
+        ' "s" is the sortable ISO 8601 date and time pattern. It keeps seconds, and its
+        ' layout does not depend on the culture of the running thread.
+        Sb.AppendFormat("'{0}'", m_created.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If Sb.Length > 0 Then Sb.Append(",")
         Sb.AppendFormat("'{0}'", m_created_by.Replace("'", "''"))
         Return Sb.ToString()
