@@ -91,7 +91,7 @@ Public Class FormAdmin_AreaAssign
         ComboBoxLocalArea.SelectedIndex = 0
     End Sub
     Private Sub UpdateUI()
-        btnAdd.Enabled = m_AppData.m_DATA_USER_LOCATORS.Count > 0
+        btnAdd.Enabled = m_AppData.m_DATA_USER_LOCATORS.Count > 0 AndAlso m_AppData.m_DATA_CUSTOMER_LOCAL_AREAS.Count > 1
         ' Edit needs exactly one selected row, while delete accepts one or more.
         btnEdit.Enabled = ListViewAreaAssign.SelectedItems.Count = 1
         btnDel.Enabled = ListViewAreaAssign.SelectedItems.Count > 0
@@ -245,6 +245,7 @@ Public Class FormAdmin_AreaAssign
         If dlg = Windows.Forms.DialogResult.OK Then
             Call LISTVIEW_UPDATE(LVI)
         End If
+        Call FORM.Dispose()
         Call CMUtility.ResizeListViewColumnsToFit(ListViewAreaAssign)
         Call UpdateUI()
     End Sub
