@@ -268,6 +268,8 @@ Public Class FormAdmin_AutoAssign
             LISTVIEW_UPDATE(LVI)                                'Update the listview item through the LVI object
         End If
 
+        dlg.Dispose()
+
         CMUtility.ResizeListViewColumnsToFit(Me.ListViewAutoAssign)
         Me.UpdateUI()                                       'update UI controls
     End Sub
