@@ -11,7 +11,10 @@ Public Class FormAdmin_AutoAssignGrid
     Private Sub FormAdmin_AutoAssignGrid_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' REFRESH_DATA must run first because InitForm builds the hash tables from
         ' m_DS_AutoAsssignGridStats.
-        REFRESH_DATA()
+        If Not REFRESH_DATA() Then
+            Me.Close()
+            Exit Sub
+        End If
         InitForm()
     End Sub
 
