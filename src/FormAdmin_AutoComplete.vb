@@ -197,6 +197,7 @@ Public Class FormAdmin_AutoComplete
             ' here.
             LISTVIEW_UPDATE(LVI)
         End If
+        CForm.Dispose()
         CMUtility.ResizeListViewColumnsToFit(ListViewAutoComplete)
         UpdateUI()
     End Sub
