@@ -87,7 +87,7 @@ Partial Public Class FormAdmin_PosResponseSetup
         Next
         ' Columns are added before the first center is selected, because setting SelectedIndex
         ' fires SelectedIndexChanged, which fills both lists at once. If no center uses +Response,
-        ' the combo is empty and SelectedIndex = 0 throws ArgumentOutOfRangeException.
+        ' the combo is empty and no center is selected.
         ListViewTranslation.Columns.Add("Code", 56, HorizontalAlignment.Center)
         ListViewTranslation.Columns.Add("Description", 192, HorizontalAlignment.Left)
         ListViewTranslation.Columns.Add("+Response", 56, HorizontalAlignment.Center)
@@ -96,7 +96,9 @@ Partial Public Class FormAdmin_PosResponseSetup
         ListViewAccounts.Columns.Add("Account", 80, HorizontalAlignment.Left)
         ListViewAccounts.Columns.Add("Respond As", 80, HorizontalAlignment.Left)
         'indicate First Center
-        ComboBoxCenter.SelectedIndex = 0
+        If ComboBoxCenter.Items.Count > 0 Then
+            ComboBoxCenter.SelectedIndex = 0
+        End If
         '
     End Sub
 
@@ -352,6 +354,7 @@ Partial Public Class FormAdmin_PosResponseSetup
                 ' object already in the list.
                 m_DATA_CUSTOMER_POS_RESP_ACCOUNTS.Add(dlg.m_POS_RESP_ACCOUNT)
             End If
+            REFRESH_VIEW_TRANSLATION()
             REFRESH_VIEW_ACCOUNTS()
         End If
         '
