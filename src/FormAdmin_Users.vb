@@ -92,15 +92,6 @@ Public Class FormAdmin_Users
         Dim CU As CUsers
         Dim DR As DataRow
 
-        If m_DS_Users Is Nothing Then
-            ' With no data set the list stays empty and the operator setup below is skipped.
-            m_DATA_Users = New ArrayList(8)
-            Return
-        Else
-            'Load USER Data:
-            m_DATA_Users = New ArrayList(m_DS_Users.Tables(0).Rows.Count + 1)
-        End If
-
         ' Operators lose both filters and Add and Delete, but Edit stays available.
         If m_AppData.m_UserType = AppData.UserType.Operator Then
             Me.m_bFilterLocatorsOnly = True
@@ -113,6 +104,15 @@ Public Class FormAdmin_Users
 
             btnDel.Visible = False : btnDel.Enabled = False
             btnAdd.Visible = False : btnAdd.Enabled = False
+        End If
+
+        If m_DS_Users Is Nothing Then
+            ' With no data set the list stays empty.
+            m_DATA_Users = New ArrayList(8)
+            Return
+        Else
+            'Load USER Data:
+            m_DATA_Users = New ArrayList(m_DS_Users.Tables(0).Rows.Count + 1)
         End If
 
         For Each DR In m_DS_Users.Tables(0).Rows
