@@ -465,5 +465,6 @@ Public Class FormAssignLocator
 
     Private Sub CheckBox_CT_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox_CT.CheckedChanged
         REFRESH_MEMBERS()
+        REFRESH_LOCATORS()
     End Sub
 End Class
