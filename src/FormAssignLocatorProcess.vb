@@ -46,6 +46,10 @@ Public Class FormAssignLocatorProcess
     End Sub
     '******************************************************************************
     Private Sub OnThread_Stopped(ByVal bSuccess As Boolean) Handles m_THREAD.Stopped
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Boolean)(AddressOf OnThread_Stopped), bSuccess)
+            Return
+        End If
 
         m_bFinished = True
         btnCancel.Text = "&OK"
@@ -66,6 +70,10 @@ Public Class FormAssignLocatorProcess
     End Sub
     '******************************************************************************
     Private Sub OnThread_StatusUpdate(ByVal nItem As Integer, ByVal nItemsTotal As Integer, ByVal szStatus As String) Handles m_THREAD.StatusUpdate
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Integer, Integer, String)(AddressOf OnThread_StatusUpdate), nItem, nItemsTotal, szStatus)
+            Return
+        End If
         Me.Label_Processing.Text = String.Format("{0} of {1}", nItem, nItemsTotal)
         ' Item numbers are 1-based, so the bar shows tickets already finished: item 3 of 10 sets
         ' it to 2. The item number must stay between 1 and the ticket count plus one, or the bar
@@ -75,6 +83,10 @@ Public Class FormAssignLocatorProcess
     End Sub
     '******************************************************************************
     Private Sub OnThread_ProcessLog(ByVal nCode As Integer, ByVal szTicket As String, ByVal szMemberCode As String, ByVal szLogString As String) Handles m_THREAD.ProcessLog
+        If Me.InvokeRequired Then
+            Me.Invoke(New Action(Of Integer, String, String, String)(AddressOf OnThread_ProcessLog), nCode, szTicket, szMemberCode, szLogString)
+            Return
+        End If
         Dim item As ListViewItem = ListViewLog.Items.Add(szTicket, nCode)
         item.SubItems.Add(szMemberCode)
         item.SubItems.Add(szLogString)
