@@ -260,8 +260,8 @@ Public Class FormAssignLocatorProcessThread
                 If (result_code = 1) Then
                     DR_Status("stage") = DR("TS_stage")
                     DR_Response("stage") = "AL"
-                    ' The local row records m_LOC.m_account, not szAssignToLocator.
-                    DR_Response("locator") = m_PARAM.m_LOC.m_account
+                    ' The local row records the locator actually assigned, szAssignToLocator.
+                    DR_Response("locator") = szAssignToLocator
                     DR_Response("updated") = DateTime.Now()
                     DR_Response("updated_by") = m_PARAM.m_AppData.ServerUsername
                     szNote = "" ' wipe out any carry over note
