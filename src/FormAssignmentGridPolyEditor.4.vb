@@ -379,6 +379,7 @@ Partial Public Class FormAssignmentGridPolyEditor
             theForm = New FormQuickMapZoom
             theForm.m_PARAM = theData
             theForm.ShowDialog(Me)
+            theForm.Dispose()
 
             szResult = theData.m_szQuickMapZoomResult
         Else
