@@ -152,20 +152,28 @@ Partial Public Class FormAssignmentGridPolyEditor
         For Each GL In m_AllOfCross
             G.DrawLines(GL.Pen, GL.ToMapPoints.ToPixPointF(m_MapCoords))
         Next
-        For Each GL In m_Highlighted
-            G.DrawLines(New Pen(Color.Red, 3), GL.ToMapPoints.ToPixPointF(m_MapCoords))
-        Next
+        Using penHighlight As New Pen(Color.Red, 3)
+            For Each GL In m_Highlighted
+                G.DrawLines(penHighlight, GL.ToMapPoints.ToPixPointF(m_MapCoords))
+            Next
+        End Using
         For Each PY In m_Bullseye
             For Each PP In PY.Parts.Part
                 G.DrawPolygon(PP.Pen, PP.ToPixPointF(m_MapCoords))
             Next
         Next
         ' The distance line is drawn only once it has parts.
-        If m_DistanceDraw.Parts.Part IsNot Nothing Then G.DrawLines(New Pen(Color.Navy, 3), m_DistanceDraw.ToMapPoints.ToPixPointF(m_MapCoords))
+        If m_DistanceDraw.Parts.Part IsNot Nothing Then
+            Using penDistance As New Pen(Color.Navy, 3)
+                G.DrawLines(penDistance, m_DistanceDraw.ToMapPoints.ToPixPointF(m_MapCoords))
+            End Using
+        End If
 
-        For Each BL In m_Blocks
-            G.DrawLines(New Pen(Color.Yellow, 3), BL.line.ToMapPoints.ToPixPointF(m_MapCoords))
-        Next
+        Using penBlock As New Pen(Color.Yellow, 3)
+            For Each BL In m_Blocks
+                G.DrawLines(penBlock, BL.line.ToMapPoints.ToPixPointF(m_MapCoords))
+            Next
+        End Using
         ' Block labels use the same altitude window as grid labels. The lines above are drawn at
         ' every altitude.
         If m_nAltitude < 5000 AndAlso m_nAltitude > 0 Then
@@ -210,10 +218,13 @@ Partial Public Class FormAssignmentGridPolyEditor
         BS = G.MeasureString(label, m_Font_MapLabels, BX, SF, nChars, nLines) 'Measure string, should be nChars
 
         'DRAW background
-        G.FillRectangle(New System.Drawing.SolidBrush(Color.White), CSng(x), CSng(y), BS.Width, BS.Height)
+        Using brWhite As New System.Drawing.SolidBrush(Color.White)
+            G.FillRectangle(brWhite, CSng(x), CSng(y), BS.Width, BS.Height)
+        End Using
 
         'Draw Text
         G.DrawString(label, m_Font_MapLabels, m_Brush_Black, x, y)
+        SF.Dispose()
     End Sub
 
 
@@ -501,26 +512,34 @@ Partial Public Class FormAssignmentGridPolyEditor
             ' Each flash draws the path directly on the control, then Refresh repaints the map
             ' over it. Lines blink three times at 250 ms, points at 100 ms.
             For i As Integer = 1 To 3
-                Dim g As Graphics = m_Map.CreateGraphics()
-                Dim p As New Pen(Color.Red, 4)
-                g.DrawPath(p, m_FlashLn)
-                g.Dispose()
+                m_Map.Invoke(New Action(Of Boolean)(AddressOf MAP_HELPER_FlashDraw), True)
                 System.Threading.Thread.Sleep(250)
-                m_Map.Refresh()
+                m_Map.Invoke(New MethodInvoker(AddressOf m_Map.Refresh))
                 System.Threading.Thread.Sleep(250)
             Next i
         End If
 
         If Not m_FlashPt Is Nothing AndAlso m_FlashPt.PointCount > 0 Then
             For i As Integer = 1 To 3
-                Dim g As Graphics = m_Map.CreateGraphics()
-                Dim p As New Pen(Color.Red, 3)
-                g.DrawPath(p, m_FlashPt)
-                g.Dispose()
+                m_Map.Invoke(New Action(Of Boolean)(AddressOf MAP_HELPER_FlashDraw), False)
                 System.Threading.Thread.Sleep(100)
-                m_Map.Refresh()
+                m_Map.Invoke(New MethodInvoker(AddressOf m_Map.Refresh))
                 System.Threading.Thread.Sleep(100)
             Next i
+        End If
+    End Sub
+
+    Private Sub MAP_HELPER_FlashDraw(ByVal bLine As Boolean)
+        If bLine Then
+            If m_FlashLn Is Nothing OrElse m_FlashLn.PointCount = 0 Then Return
+            Using g As Graphics = m_Map.CreateGraphics(), p As New Pen(Color.Red, 4)
+                g.DrawPath(p, m_FlashLn)
+            End Using
+        Else
+            If m_FlashPt Is Nothing OrElse m_FlashPt.PointCount = 0 Then Return
+            Using g As Graphics = m_Map.CreateGraphics(), p As New Pen(Color.Red, 3)
+                g.DrawPath(p, m_FlashPt)
+            End Using
         End If
     End Sub
 
