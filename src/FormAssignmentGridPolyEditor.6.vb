@@ -298,7 +298,9 @@ Partial Public Class FormAssignmentGridPolyEditor
 
         Dim oGraphics As Graphics = m_Map.CreateGraphics()
         ' This outline is drawn straight onto the control, so the next repaint removes it.
-        oGraphics.DrawPolygon(New Pen(Color.Yellow, 1), oBuffer.Parts.Part(0).ToPixPointF(m_MapCoords))
+        Using penBuffer As New Pen(Color.Yellow, 1)
+            oGraphics.DrawPolygon(penBuffer, oBuffer.Parts.Part(0).ToPixPointF(m_MapCoords))
+        End Using
         oGraphics.Dispose()
 
         Dim data As String = m_AppData.LANLETRA_GetCommand("QMBulk;intersectshapes;" + m_szState + ";" + m_szCounty + ";roads;fullname:fraddl:toaddl:fraddr:toaddr;;" + oBuffer.ToString() + ";0;True")
@@ -377,7 +379,7 @@ Partial Public Class FormAssignmentGridPolyEditor
 
                         ' Shows the lower of the two "from" fields and the higher of the two "to"
                         ' fields. For example 100:198:101:199 shows as "100-199".
-                        szVal = String.Format("{0}-{1}", IIf(sVals(0) < sVals(2), sVals(0), sVals(2)), IIf(sVals(1) > sVals(3), sVals(1), sVals(3)))
+                        szVal = String.Format("{0}-{1}", IIf(Val(sVals(0)) < Val(sVals(2)), sVals(0), sVals(2)), IIf(Val(sVals(1)) > Val(sVals(3)), sVals(1), sVals(3)))
 
                         Dim sizeText As New System.Drawing.SizeF()
                         Dim maxSize As New System.Drawing.SizeF(100, 200)
