@@ -20,7 +20,9 @@ Partial Public Class FormAssignmentGridPolyEditor
         ' searched for the nearest street.
         Dim R As PolyMap.MapPoly = New PolyMap.MapPoint(near, "").Buffer(0.0946969696969697, True)
         Dim GR As Graphics = m_Map.CreateGraphics()
-        GR.DrawPolygon(New Pen(Color.Yellow, 1), R.Parts.Part(0).ToPixPointF(m_MapCoords))
+        Using penBuffer As New Pen(Color.Yellow, 1)
+            GR.DrawPolygon(penBuffer, R.Parts.Part(0).ToPixPointF(m_MapCoords))
+        End Using
         GR.Dispose()
         GR = Nothing
 
@@ -334,11 +336,14 @@ Partial Public Class FormAssignmentGridPolyEditor
                     ' Xor with the hole outlines leaves the holes unfilled in the region.
                     region.Xor(holepath)
 
-                    g.DrawPath(New Pen(Color.Red, 3), stagepath)
-                    g.DrawPath(New Pen(Color.Red, 3), holepath)
+                    Using redPen As New Pen(Color.Red, 3)
+                        g.DrawPath(redPen, stagepath)
+                        g.DrawPath(redPen, holepath)
+                    End Using
                     g.FillRegion(m_Brush_GetPlace, region)
 
                 Next
+                g.Dispose()
             End If
 
         Else
