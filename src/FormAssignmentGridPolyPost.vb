@@ -35,6 +35,11 @@ Public Class FormAssignmentGridPolyPost
 
     Private Sub OnThread_Stopped(ByVal bSuccess As Boolean) Handles m_THREAD.Stopped
 
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New Action(Of Boolean)(AddressOf OnThread_Stopped), bSuccess)
+            Return
+        End If
+
         ProgressBar1.Value = ProgressBar1.Maximum
 
         If (Not bSuccess) Then
@@ -51,6 +56,11 @@ Public Class FormAssignmentGridPolyPost
     End Sub
 
     Private Sub OnThread_StatusUpdate(ByVal nItem As Integer) Handles m_THREAD.StatusUpdate
+
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New Action(Of Integer)(AddressOf OnThread_StatusUpdate), nItem)
+            Return
+        End If
 
         ' nItem is a running count of grids sent, e.g. 100, 200, 250. The bar stays one short
         ' until Stopped fills it.
