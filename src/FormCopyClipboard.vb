@@ -95,6 +95,10 @@ Public Class FormCopyClipboard
         Catch ex As Exception
             ' A write error is only reported, and the dialog still closes.
             MsgBox("Error writing to file:" & vbCrLf & vbCrLf & ex.Message, MsgBoxStyle.Information)
+        Finally
+            If sw IsNot Nothing Then
+                sw.Close()
+            End If
         End Try
     End Sub
 
@@ -270,10 +274,14 @@ Public Class FormCopyClipboard
         Dim lvi As ListViewItem
         Dim szItem As String
         If m_bIncludeHeaders Then
+            iIndex = 0
             For Each c In Me.m_ListViewTickets.Columns
-                sb.AppendFormat("""{0}""{1}", c.Text, ControlChars.Tab)
+                If iIndex > 0 Then
+                    sb.Append(",")
+                End If
+                sb.AppendFormat("""{0}""", c.Text.Replace("""", """"""))
+                iIndex += 1
             Next
-            sb.Append(ControlChars.NewLine)
             sb.Append(ControlChars.NewLine)
         End If
         If m_bSelectionOnly Then
@@ -288,8 +296,8 @@ Public Class FormCopyClipboard
                     szItem.EndsWith(" PM") AndAlso IsDate(szItem.Substring(0, szItem.Length - 3)) Then
                     szItem = szItem.Substring(0, szItem.Length - 3)
                 End If
-                ' Each value is wrapped in quotes as it stands.
-                sb.AppendFormat("""{0}""", szItem)
+                ' Each value is wrapped in quotes, with inner quotes doubled.
+                sb.AppendFormat("""{0}""", szItem.Replace("""", """"""))
                 ' Commas go only between fields, so there is no trailing comma.
                 If iIndex < lvi.SubItems.Count - 1 Then
                     sb.Append(",")
