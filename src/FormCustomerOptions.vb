@@ -573,9 +573,9 @@ Public Class FormCustomerOptions
         If (m_AppData.CUSTOMER_OPTION_GET(CustomerOptionEnum.USER_MAP_LAYERS_ENABLED) <> szValue_Enable) Then
             m_CUSTOMER_OPTIONS.Add(New CUSTOMER_OPTION(CustomerOptionEnum.USER_MAP_LAYERS_ENABLED, szValue_Enable))
         End If
-        ' With map layers disabled, only the flag is saved. The folder, the count and the layer
-        ' slots keep their stored values.
-        If (szValue_Enable = "1") Then
+        ' With map layers disabled, or the feature off for this user, only the flag is saved. The
+        ' folder, the count and the layer slots keep their stored values.
+        If (szValue_Enable = "1") AndAlso m_AppData.IsEnabled_UserMapLayers Then
             Dim szFolder As String = txtUserMapLayersFolder.Text.Trim
             If Not IO.Directory.Exists(szFolder) Then
                 Dim szError As String = "Invalid Folder for User Map Layers specified:" + vbCrLf + vbCrLf + szFolder
