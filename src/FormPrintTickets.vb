@@ -37,6 +37,9 @@ Public Class FormPrintTickets
 
 #Region " Thread Events "
 
+    Private Delegate Sub StoppedDelegate(ByVal bSuccess As Boolean)
+    Private Delegate Sub StatusUpdateDelegate(ByVal szStatus As String)
+
     Private Sub FormThread_OnStarted() Handles m_Thread.Started
     End Sub
 
@@ -44,12 +47,30 @@ Public Class FormPrintTickets
     ''' Copied before Close so the caller can read them after the dialog ends.
     ''' </summary>
     Private Sub FormThread_OnStopped(ByVal bSuccess As Boolean) Handles m_Thread.Stopped
+        If InvokeRequired Then
+            Try
+                BeginInvoke(New StoppedDelegate(AddressOf FormThread_OnStopped), bSuccess)
+            Catch ex As ObjectDisposedException
+            Catch ex As InvalidOperationException
+            End Try
+            Return
+        End If
+        If IsDisposed Then Return
         m_bSuccess = bSuccess
         m_szLastError = m_Thread.GetLastError()
         Close()
     End Sub
 
     Private Sub FormThread_OnStatusUpdate(ByVal szStatus As String) Handles m_Thread.StatusUpdate
+        If InvokeRequired Then
+            Try
+                BeginInvoke(New StatusUpdateDelegate(AddressOf FormThread_OnStatusUpdate), szStatus)
+            Catch ex As ObjectDisposedException
+            Catch ex As InvalidOperationException
+            End Try
+            Return
+        End If
+        If IsDisposed Then Return
         labelStatus.Text = szStatus
     End Sub
 
