@@ -74,6 +74,11 @@ Public Class FormPrintTicketsThread
 			bResults = False
 		End Try
 
+		If (Me.m_PrintDocument IsNot Nothing) Then
+			Me.m_PrintDocument.Dispose() : Me.m_PrintDocument = Nothing
+		End If
+		m_PrintFont.Dispose() : m_PrintHeaderFont.Dispose() : m_BlackPen.Dispose() : m_PrintBrush.Dispose()
+
 		RaiseEvent Stopped(bResults)
 	End Sub
 
@@ -98,6 +103,9 @@ Public Class FormPrintTicketsThread
 		Me.m_PrintDocument.PrintController = New System.Drawing.Printing.StandardPrintController()
 
 		For Each DR In Me.m_TicketData
+			If (m_bCancel = True) Then
+				Exit For
+			End If
 			' Get the TID
 			ndx = ndx + 1
 			RaiseEvent StatusUpdate(String.Format("Loading Ticket {0}/{1}", ndx, Me.m_TicketData.Count))
@@ -120,8 +128,8 @@ Public Class FormPrintTicketsThread
 			If (CMUtility.ValidateDataset(DSTicket) = False) Then
 				If (szError.Length = 0) Then
 					szError = String.Format("Error Loading {0} Ticket {1}-{2}", DR("center"), DR("ticket"), DR("revision"))
-					RaiseEvent PrintError(szError)
 				End If
+				RaiseEvent PrintError(szError)
 			Else
 				' OK print THE ticket...
 				' Raise the event
