@@ -40,13 +40,39 @@ Public Class FormQueueAttachmentsUpload
         Return m_bCancelUpload
     End Function
 
+    Private Delegate Sub SetPropertyDelegate(ByVal target As Object, ByVal szProp As String, ByVal value As Object)
+    Private Delegate Function GetPropertyDelegate(ByVal target As Object, ByVal szProp As String) As Object
+    Private Delegate Sub AddLogDelegate(ByVal szText As String, ByVal nImage As Integer)
+
+    Private Sub SetProperty(ByVal target As Object, ByVal szProp As String, ByVal value As Object)
+        If Me.InvokeRequired Then
+            Me.Invoke(New SetPropertyDelegate(AddressOf SetProperty), target, szProp, value)
+        Else
+            CallByName(target, szProp, CallType.Let, value)
+        End If
+    End Sub
+
+    Private Function GetProperty(ByVal target As Object, ByVal szProp As String) As Object
+        If Me.InvokeRequired Then Return Me.Invoke(New GetPropertyDelegate(AddressOf GetProperty), target, szProp)
+        Return CallByName(target, szProp, CallType.Get)
+    End Function
+
+    Private Sub AddLog(ByVal szText As String, ByVal nImage As Integer)
+        If Me.InvokeRequired Then
+            Me.Invoke(New AddLogDelegate(AddressOf AddLog), szText, nImage)
+        Else
+            ListViewLog.Items.Add(szText, nImage)
+        End If
+    End Sub
+
 
     Private Sub PostingThread()
         Try
-            btnCancel.Enabled = True : btnCancel.Text = "&Cancel"
+            SetProperty(btnCancel, "Enabled", True) : SetProperty(btnCancel, "Text", "&Cancel")
             PostingThread_WORKER()
             Exit Sub
         Catch ex As System.Exception
+            m_bAnyErrors = True
         Finally
             ' NOP
         End Try
@@ -57,19 +83,19 @@ Public Class FormQueueAttachmentsUpload
 
         If arrQueue.Count = 0 Then Exit Sub
 
-        ProgressBar_Queue.Minimum = 0
-        ProgressBar_Queue.Maximum = arrQueue.Count
+        SetProperty(ProgressBar_Queue, "Minimum", 0)
+        SetProperty(ProgressBar_Queue, "Maximum", arrQueue.Count)
 
 
         ' iterate through list of files
         Dim nFile As Integer = 0
         Dim TA As CTicket_Attachments
         For Each TA In arrQueue
-            ProgressBar_Queue.Value = nFile
+            SetProperty(ProgressBar_Queue, "Value", nFile)
             nFile += 1
 
-            Label_Queue.Text = String.Format("Posting Attachment {0} of {1}", nFile, arrQueue.Count)
-            Label_File.Text = TA.m_filename
+            SetProperty(Label_Queue, "Text", String.Format("Posting Attachment {0} of {1}", nFile, arrQueue.Count))
+            SetProperty(Label_File, "Text", TA.m_filename)
 
             If PostingThread_WORKER_WTM_POST_ATTACHMENT(TA) Then
                 ' success.
@@ -90,7 +116,7 @@ Public Class FormQueueAttachmentsUpload
 EndOfFor:
 
         Try
-            ProgressBar_Queue.Value = nFile              ' assume complete
+            SetProperty(ProgressBar_Queue, "Value", nFile)              ' assume complete
         Catch ex As System.Exception
             ' NOP
         End Try
@@ -123,15 +149,17 @@ EndOfFor:
             PostingThread_WORKER_WTM_POST_ATTACHMENT = PostingThread_WORKER_LanletraUploadFile(fi, sb.ToString, 300, szError)
 
             If PostingThread_WORKER_WTM_POST_ATTACHMENT Then
-                ListViewLog.Items.Add("OK: " + TA.m_client_filename, 1)
+                AddLog("OK: " + TA.m_client_filename, 1)
             Else
-                ListViewLog.Items.Add("FAILED: " + TA.m_client_filename, 0)
-                ListViewLog.Items.Add("    " + szError)
+                AddLog("FAILED: " + TA.m_client_filename, 0)
+                AddLog("    " + szError, -1)
                 m_bAnyErrors = True
             End If
 
         Catch ex As System.Exception
-            ' NOP
+            m_bAnyErrors = True
+            AddLog("FAILED: " + TA.m_client_filename, 0)
+            AddLog("    Error: " + ex.Message, -1)
         End Try
     End Function
 
@@ -270,17 +298,17 @@ EndOfFor:
             Dim trc As TransferRateCalculator = New TransferRateCalculator((nChunkCount - nChunkNext + 1) * nChunkSize)
             While nChunkNext >= 0
 
-                Label_XMIT_Bytes.Text = Format(nChunkSize * nChunkNext, "###,###,##0") + " bytes"
-                Label_XMIT_Speed.Text = String.Format("{0}k/sec", Math.Round(trc.GetCurrentRate / 1024, 1))
-                ProgressBar_File.Value = CInt((trc.GetPercentDone * 100))
+                SetProperty(Label_XMIT_Bytes, "Text", Format(nChunkSize * nChunkNext, "###,###,##0") + " bytes")
+                SetProperty(Label_XMIT_Speed, "Text", String.Format("{0}k/sec", Math.Round(trc.GetCurrentRate / 1024, 1)))
+                SetProperty(ProgressBar_File, "Value", CInt((trc.GetPercentDone * 100)))
 
                 LanletraUploadFileChunk(N, szSRV_FILE_PATH, FI, fileReader, szFID, nChunkNext, nChunkSize)
                 trc.AddToPosition(nChunkSize)
                 If m_bCancelUpload Then Throw New Exception("Cancelled by user.")
             End While
-            ProgressBar_File.Value = ProgressBar_File.Maximum
-            Label_XMIT_Bytes.Text = String.Empty
-            Label_XMIT_Speed.Text = "Committing .."
+            SetProperty(ProgressBar_File, "Value", GetProperty(ProgressBar_File, "Maximum"))
+            SetProperty(Label_XMIT_Bytes, "Text", String.Empty)
+            SetProperty(Label_XMIT_Speed, "Text", "Committing ..")
 
             SB.Length = 0
             SB.Append("COMMIT" + vbCrLf)
@@ -303,8 +331,8 @@ EndOfFor:
                 fileReader = Nothing
             End If
 
-            Label_XMIT_Bytes.Text = String.Empty
-            Label_XMIT_Speed.Text = String.Empty
+            SetProperty(Label_XMIT_Bytes, "Text", String.Empty)
+            SetProperty(Label_XMIT_Speed, "Text", String.Empty)
         End Try
 
 
@@ -318,13 +346,14 @@ EndOfFor:
         w.Headers.Add("Authorization", String.Format("BASIC {0}", CMUtility.Base64Encode(String.Format("{0}:{1}", szAccount, szPassword))))
         Dim r As Net.HttpWebResponse = CType(w.GetResponse, HttpWebResponse)
         Dim responseStream As IO.Stream
-        Dim reader As IO.StreamReader
+        Dim reader As IO.StreamReader = Nothing
         Dim szLine As String
         Dim n As Integer
         Dim szResult As String
 
         fldsResponse.Clear()
 
+        Try
         responseStream = r.GetResponseStream()
         reader = New IO.StreamReader(responseStream)
         szLine = reader.ReadLine
@@ -336,6 +365,10 @@ EndOfFor:
         reader.Close()
         reader = Nothing : responseStream.Close() : responseStream = Nothing
         r.Close() : r = Nothing
+        Finally
+            If Not reader Is Nothing Then reader.Close()
+            If Not r Is Nothing Then r.Close()
+        End Try
 
         If fldsResponse.ContainsKey("result") = False Then Throw New Exception("Unexpected response returned from server.")
         szResult = CStr(fldsResponse("result"))
@@ -398,6 +431,7 @@ EndOfFor:
 
 
         Dim r2 As HttpWebResponse = CType(w2.GetResponse, HttpWebResponse)
+        Try
         If r2.StatusCode = 200 Then
             Dim reader As New IO.StreamReader(r2.GetResponseStream)
             Dim szLine As String
@@ -432,5 +466,8 @@ EndOfFor:
         Else
             Throw New Exception(r2.StatusDescription)
         End If
+        Finally
+            r2.Close()
+        End Try
     End Sub
 End Class
