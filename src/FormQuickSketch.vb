@@ -236,6 +236,7 @@ Public Class FormQuickSketch
                 ' places this same string. Picking Text again needs another tool chosen first,
                 ' because the event fires only on a change.
                 Me.m_Text = InputBox("Enter text to render:", "Text", "")
+                If String.IsNullOrEmpty(Me.m_Text) Then Me.m_Tool = QuickSketchTool.Line 'cancel
             Catch ex As Exception
                 Me.m_Tool = QuickSketchTool.Line 'cancel
             End Try
@@ -334,6 +335,7 @@ Public Class FormQuickSketch
 
     Private Sub PictureBox1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseUp
         If Me.m_bClickAndHoldDrawing = False Then Exit Sub
+        If Me.m_CurTool Is Nothing Then Exit Sub
 
         Me.HELPER_TOOL_BEGIN_END() 'click-and-hold - clone once to begin, one mouse up reocrds the item    
     End Sub
