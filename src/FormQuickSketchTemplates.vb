@@ -273,7 +273,9 @@ Public Class FormQuickSketchTemplates
         Dim img As Image
 
         img = Image.FromFile(szFilename)
+        Dim imgOld As Image = Me.PictureBox1.BackgroundImage
         Me.PictureBox1.BackgroundImage = GenerateThumbnail(img, Me.PictureBox1.Width, Me.PictureBox1.Height)
+        If Not imgOld Is Nothing Then imgOld.Dispose()
         img.Dispose()
     End Sub
 
