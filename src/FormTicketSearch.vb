@@ -369,7 +369,7 @@ Partial Public Class FormTicketSearch
             .m_szLocator = ComboBox_Locator.Text.Trim
             .m_szResponseCode = ComboBox_Response.Text.Trim
             'Locations
-            .m_szCounty = ComboBox_County.Text
+            .m_szCounty = ComboBox_County.Text.Trim
             .m_szPlace = ComboBox_Place.Text.Trim
             .m_szSubdivision = txtSubdivision.Text.Trim
             .m_szStreet = txtStreet.Text.Trim
@@ -393,7 +393,8 @@ Partial Public Class FormTicketSearch
             Next
 
             For Each lvi As ListViewItem In ListViewColumns.Items
-                If (lvi.Checked) Then
+                col = CType(lvi.Tag, CTM_Ticket_Columns)
+                If (lvi.Checked AndAlso col.ColumnName <> "ticket" AndAlso col.ColumnName <> "revision") Then
                     .m_COLUMNS.Add(lvi.Tag)
                 End If
             Next
