@@ -67,8 +67,12 @@ Partial Public Class FormViewEODAudit
         If (Me.PrintDialog1.ShowDialog = DialogResult.OK) Then
             'Set the name of the printed object.
             PrintDocument1.DocumentName = m_EOD_Audit.m_subject.Replace("/", "-").Replace("\", "-")
-            ' ignore any print exceptions
-            Try : PrintDocument1.Print() : Catch ex As Exception : End Try
+            ' tell the user when printing fails
+            Try
+                PrintDocument1.Print()
+            Catch ex As Exception
+                System.Windows.Forms.MessageBox.Show(Me, "The audit report could not be printed completely." & vbCrLf & ex.Message, Me.Text, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error)
+            End Try
         End If
 
         m_StringReader = Nothing
