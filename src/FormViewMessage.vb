@@ -45,7 +45,7 @@ Public Class FormViewMessage
             Try
                 Me.PrintDocument1.Print()
             Catch ex As Exception
-
+                MessageBox.Show(Me, "Unable to print the message." & Environment.NewLine & ex.Message, "Print", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
         m_StringReader = Nothing
