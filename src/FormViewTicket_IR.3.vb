@@ -310,6 +310,7 @@ Partial Public Class FormViewTicket_IR
         FormGetData.Dispose()
         If (BSuccess = False) Then
             MsgBox(String.Format("Error Refreshing Ticket Data:{0}{0}{1}", ControlChars.NewLine, Me.m_AppData.m_szLastError), MsgBoxStyle.Exclamation)
+            PARAM.Dispose()
             Return False
         Else
             Me.m_DS_TicketData.Dispose()
