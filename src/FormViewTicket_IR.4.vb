@@ -168,7 +168,7 @@ Partial Public Class FormViewTicket_IR
             Label_SR_Located.Text = ""
         End If
 
-        If (R.m_response_date.Year > 0) Then
+        If (R.m_response_date.Year > 2000) Then
             Label_SR_ResponseDate.Text = R.m_response_date.ToString("g")
         Else
             Label_SR_ResponseDate.Text = ""
@@ -747,6 +747,7 @@ Partial Public Class FormViewTicket_IR
             Dim formQuick As New FormQuickMapZoom
             formQuick.m_PARAM = qmzData
             formQuick.ShowDialog(Me)
+            formQuick.Dispose()
             ' _result is string built in background thread to display on form.
 
             result = qmzData.m_szQuickMapZoomResult
