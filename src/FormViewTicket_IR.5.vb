@@ -112,7 +112,7 @@ Partial Public Class FormViewTicket_IR : Inherits System.Windows.Forms.Form
                 If m_AppData.IsEnabled_UserMapLayers = True Then
                     Dim arrLayers As New ArrayList
 
-                    m_AppData.HELPER_MAP_LOAD_USER_MAP_LAYERS(arrLayers, m_szState, m_szCounty)
+                    If ListViewLayers.Items.Count = 0 Then m_AppData.HELPER_MAP_LOAD_USER_MAP_LAYERS(arrLayers, m_szState, m_szCounty)
 
                     Dim xLayer As CShapefileLayer
                     For Each xLayer In arrLayers
@@ -218,10 +218,12 @@ Partial Public Class FormViewTicket_IR : Inherits System.Windows.Forms.Form
         For Each maploop In m_AllOfCross
             G.DrawLines(maploop.Pen, maploop.ToMapPoints.ToPixPointF(m_MapCoords))
         Next
-        For Each maploop In m_Highlighted
-            ' Highlighted streets always use red at 3 px, whatever pen the line carries.
-            G.DrawLines(New Pen(Color.Red, 3), maploop.ToMapPoints.ToPixPointF(m_MapCoords))
-        Next
+        Using hpen As New Pen(Color.Red, 3)
+            For Each maploop In m_Highlighted
+                ' Highlighted streets always use red at 3 px, whatever pen the line carries.
+                G.DrawLines(hpen, maploop.ToMapPoints.ToPixPointF(m_MapCoords))
+            Next
+        End Using
 
 
         If m_TICKET_Polygon IsNot Nothing Then
@@ -268,13 +270,17 @@ Partial Public Class FormViewTicket_IR : Inherits System.Windows.Forms.Form
 
         If m_DistanceDraw.Parts.Part IsNot Nothing Then
             Dim mmap As PolyMap.MapPoints = m_DistanceDraw.ToMapPoints()
-            G.DrawLines(New Pen(Color.Navy, 3), mmap.ToPixPointF(m_MapCoords))
+            Using npen As New Pen(Color.Navy, 3)
+                G.DrawLines(npen, mmap.ToPixPointF(m_MapCoords))
+            End Using
         End If
 
         Dim b As BlockLabels
-        For Each b In m_Blocks
-            G.DrawLines(New Pen(Color.Yellow, 3), b.line.ToMapPoints.ToPixPointF(m_MapCoords))
-        Next
+        Using ypen As New Pen(Color.Yellow, 3)
+            For Each b In m_Blocks
+                G.DrawLines(ypen, b.line.ToMapPoints.ToPixPointF(m_MapCoords))
+            Next
+        End Using
 
         Dim tX As Double
         Dim tY As Double
@@ -316,7 +322,7 @@ Partial Public Class FormViewTicket_IR : Inherits System.Windows.Forms.Form
         size = G.MeasureString(label, m_Font_MapLabels, layoutSize, layout, charactersFitted, linesFilled)
 
         ' The white box is painted before the text so the label stays readable over map lines.
-        G.FillRectangle(New SolidBrush(Color.White), CSng(l), CSng(t), size.Width, size.Height)
+        G.FillRectangle(Brushes.White, CSng(l), CSng(t), size.Width, size.Height)
         G.DrawString(label, m_Font_MapLabels, m_Brush_Black, CSng(l), CSng(t))
 
         layout.Dispose()
