@@ -40,7 +40,9 @@ Partial Public Class FormViewTicket_IR
             ' The buffer outline is drawn straight onto the control and is erased at the next
             ' Refresh.
             g = Me.m_Map.CreateGraphics
-            g.DrawPolygon(New Pen(Color.Yellow, 1), x.Parts.Part(0).ToPixPointF(m_MapCoords))
+            Using p As New Pen(Color.Yellow, 1)
+                g.DrawPolygon(p, x.Parts.Part(0).ToPixPointF(m_MapCoords))
+            End Using
             g.Dispose()
 
             ' This pause holds the buffer outline on screen before the search runs.
@@ -157,7 +159,9 @@ Partial Public Class FormViewTicket_IR
             Dim m As MapPoly = nearPoint.Buffer(0.0946969696969697, True)
             Dim g As Graphics
             g = Me.m_Map.CreateGraphics
-            g.DrawPolygon(New Pen(Color.Yellow, 1), m.Parts.Part(0).ToPixPointF(m_MapCoords))
+            Using p As New Pen(Color.Yellow, 1)
+                g.DrawPolygon(p, m.Parts.Part(0).ToPixPointF(m_MapCoords))
+            End Using
             g.Dispose()
 
             Dim out As String = m_AppData.LANLETRA_GetCommand("QMBulk;intersectshapes;" & Me.m_szState & ";" & Me.m_szCounty & ";roads;" & "fullname:fraddl:toaddl:fraddr:toaddr" & ";;" & m.ToString & ";0;True")
@@ -211,6 +215,7 @@ Partial Public Class FormViewTicket_IR
                 SET_MAP_INFO_LABEL(nearStreet.Name)
                 Me.m_FlashLn.Reset()
                 Me.m_FlashPt.Reset()
+                Me.m_FlashPoly.Reset()
 
                 Me.m_FlashLn.AddLines(nearStreet.ToMapPoints.ToPixPointF(m_MapCoords))
                 Dim th As New Thread(AddressOf MAP_HELPER_HighLight)
@@ -250,8 +255,8 @@ Partial Public Class FormViewTicket_IR
                     ' The label spans the smaller of fields 0 and 2 to the larger of fields 1 and
                     ' 3. For example, "100:198:101:199" gives "100-199".
                     intervalString = String.Format("{0}-{1}", _
-                                                   IIf(sIntervals(0) < sIntervals(2), sIntervals(0), sIntervals(2)), _
-                                                   IIf(sIntervals(1) > sIntervals(3), sIntervals(1), sIntervals(3)))
+                                                   IIf(Val(sIntervals(0)) < Val(sIntervals(2)), sIntervals(0), sIntervals(2)), _
+                                                   IIf(Val(sIntervals(1)) > Val(sIntervals(3)), sIntervals(1), sIntervals(3)))
                     Dim szt As New System.Drawing.SizeF(0, 0)
                     Dim sze As System.Drawing.SizeF
                     Dim chrsf As Integer
@@ -292,11 +297,9 @@ Partial Public Class FormViewTicket_IR
             If m_FlashLn.PointCount > 0 Then
 
                 For i As Integer = 1 To 3
-                    Dim g As Graphics = Me.m_Map.CreateGraphics
-                    g.DrawPath(New Pen(Color.Red, 4), m_FlashLn)
-                    g.Dispose()
+                    Me.m_Map.Invoke(New FlashDrawHandler(AddressOf MAP_HELPER_FlashDraw), m_FlashLn, 4.0F)
                     Thread.Sleep(250)
-                    Me.m_Map.Refresh()
+                    Me.m_Map.Invoke(New MethodInvoker(AddressOf Me.m_Map.Refresh))
                     Thread.Sleep(250)
                 Next
 
@@ -309,11 +312,9 @@ Partial Public Class FormViewTicket_IR
             If m_FlashPt.PointCount > 0 Then
 
                 For i As Integer = 1 To 3
-                    Dim g As Graphics = Me.m_Map.CreateGraphics
-                    g.DrawPath(New Pen(Color.Red, 3), m_FlashPt)
-                    g.Dispose()
+                    Me.m_Map.Invoke(New FlashDrawHandler(AddressOf MAP_HELPER_FlashDraw), m_FlashPt, 3.0F)
                     Thread.Sleep(100)
-                    Me.m_Map.Refresh()
+                    Me.m_Map.Invoke(New MethodInvoker(AddressOf Me.m_Map.Refresh))
                     Thread.Sleep(100)
                 Next
 
@@ -326,11 +327,9 @@ Partial Public Class FormViewTicket_IR
             If m_FlashPoly.PointCount > 0 Then
 
                 For i As Integer = 1 To 3
-                    Dim g As Graphics = Me.m_Map.CreateGraphics
-                    g.DrawPath(New Pen(Color.Red, 3), m_FlashPoly)
-                    g.Dispose()
+                    Me.m_Map.Invoke(New FlashDrawHandler(AddressOf MAP_HELPER_FlashDraw), m_FlashPoly, 3.0F)
                     Thread.Sleep(100)
-                    Me.m_Map.Refresh()
+                    Me.m_Map.Invoke(New MethodInvoker(AddressOf Me.m_Map.Refresh))
                     Thread.Sleep(100)
                 Next
 
@@ -338,6 +337,16 @@ Partial Public Class FormViewTicket_IR
 
         End If
 
+    End Sub
+
+    Private Delegate Sub FlashDrawHandler(ByVal path As GraphicsPath, ByVal width As Single)
+
+    Private Sub MAP_HELPER_FlashDraw(ByVal path As GraphicsPath, ByVal width As Single)
+        Dim g As Graphics = Me.m_Map.CreateGraphics
+        Using p As New Pen(Color.Red, width)
+            g.DrawPath(p, path)
+        End Using
+        g.Dispose()
     End Sub
 
     Private Sub MAP_HELPER_InterStreet(ByRef near As MapPoint)
@@ -354,7 +363,9 @@ Partial Public Class FormViewTicket_IR
             Dim m As MapPoly = nearPoint.Buffer(0.0946969696969697, True)
             Dim g As Graphics
             g = Me.m_Map.CreateGraphics
-            g.DrawPolygon(New Pen(Color.Yellow, 1), m.Parts.Part(0).ToPixPointF(m_MapCoords))
+            Using p As New Pen(Color.Yellow, 1)
+                g.DrawPolygon(p, m.Parts.Part(0).ToPixPointF(m_MapCoords))
+            End Using
             g.Dispose()
             g = Nothing
 
@@ -398,6 +409,7 @@ Partial Public Class FormViewTicket_IR
                 SET_MAP_INFO_LABEL(nearStreet.Name)
                 Me.m_FlashLn.Reset()
                 Me.m_FlashPt.Reset()
+                Me.m_FlashPoly.Reset()
                 Me.m_FlashLn.AddLines(nearStreet.ToMapPoints.ToPixPointF(m_MapCoords))
                 Dim th As New Thread(AddressOf MAP_HELPER_HighLight)
                 th.Start()
