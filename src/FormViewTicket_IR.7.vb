@@ -98,12 +98,18 @@ Partial Public Class FormViewTicket_IR
 
                 ' Xor cuts the holes out of the filled area, so only the shape itself is hatched.
                 placeRegion.Xor(GraphicsPath_HOLES)
-                pGraphics.DrawPath(New Pen(Color.Red, 3), GraphicsPath_PLACE)
-                pGraphics.DrawPath(New Pen(Color.Red, 3), GraphicsPath_HOLES)
-                ' The hatch has a transparent background so the map stays visible under the fill.
-                pGraphics.FillRegion(New System.Drawing.Drawing2D.HatchBrush(Drawing2D.HatchStyle.Percent10, Color.Red, Color.Transparent), placeRegion)
+                Using pPen As New Pen(Color.Red, 3), pBrush As New System.Drawing.Drawing2D.HatchBrush(Drawing2D.HatchStyle.Percent10, Color.Red, Color.Transparent)
+                    pGraphics.DrawPath(pPen, GraphicsPath_PLACE)
+                    pGraphics.DrawPath(pPen, GraphicsPath_HOLES)
+                    ' The hatch has a transparent background so the map stays visible under the fill.
+                    pGraphics.FillRegion(pBrush, placeRegion)
+                End Using
+                placeRegion.Dispose()
+                GraphicsPath_HOLES.Dispose()
+                GraphicsPath_PLACE.Dispose()
 
             Next
+            pGraphics.Dispose()
 
         Else
             SET_MAP_INFO_LABEL("< No Place Found >")
@@ -160,6 +166,7 @@ CleanUp:
 
                 HELPER_MAP_QuickMapZoom(False, m_szState, m_szCounty, m_MapCoords.Top - (m_MapCoords.Height / 2), m_MapCoords.Left + (m_MapCoords.Width / 2), (m_nAltitude * 1.7).ToString, pTempPicMap, m_MapCoords)
 
+                If m_HandPanImage IsNot Nothing Then m_HandPanImage.Dispose()
                 m_HandPanImage = pTempPicMap.Image
                 ' This is the pixel of the clicked point in the pan image. MouseMove offsets the
                 ' image by (mouse - start) so that point stays under the cursor.
@@ -266,7 +273,9 @@ CleanUp:
                         pTwo = CType(m_Distances.Item(n + 1), Point)
                         ' Fixed segments are redrawn in solid yellow on every move. Only the live
                         ' segment uses XOR.
-                        m_pGRAPHICS.DrawLine(New Pen(Color.Yellow, 3), pOne, pTwo)
+                        Using pPen As New Pen(Color.Yellow, 3)
+                            m_pGRAPHICS.DrawLine(pPen, pOne, pTwo)
+                        End Using
                     Next
                 End If
 
