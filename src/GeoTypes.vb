@@ -137,7 +137,7 @@ Public Class Abbr
                     found = InStr(abbr_table, key)
                     If found > 0 Then
                         abbrWords(count) = words(count)
-                        idx = InStrRev(",", Left(abbr_table, found)) + 1
+                        idx = InStrRev(Left(abbr_table, found), ",") + 1
                         fullWords(count) = Mid(abbr_table, idx, found - idx)
                     Else
                         key = ""
@@ -546,7 +546,9 @@ Public Class clsGetProxy
 
             Try
                 result = DoGetDefaultProxy(url, opt)
-                Proxy += IIf(Proxy.Length > 0, ";", "") & result
+                If result.Length > 0 Then
+                    Proxy += IIf(Proxy.Length > 0, ";", "") & result
+                End If
                 ResultConfigurationScript = result
             Catch ex As Exception
                 LastError = "Error while retrieving User Configuration Script settings: " & ex.Message
