@@ -173,7 +173,7 @@ Public Class Lanletra
         For i = 0 To (theDefaultServers.Count - 1) Step 1
             szServer = CType(theDefaultServers.Item(i), String)
             If (String.Compare(szServer, szFullHostname, True) = 0) Then
-                If (i > 0) Then theDefaultServers.RemoveAt(i)
+                theDefaultServers.RemoveAt(i)
                 Exit For
             End If
         Next
@@ -280,7 +280,7 @@ Public Class Lanletra
 
     Public Function ExecuteCommand(ByVal szSQL As String, ByRef nRowsAffected As Integer, ByRef szError As String) As Boolean
 
-        Dim strez As String
+        Dim strez As String = "No Response From Server"
         Dim wc As WebClient
 
         Dim data As String
