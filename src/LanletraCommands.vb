@@ -731,7 +731,9 @@ myend:
                 GetSqlDs_STATUS(wclient, recomposed, Nothing, "*** EXCEPTION *** " & e.Message)
                 retdata = "ERR - " & e.Message
 
-                GoTo myend
+                wclient.Dispose()
+                Cursor.Current = tOriginal
+                Throw New Exception(retdata)
             End Try
             Exit Do
         Loop
@@ -842,7 +844,9 @@ myend:
                     Continue Do
                 End If
 
-                GoTo myend
+                wclient.Dispose()
+                Cursor.Current = tOriginal
+                Throw New Exception("ERR - " & e.Message)
             End Try
             Exit Do
         Loop
@@ -874,13 +878,14 @@ myend:
             Dim oStreamReader As New System.IO.StreamReader(oStream)
 
             retdata = oStreamReader.ReadToEnd()
-            retdata = Crypto.f(retdata.Substring(0, 6), False, retdata.Substring(6))
 
             If retdata.StartsWith("ERR") Then
                 wclient.Dispose()
                 Cursor.Current = tOriginal
                 Throw New Exception(retdata)
             End If
+
+            retdata = Crypto.f(retdata.Substring(0, 6), False, retdata.Substring(6))
 
             XmlString = New System.IO.StringReader(retdata)
             XmlReader = New XmlTextReader(XmlString)
@@ -1066,7 +1071,9 @@ myend:
                     Continue Do
                 End If
 
-                GoTo myend
+                wclient.Dispose()
+                Cursor.Current = tOriginal
+                Throw New Exception("ERR - " & e.Message)
             End Try
             Exit Do
         Loop
@@ -1277,6 +1284,10 @@ myend:
         wclient.Dispose()
         Cursor.Current = tOriginal
 
+        If retdata.StartsWith("ERR") Then
+            Throw New Exception(retdata)
+        End If
+
         Return bData
     End Function
 #End Region
@@ -1460,6 +1471,9 @@ myend:
                     GoTo gp
                 End If
             Catch ee
+            Finally
+                If tcpReader IsNot Nothing Then tcpReader.Close()
+                If tcp IsNot Nothing Then tcp.Close()
             End Try
         End If
 
