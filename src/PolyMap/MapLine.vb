@@ -91,7 +91,7 @@ Public Class MapCoordinates
         Sg = Sign(coord)
         d = d * Sg
 
-        Return CStr(d) + ";" + CStr(m) + ";" + CStr(s) + ";" + CStr(sec)
+        Return If(coord < 0 And d = 0, "-", "") + CStr(d) + ";" + CStr(m) + ";" + CStr(s) + ";" + CStr(sec)
     End Function
     ''' <summary>
     ''' The fourth field is already in degrees, so it is added without scaling, matching
@@ -105,7 +105,7 @@ Public Class MapCoordinates
             Return 0
         Else
             d = Integer.Parse(crds(0))
-            If d < 0 Then
+            If d < 0 OrElse crds(0).Trim().StartsWith("-") Then
                 Return -1 * (Math.Abs(d) + Double.Parse(crds(1)) / 60 + Double.Parse(crds(2)) / 3600 + Double.Parse(crds(3)))
             Else
                 Return d + Double.Parse(crds(1)) / 60 + Double.Parse(crds(2)) / 3600 + Double.Parse(crds(3))
@@ -127,7 +127,7 @@ Public Class MapPoint
     Public Sub New(ByVal Point As MapPoint, Optional ByVal Named As String = "")
         X = Point.X
         Y = Point.Y
-        Name = Point.Name
+        Name = If(Named <> "", Named, Point.Name)
     End Sub
     ''' <summary>
     ''' Expects "Name,X,Y". Text without a comma throws, because FromString then gets a single
@@ -192,18 +192,18 @@ Public Class MapPoint
         Lon2 = 0.0
         Lat2 = 0.0
 
-        Lon1 = Math.Abs(X)
-        Lat1 = Math.Abs(Y)
-        Lon2 = Math.Abs(Point.X)
-        Lat2 = Math.Abs(Point.Y)
+        Lon1 = X
+        Lat1 = Y
+        Lon2 = Point.X
+        Lat2 = Point.Y
 
         Dx = Math.Abs(Lon1 - Lon2) * Math.Cos((Lat1 + Lat2) / 2 * Math.PI / 180) * 69.172
-        Dy = Math.Abs(Lat1 - Lat2) * (68.703 + (Lat1 + Lat2) / 2 * 0.695 / 90)
+        Dy = Math.Abs(Lat1 - Lat2) * (68.703 + Math.Abs((Lat1 + Lat2) / 2) * 0.695 / 90)
         Return Math.Sqrt(Dx ^ 2 + Dy ^ 2)
 
     End Function
     Public Overrides Function ToString() As String
-        Return CStr(X) + "," + CStr(Y)
+        Return X.ToString(System.Globalization.CultureInfo.InvariantCulture) + "," + Y.ToString(System.Globalization.CultureInfo.InvariantCulture)
     End Function
     ''' <summary>
     ''' Val returns 0 for non-numeric text and always reads "." as the decimal point. Fewer than two
@@ -331,7 +331,7 @@ Public Class MapPoint
         lon_diff = degrees_to_radians(X - Point.X)
         ' Spherical law of cosines. The central angle in degrees is scaled by 69.046764 miles per
         ' degree.
-        Return (69.046764 * radians_to_degrees(Math.Acos((Math.Sin(lat1) * Math.Sin(lat2)) + (Math.Cos(lat1) * Math.Cos(lat2) * Math.Cos(lon_diff)))))
+        Return (69.046764 * radians_to_degrees(Math.Acos(Math.Min(1.0, Math.Max(-1.0, (Math.Sin(lat1) * Math.Sin(lat2)) + (Math.Cos(lat1) * Math.Cos(lat2) * Math.Cos(lon_diff)))))))
     End Function
 
     Public Function CoordsGreatCircleMoveNS(ByVal milesN As Double) As MapPoint
