@@ -33,6 +33,7 @@ Public Class MapShape
             Next
         Next
         'now loop over the list and look for intersects
+        If lines Is Nothing Then Return False
         Dim pt As MapPoint
         For i As Integer = 0 To lines.Length - 2
             For j As Integer = i + 1 To lines.Length - 1
@@ -90,18 +91,19 @@ Public Class MapShape
     ''' <summary>
     ''' Writes "x,y,x,y" per part and joins parts with ":". For example, parts (1,2),(3,4) and (5,6)
     ''' give "1,2,3,4:5,6". Substring(1) strips the leading separator. Numbers are written in the
-    ''' current culture, which must not use a comma as its decimal separator, since the comma splits
-    ''' fields.
+    ''' invariant culture, so a decimal comma never splits fields.
     ''' </summary>
     Public Overrides Function ToString() As String
         Dim re As New Text.StringBuilder
         For Each mp As MapPoints In Parts.Part
             Dim sb As New Text.StringBuilder
             For Each pt As MapPoint In mp.Points
-                sb.Append("," & pt.X & "," & pt.Y)
+                sb.Append("," & pt.ToString)
             Next
-            re.Append(":" & sb.ToString.Substring(1))
+            If sb.Length > 0 Then sb.Remove(0, 1)
+            re.Append(":" & sb.ToString)
         Next
+        If re.Length = 0 Then Return ""
         Return re.ToString.Substring(1)
     End Function
     ''' <summary>
@@ -115,7 +117,7 @@ Public Class MapShape
             m = New MapPoints
             Dim p() As String = part.Split(","c)
             For j As Integer = 0 To p.Length - 1 Step 2
-                m.Add(New MapPoint(CDbl(p(j)), CDbl(p(j + 1)), ""))
+                m.Add(New MapPoint(Double.Parse(p(j), System.Globalization.CultureInfo.InvariantCulture), Double.Parse(p(j + 1), System.Globalization.CultureInfo.InvariantCulture), ""))
             Next
             Parts.Add(m)
         Next
@@ -343,7 +345,7 @@ Public Class MapShape
         Dim re As New MapPoints
         Dim mp As MapPoint
         For Each line As MapLineSegment In Parts.ToLineSegments(False)
-            For Each lineseg As MapLineSegment In Polygon.Parts.ToLineSegments(False)
+            For Each lineseg As MapLineSegment In Polygon.Parts.ToLineSegments(Polygon.ClosePoly)
                 mp = line.IntersectsLineAt(lineseg)
                 If mp IsNot Nothing Then
                     re.Add(mp)
