@@ -370,7 +370,8 @@ Namespace PolyMap
 
 #Region "      ToString() As String"
     Public Overrides Function ToString() As String
-      Return CStr(Point1.X) & "," & CStr(Point1.Y) & "," & CStr(Point2.X) & "," & CStr(Point2.Y)
+      Dim ic As System.Globalization.CultureInfo = System.Globalization.CultureInfo.InvariantCulture
+      Return Point1.X.ToString("R", ic) & "," & Point1.Y.ToString("R", ic) & "," & Point2.X.ToString("R", ic) & "," & Point2.Y.ToString("R", ic)
     End Function
 #End Region
 
@@ -414,9 +415,9 @@ Namespace PolyMap
 #Region " OverLap(ByVal Line2 As MapLine) "
     Public Function OverLap(ByVal Line2 As MapLineSegment) As MapPoint()
 
-      ' The array has three slots (upper bound 2). Unfilled slots stay Nothing, so callers must
+      ' The array has four slots (upper bound 3). Unfilled slots stay Nothing, so callers must
       ' check each entry.
-      Dim ips(2) As MapPoint
+      Dim ips(3) As MapPoint
       Dim idx As Integer = 0
 
       ' Only the X ranges are compared here (the Y ranges for a vertical segment); collinearity is
@@ -833,7 +834,8 @@ Namespace PolyMap
     End Function
 
     Public Overrides Function ToString() As String
-      Return CStr(Top) & "," & CStr(Bottom) & "," & CStr(Left) & "," & CStr(Right)
+      Dim ic As System.Globalization.CultureInfo = System.Globalization.CultureInfo.InvariantCulture
+      Return Top.ToString("R", ic) & "," & Bottom.ToString("R", ic) & "," & Left.ToString("R", ic) & "," & Right.ToString("R", ic)
     End Function
 
     Public Sub FromString(ByVal s As String)
