@@ -30,7 +30,7 @@ Public Class interp_engine
 
     Public Function print() As String
         'prints the current data structure
-        ie0.print()
+        Return ie0.print()
     End Function
 
     Public Function eval(ByRef sf As MapLayerReaderForwardFast, ByVal row As Integer) As Boolean
