@@ -91,7 +91,7 @@ Public Class interp_engine0
         logical_op = IE_logical_op.op_not
         left = New interp_engine0
         q.Dequeue()
-        left.parse(q)
+        If Not left.parse(q) Then Return False
         Return True
       Case token.tokentype.term
         logical_op = IE_logical_op.op_term
@@ -397,7 +397,7 @@ Public Class interp_engine0
     ElseIf c1 = "=" Then
       rop = ie_relop.EQ
     ElseIf c1 = "<" Then
-      If i = s.Length Then
+      If i + 1 = s.Length Then
         rop = ie_relop.LT
       Else
         Dim c2 As String = s.Substring(i + 1, 1)
@@ -410,7 +410,7 @@ Public Class interp_engine0
         End If
       End If
     ElseIf c1 = ">" Then
-      If i < s.Length AndAlso s.Substring(i + 1, 1) = "=" Then
+      If i + 1 < s.Length AndAlso s.Substring(i + 1, 1) = "=" Then
         rop = ie_relop.GE : i += 1
       Else
         rop = ie_relop.GT
