@@ -118,11 +118,12 @@ Public Class QuickSketchItem_Text
 
         If Not ((nMaxX <> nMinX) And (nMaxY <> nMinY)) Then
             G.DrawString(Me.m_Text, font, brush, Me.m_ptStart.X, Me.m_ptStart.Y)
+        Else
+            G.DrawString(Me.m_Text, font, brush, New RectangleF(nMinX, nMinY, nMaxX - nMinX, nMaxY - nMinY))
         End If
 
-        G.FillEllipse(brush, New Rectangle(nMinX, nMinY, nMaxX - nMinX, nMaxY - nMinY))
-
         brush.Dispose()
+        font.Dispose()
     End Sub
 
 End Class
