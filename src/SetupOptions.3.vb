@@ -449,11 +449,11 @@ Partial Public Class SetupOptions
         Next
         ' Each colour is stored as a Color.ToArgb integer. For example, Color.Red is stored as
         ' -65536 (&HFFFF0000).
-        nmath_EMER = Integer.Parse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_EMER_COLOR))
-        nmath_RUSH = Integer.Parse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_RUSH_COLOR))
-        nmath_SHRT = Integer.Parse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_SHRT_COLOR))
-        nmath_DUE = Integer.Parse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_DUE_COLOR))
-        nmath_MEET = Integer.Parse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_MEET_COLOR))
+        Integer.TryParse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_EMER_COLOR), nmath_EMER)
+        Integer.TryParse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_RUSH_COLOR), nmath_RUSH)
+        Integer.TryParse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_SHRT_COLOR), nmath_SHRT)
+        Integer.TryParse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_DUE_COLOR), nmath_DUE)
+        Integer.TryParse(m_AppData.USER_OPTION_GET(UserOptionEnum.HIGHLIGHT_MEET_COLOR), nmath_MEET)
         Try
             ' Matching is by ARGB value, so when two named colours share a value (Aqua and Cyan,
             ' Fuchsia and Magenta) the one earlier in the list is selected. With no match the
