@@ -39,6 +39,11 @@ Public Class StartupForm
     Private Sub StartupFormThread_OnStarted() _
         Handles m_RefreshAppThread.Started
 
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New Action(AddressOf StartupFormThread_OnStarted))
+            Return
+        End If
+
         ' SET THE STATUS TO SAY CONNECTED TO SERVER
         labelStatus.Text = "Connecting ..."
 
@@ -46,6 +51,11 @@ Public Class StartupForm
 
     Private Sub StartupFormThread_OnStopped(ByVal bSuccess As Boolean) _
         Handles m_RefreshAppThread.Stopped
+
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New Action(Of Boolean)(AddressOf StartupFormThread_OnStopped), bSuccess)
+            Return
+        End If
 
         m_bSuccess = bSuccess
         m_szLastError = m_RefreshAppThread.GetLastError()
@@ -55,6 +65,11 @@ Public Class StartupForm
 
     Private Sub StartupFormThread_OnStatusUpdate(ByVal szStatus As String) _
         Handles m_RefreshAppThread.StatusUpdate
+
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New Action(Of String)(AddressOf StartupFormThread_OnStatusUpdate), szStatus)
+            Return
+        End If
 
         labelStatus.Text = szStatus
 
