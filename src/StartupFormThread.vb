@@ -264,7 +264,7 @@ Public Class StartupFormThread
     ''' <summary>
     ''' Caches one county-shape file per state for centers where both the center and the customer
     ''' use mapping. For example, folder "X" and state "TX" give "X\CPCACHE_TX.tmp". An existing
-    ''' file is never refreshed here. Only an "ERR" reply returns False; a failed file write sets
+    ''' file is never refreshed here. Only a missing or "ERR" reply returns False; a failed file write sets
     ''' the error text but still returns True.
     ''' </summary>
     Private Function LOAD_COUNTY_MAPS() As Boolean
@@ -290,7 +290,7 @@ Public Class StartupFormThread
                             Dim szCountyCoords As String = String.Format("qmcmd;searchshapes;{0};all;counties;st:co:name;;False", TCenter.m_state)
 
                             szCountyCoords = .LANLETRA_GetCommand(szCountyCoords)
-                            If szCountyCoords.StartsWith("ERR") Then
+                            If szCountyCoords Is Nothing OrElse szCountyCoords.StartsWith("ERR") Then
                                 .m_szLastError = String.Format("Failed to load County map for {0}", TCenter.m_state)
                                 bResult = False
                                 GoTo DONE
