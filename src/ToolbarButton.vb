@@ -41,7 +41,7 @@ Public Class ToolbarButton
 
 		Dim g As Graphics = pevent.Graphics
 
-		Dim clip As RectangleF = g.ClipBounds
+		Dim clip As RectangleF = ClientRectangle
 		Dim rectF As New RectangleF(clip.X, clip.Y, clip.Width, clip.Height)
 
 		Dim layoutRectangle As RectangleF = rectF
@@ -74,7 +74,7 @@ Public Class ToolbarButton
 		g.FillRectangle(backBrush, clip)
 
 		If m_bMouseOver Then
-			Dim ClipRect As Rectangle = pevent.ClipRectangle
+			Dim ClipRect As Rectangle = ClientRectangle
 			rectF = New RectangleF(CSng(ClipRect.X + 1), CSng(ClipRect.Y + 1), CSng(ClipRect.Width - 2), CSng(ClipRect.Height - 3))
 			Dim path As GraphicsPath = GetRoundedRect(rectF, 8)
 
@@ -89,6 +89,7 @@ Public Class ToolbarButton
 		foreBrush.Dispose()
 		topFadeBrush.Dispose()
 		topFadePen.Dispose()
+		stringFormat.Dispose()
 
 	End Sub
 
