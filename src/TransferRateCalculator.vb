@@ -87,11 +87,11 @@ Public Class TransferRateCalculator
 
     Public Function GetElapsedTimeString() As String
         Dim t As TimeSpan = Me.GetElapsedTime
-        Return String.Format("{0:D2}:{1:D2}:{2:D2}", t.Hours, t.Minutes, t.Seconds)
+        Return String.Format("{0:D2}:{1:D2}:{2:D2}", t.Days * 24 + t.Hours, t.Minutes, t.Seconds)
     End Function
 
     Public Function GetRemainingTimeString() As String
         Dim t As TimeSpan = Me.GetRemainingTime
-        Return String.Format("{0:D2}:{1:D2}:{2:D2}", t.Hours, t.Minutes, t.Seconds)
+        Return String.Format("{0:D2}:{1:D2}:{2:D2}", t.Days * 24 + t.Hours, t.Minutes, t.Seconds)
     End Function
 End Class
