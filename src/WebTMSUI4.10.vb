@@ -162,14 +162,19 @@ Partial Public Class WebTMSUI4
 
     ''' <summary>
     ''' Shows or hides the emergency button and its alert, based on the user's options. When alerts
-    ''' are off, or no emergency exists at all, it returns before touching either, so both keep
-    ''' whatever state they had.
+    ''' are off, it returns before touching either, so both keep whatever state they had. When no
+    ''' emergency exists at all, both are hidden.
     ''' </summary>
     Private Sub Refresh_EMER_ALERT()
         ' Options are strings and only "1" turns a setting on, so an empty or unset option reads
         ' as off.
         If m_AppData.USER_OPTION_GET(UserOptionEnum.ALERT_EMER_ENABLED) <> "1" Then Exit Sub
-        If m_EMER_TID.HasEmergency() = False Then Exit Sub
+        If m_EMER_TID.HasEmergency() = False Then
+            Tool_EMERGENCY.Enabled = False
+            Tool_EMERGENCY.Visible = False
+            m_EMER_ALERT.Enabled = False
+            Exit Sub
+        End If
 
         'EMER is enabled and there are emergencies
         Dim bAlertIR As Boolean = False
