@@ -384,6 +384,7 @@ Partial Public Class WebTMSUI4
 			m_bHoldAutoRefresh = True
 			Form_POP.ShowDialog(Me)
 			m_bHoldAutoRefresh = False
+			Form_POP.Dispose()
 			LIST_IR_RESP = m_AppData.m_OFFLINE_RESPONSE_QUEUE.GET_RESP_LIST()
 			' Removals are collected and made after the loop, so the queue does not change while
 			' its list is enumerated.
@@ -469,6 +470,7 @@ Partial Public Class WebTMSUI4
 		m_bHoldAutoRefresh = True
 		FORM_GET_DATA.ShowDialog(Me)
 		m_bHoldAutoRefresh = False
+		FORM_GET_DATA.Dispose()
 
 		' On failure the previous search results are kept.
 		If Not FORM_GET_DATA.m_bSuccess Then
