@@ -75,6 +75,7 @@ Partial Public Class WebTMSUI4
 
             ListView_AL.Columns.Clear()
             For Each szColumn_Number In columns
+                If szColumn_Number.Length = 0 Then Continue For
 
                 Dim CFG_TKT_COL As CTM_Ticket_Columns = m_AppData.GET_TICKET_COLUMN(Integer.Parse(szColumn_Number))
                 If CFG_TKT_COL IsNot Nothing Then
@@ -423,6 +424,7 @@ Partial Public Class WebTMSUI4
             FGD.Dispose()
 
             If bSuccess = False Then
+                FGDTP.Dispose()
                 MsgBox("Load Ticket Failed", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation)
                 Me.UpdateUI()
                 Exit Sub
@@ -439,6 +441,7 @@ Partial Public Class WebTMSUI4
             ' is held only here.
             DS_Ticket = CType(FGDTP.m_SQLDS_COMMANDS_RESULTS(0), DataSet)
             FGDTP.m_SQLDS_COMMANDS_RESULTS.Clear()
+            FGDTP.Dispose()
 
             ' When the ticket is on the clipboard, its dataset is updated with the fresh data and
             ' passed to the viewer. It must not be disposed here.
@@ -572,9 +575,8 @@ Partial Public Class WebTMSUI4
         Dim D1 As New DateTime(SELECTED_YEAR, SELECTED_MONTH, 1)
         Dim D2 As New DateTime(YEAR2, MONTH2, 1)
 
-        ' The bounds are sent as text in the current culture's general short date-time format
-        ' ("g").
-        Dim strCMD As String = String.Format("EXEC WTM_GET_EOD_Audit_View {0},'{1}','{2}'", m_AppData.CID, D1.ToString("g"), D2.ToString("g"))
+        ' The bounds are sent as text in the culture-independent sortable ("s") format.
+        Dim strCMD As String = String.Format("EXEC WTM_GET_EOD_Audit_View {0},'{1}','{2}'", m_AppData.CID, D1.ToString("s", System.Globalization.CultureInfo.InvariantCulture), D2.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         Dim FGDTP As New FormGetDataThreadParam()
         FGDTP.m_AppData = m_AppData
         FGDTP.m_bAsBulk = False
