@@ -158,6 +158,7 @@ Partial Public Class WebTMSUI4
       ' dialog closes.
       frm.ShowDialog(Me)
       szMapResult = PARAM.m_szQuickMapZoomResult
+      frm.Dispose()
     Else 'foreground zoom
       szMapResult = m_AppData.LANLETRA_QuickMapZoom(szState, szCounty, dblLatitude, dblLongitude, szAltitude, theMap, theMapCoords)
     End If
@@ -493,6 +494,9 @@ Partial Public Class WebTMSUI4
 
     'OK, Let's Draw:
     If Not m_MAP_CountyGrids Is Nothing Then
+      For Each gp As MapPoly In m_MAP_CountyGrids.Values
+        gp.Pen.Dispose()
+      Next
       m_MAP_CountyGrids.Clear()
       m_MAP_CountyGrids = Nothing
     End If
