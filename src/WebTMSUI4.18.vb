@@ -665,6 +665,7 @@ Partial Public Class WebTMSUI4
             dlg.m_TicketData = ARR_TICKETS
             dlg.m_szSource = szSource
             dlg.ShowDialog(Me)
+            dlg.Dispose()
         End If
 
         m_bHoldAutoRefresh = False
