@@ -692,10 +692,10 @@ Partial Public Class WebTMSUI4
             If nHeight < 2 Then   '<-- ALL TICKS SET TO A MIN OF 2 PIXELS
               nHeight = 2
             End If
-            ' The x offset is the bucket index in pixels, so the plot always spans 720 pixels from
-            ' RECT.Left, whatever RECT.Width is.
-            pt1 = New Point(RECT.Left + i, RECT.Bottom)
-            pt2 = New Point(RECT.Left + i, RECT.Bottom - nHeight)
+            ' The x offset scales the bucket index to RECT.Width, so the plot spans the rectangle
+            ' from RECT.Left.
+            pt1 = New Point(RECT.Left + CInt(RECT.Width * i / 720.0), RECT.Bottom)
+            pt2 = New Point(RECT.Left + CInt(RECT.Width * i / 720.0), RECT.Bottom - nHeight)
             G.DrawLine(pd, pt1, pt2)
           End If
         Next
@@ -705,6 +705,9 @@ Partial Public Class WebTMSUI4
     Catch ex As Exception
       Return
     Finally
+      If br IsNot Nothing Then br.Dispose()
+      If pb IsNot Nothing Then pb.Dispose()
+      If pd IsNot Nothing Then pd.Dispose()
     End Try
 
   End Sub
