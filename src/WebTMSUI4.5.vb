@@ -318,7 +318,9 @@ Partial Public Class WebTMSUI4
 
             End Select
 
-        ElseIf e.KeyCode = Keys.ShiftKey AndAlso e.KeyValue = Keys.ShiftKey AndAlso e.Control = False AndAlso e.Alt = False Then
+        End If
+
+        If e.KeyCode = Keys.ShiftKey AndAlso e.KeyValue = Keys.ShiftKey AndAlso e.Control = False AndAlso e.Alt = False Then
             m_bShiftKeyDown = True
         End If
     End Sub
