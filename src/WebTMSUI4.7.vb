@@ -182,6 +182,8 @@ Partial Public Class WebTMSUI4
             ' time.
             System.Threading.Thread.Sleep(1500)
         Catch ex As System.Exception
+            Me.Cursor = b4
+            MsgBox(String.Format("Unable to open the report page.{0}{0}{1}", vbCrLf, ex.Message), MsgBoxStyle.Exclamation)
         Finally
             Me.Cursor = b4
         End Try
