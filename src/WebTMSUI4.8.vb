@@ -486,6 +486,7 @@ Partial Public Class WebTMSUI4
 
         If (DS_CUSTOMER_OPTIONS Is Nothing) Then
             MsgBox("Error Loading WebTMS Options", MsgBoxStyle.Exclamation)
+            PARAM.Dispose()
             Return
         End If
 
@@ -583,7 +584,7 @@ Partial Public Class WebTMSUI4
         m_bHoldAutoRefresh = True
         FormPR.ShowDialog(Me)
         m_bHoldAutoRefresh = False
-        FormPR.Dispose() : PARAM.Dispose()
+        FormPR.Dispose() : PARAM.Dispose() : FormGD.Dispose()
     End Sub
 
 #End Region
