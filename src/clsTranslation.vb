@@ -33,8 +33,8 @@ Public Class clsTranslation
         'Converts latitude into UTM subzone letter
         'See http://en.wikipedia.org/wiki/Universal_Transverse_Mercator_coordinate_system
         Dim subzone As Integer
-        subzone = CInt(latitude) \ 8
-        If latitude < 0 Then subzone -= 1
+        subzone = CInt(Fix(latitude / 8))
+        If latitude < 0 AndAlso subzone * 8 <> latitude Then subzone -= 1
         Return "  CDEFGHJKLMNPQRSTUVWXX".Substring(subzone + 12, 1)
     End Function
 
@@ -86,8 +86,8 @@ Public Class clsTranslation
             zone = forcezone
         End If
         Dim sz As Integer
-        sz = CInt(latitude) \ 8
-        If latitude < 0 Then sz -= 1
+        sz = CInt(Fix(latitude / 8))
+        If latitude < 0 AndAlso sz * 8 <> latitude Then sz -= 1
         subzone = "  CDEFGHJKLMNPQRSTUVWXX".Substring(sz + 12, 1)
 
         'use ellipsoid model for WGS-84
@@ -142,14 +142,14 @@ Public Class clsTranslation
         A6 = A4 * A2
 
         'Calculate the Northing
-        northing = 0.9996 * (Mzero - phiNaught + nu2 * Math.Tan(phi) * (A2 / 2 + _
+        northing = 0.9996 * (Mzero + nu2 * Math.Tan(phi) * (A2 / 2 + _
                 (5 - Tan2Phi + 9 * Eta2 + 4 * Eta2 * Eta2) * A4 / 24 + _
                 (61 - 58 * Tan2Phi + Tan2Phi * Tan2Phi + 600 * Eta2 - 330 * eprime) * A6 / 720))
 
 
         'Calculate the Easting, then add the false easting of 500000 meters
         easting = 0.9996 * nu2 * (LambdaDiff + (1.0 - Tan2Phi + Eta2) * A3 / 6 + _
-                (5 - 18 * Tan2Phi + Tan2Phi * Tan2Phi + 72 * Eta2 - 38 * eprime) * A5 / 120)
+                (5 - 18 * Tan2Phi + Tan2Phi * Tan2Phi + 72 * Eta2 - 58 * eprime) * A5 / 120)
         falseNorthing = northing
         falseEasting = easting + 500000.0
     End Sub
