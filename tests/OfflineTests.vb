@@ -73,6 +73,17 @@ Public Class OfflineTests
         Assert.Equal(New Object() {7, "A0001-000", "EXGAS01", "20", "locator1", "Ray O'Post", "gate #4", "Site Visit", 12, 3, New DateTime(2024, 3, 5, 14, 7, 0), False},
                      New Object() {R.TID, R.TicketNumber, R.MemberCode, R.m_szResponseCode, R.m_szLocator, R.m_szContacted, R.m_szRemarks, R.m_szWorkDoneType, R.m_nWorkDoneFeet, R.m_nWorkDoneCount, R.m_dtDateLocated, R.m_bPOSTED})
         Assert.Equal(2, CType(L.GET_RESP_LIST()(0), COfflineResponse).Response_ID)
+
+        ' A row that can't be read is left out; the rows after it still load.
+        Dim db As New CAccessDB(COfflineResponseQueue.RESP_QUEUE_FILENAME_MDB(A))
+        Assert.True(db.Open())
+        db.EXEC("DELETE FROM [Responses] WHERE [resp_id] = 1")
+        db.EXEC("INSERT INTO [Responses] ( [tid], [resp_id] ) VALUES ( 7, 3 )")
+        db.EXEC(R.SQL_INSERT())
+        Assert.True(db.Close())
+        L = COfflineResponseQueue.LOAD_RESP_QUEUE_MDB(A)
+        Assert.Equal(2, L.Count)
+        Assert.Equal("20", L.GET_RESPONSE(1).m_szResponseCode)
     End Sub
 
     ' Logged in offline from the snapshot written at exit, the user queues responses; going online

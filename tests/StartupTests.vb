@@ -196,6 +196,8 @@ Public Class StartupTests
         Dim szNewer As String = New Version(v.Major, v.Minor, v.Build, v.Revision + 1).ToString()
         Dim A As New AppData()
         A.m_STARTUP_INFO = New WebTMS_StartupInfo()
+        ' No version from the server: no live update.
+        Assert.False(A.UpdatedVersion)
 
         A.m_STARTUP_INFO.ApplicationVersionOnServer = v.ToString()
         Assert.False(A.UpdatedVersion)
