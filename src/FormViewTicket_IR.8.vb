@@ -136,8 +136,9 @@ Partial Public Class FormViewTicket_IR
                 m_Highlighted.Add(L)
                 m_FlashLn.Reset()
                 m_FlashPt.Reset()
+                m_FlashPoly.Reset()
                 ' Pixel positions come from m_MapCoords, so the path is built after the zoom call
-                ' that is given it. Resetting both paths first means only this line flashes.
+                ' that is given it. Resetting all three paths first means only this line flashes.
                 m_FlashLn.AddLines(L.ToMapPoints.ToPixPointF(m_MapCoords))
 
                 ' The highlight runs on its own thread and reads the flash paths filled just
@@ -525,6 +526,7 @@ Partial Public Class FormViewTicket_IR
 
         m_FlashLn.Reset()
         m_FlashPt.Reset()
+        m_FlashPoly.Reset()
         ' An 8 by 8 circle centred on the point, since each offset is half the size.
         m_FlashPt.AddEllipse(P.ToPixPointF(m_MapCoords).X - 4, P.ToPixPointF(m_MapCoords).Y - 4, 8, 8)
 
@@ -550,6 +552,7 @@ Partial Public Class FormViewTicket_IR
         m_Highlighted.Add(L)
         m_FlashLn.Reset()
         m_FlashPt.Reset()
+        m_FlashPoly.Reset()
         m_FlashLn.AddLines(L.ToMapPoints.ToPixPointF(m_MapCoords))
 
         Dim t As New Threading.Thread(AddressOf MAP_HELPER_HighLight)
