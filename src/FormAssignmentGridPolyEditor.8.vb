@@ -149,7 +149,9 @@ Partial Public Class FormAssignmentGridPolyEditor
                     For i = 1 To m_Distances.Count - 1
                         Dim ptP1 As Point = m_Distances.Item(i)
                         Dim ptP2 As Point = m_Distances.Item(i + 1)
-                        m_pGRAPHICS.DrawLine(New Pen(Color.Yellow, 3), ptP1, ptP2)
+                        Using penSegment As New Pen(Color.Yellow, 3)
+                            m_pGRAPHICS.DrawLine(penSegment, ptP1, ptP2)
+                        End Using
                     Next i
                 End If
             End If
