@@ -55,6 +55,9 @@ Public Class TicketViewTests
             Assert.Equal(rows("Ticket_AutoAssign_Reports")(0)("report_text"), auto.Text)
             Assert.Equal(rows("Ticket_History").Count, Ctl(Of ListView)(F, "ListViewHistory").Items.Count)
             Assert.Equal(rows("Ticket_Responses").Count, Ctl(Of ListView)(F, "ListViewResponses").Items.Count)
+            ' A response not yet made (no response date) shows a blank date.
+            Reveal(Ctl(Of ListView)(F, "ListViewResponses")).Items(0).Selected = True
+            Assert.Equal("", Ctl(Of Label)(F, "Label_SR_ResponseDate").Text)
             Assert.Equal(rows("Ticket_Attachments").Count, Ctl(Of ListView)(F, "ListViewAttachments").Items.Count)
             Assert.Equal(rows("Ticket_Notes").Count, Ctl(Of ListView)(F, "ListViewNotes").Items.Count)
         End Using
