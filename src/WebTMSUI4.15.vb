@@ -638,9 +638,9 @@ Partial Public Class WebTMSUI4
         ' dtFrom.
         Dim dtTo As DateTime = dtFrom.Subtract(New TimeSpan(90, 1, 0, 0))
 
-        ' Single quotes in the username are doubled to fit the N'' literal. The "g" format follows
-        ' the current culture and keeps minutes but drops seconds.
-        Dim szSQL As String = String.Format("EXEC WTM_GET_ReportList N'{0}','{1}','{2}'", m_AppData.ServerUsername.Replace("'", "''"), dtTo.ToString("g"), dtFrom.ToString("g"))
+        ' Single quotes in the username are doubled to fit the N'' literal. The dates go in the
+        ' culture-independent sortable ("s") format.
+        Dim szSQL As String = String.Format("EXEC WTM_GET_ReportList N'{0}','{1}','{2}'", m_AppData.ServerUsername.Replace("'", "''"), dtTo.ToString("s", System.Globalization.CultureInfo.InvariantCulture), dtFrom.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
 
         Dim XPARAM As New FormGetDataThreadParam
         XPARAM.m_AppData = m_AppData
