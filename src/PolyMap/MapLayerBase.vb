@@ -225,7 +225,7 @@ Public Class MapLayerBase
         If shapetype = shapetypes.point Then
             left = br.ReadDouble() : bot = br.ReadDouble()
             right = left : top = bot
-            shapestring = left & "," & bot
+            shapestring = New MapPoint(left, bot).ToString
         ElseIf shapetype <> shapetypes.null Then
             left = br.ReadDouble() : bot = br.ReadDouble() : right = br.ReadDouble() : top = br.ReadDouble()
             Dim nparts As Integer = 1
@@ -242,7 +242,7 @@ Public Class MapLayerBase
                 If i > 0 Then sb.Append(":")
                 For j As Integer = starts(i) To starts(i + 1) - 1
                     If j > starts(i) Then sb.Append(",")
-                    sb.Append(br.ReadDouble() & "," & br.ReadDouble())
+                    sb.Append(New MapPoint(br.ReadDouble(), br.ReadDouble()).ToString)
                 Next
             Next
             shapestring = sb.ToString
