@@ -112,6 +112,12 @@ Public Class MainWindowTests
             Assert.Equal(Loaded, Lists.Select(Function(n) Lv(UI, n).Items.Count).ToArray())
             Assert.Equal(String.Format("{0} Tickets", Loaded(1)), Field(Of Label)(UI, "Label_Tickets_AL").Text)
             Assert.Equal("Ready", Field(Of StatusBarPanel)(UI, "Panel_Status").Text)
+
+            ' A changed AL column list with a trailing comma is rebuilt without the empty entry.
+            UI.m_AppData.USER_OPTION_SET(UserOptionEnum.COLUMNS_AL, "1,2,3,4,5,6,8,9,10,")
+            Field(Of MenuItem)(UI, "Toolbar_Tool_Refresh").PerformClick()
+            Assert.Equal(9, Lv(UI, "ListView_AL").Columns.Count)
+            Assert.Equal(Loaded(1), Lv(UI, "ListView_AL").Items.Count)
         Finally
             CloseUI(UI)
         End Try
