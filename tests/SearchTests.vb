@@ -36,6 +36,7 @@ Public Class SearchTests
                                               Click(F, "btnSearch")
                                           End Sub))
             Assert.Equal(New String() {"A000100004-000", "A000100004-001"}, L.Items.Cast(Of ListViewItem).Select(Function(I) I.Text).ToArray())
+            Assert.Equal(New String() {"Ticket", "Ticket", "Received", "Due", "Type", "Priority", "Place", "Street", "Address"}, L.Columns.Cast(Of ColumnHeader).Select(Function(C) C.Text).ToArray())
 
             Run(Sub() ClickTool(UI, "Toolbar_Tool_TicketSearch"),
                 [On](Of FormTicketSearch)(Sub(F)
@@ -136,6 +137,8 @@ Public Class SearchTests
         Assert.Equal("Ticket          Type     " & vbCrLf & "--------------  ---------" & vbCrLf & "A000100001-000  EMERGENCY" & vbCrLf & "A000100002-000  NORMAL   " & vbCrLf, copy("RadioButtonText", True, False))
         Assert.Equal("""A000100002-000"",""NORMAL""" & vbCrLf, copy("RadioButtonCSV", False, True))
         Assert.Equal("""Ticket""" & vbTab & """Type""" & vbTab & vbCrLf & vbCrLf & """A000100001-000""" & vbTab & """EMERGENCY""" & vbTab & vbCr & """A000100002-000""" & vbTab & """NORMAL""" & vbTab & vbCr, copy("RadioButtonExcel", True, False))
+        L.Items(1).SubItems(1).Text = "NORMAL ""B"""
+        Assert.Equal("""Ticket"",""Type""" & vbCrLf & """A000100002-000"",""NORMAL """"B""""""" & vbCrLf, copy("RadioButtonCSV", True, True))
         File.Delete(szFile)
         owner.Dispose()
     End Sub
