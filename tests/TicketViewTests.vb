@@ -167,6 +167,22 @@ Public Class TicketViewTests
         Dim stored = Query(A, "SELECT [filename], [comment], [length] FROM [Ticket_Attachments] WHERE [tid] = 2 ORDER BY [id]").Rows
         Assert.Equal({"photo.png", "Front yard"}, {stored(1)("filename"), stored(1)("comment")})
         Assert.Equal("Gas line", stored(2)("filename"))
+
+        ' A queued file whose length has changed since is not sent: the window stays open and says so.
+        Dim FI As New FileInfo(szFile)
+        Assert.True(A.QueueFileAttachment(FI, New CTicket_Attachments With {.m_cid = A.CID, .m_tid = 2, .m_ticket = "A000100002", .m_revision = "000", .m_account = "admin",
+            .m_queued = Now, .m_client_filename = FI.Name, .m_filename = "Changed", .m_filetype = ".png", .m_mimetype = "image/png", .m_length = CInt(FI.Length), .m_attachment_type = "FILE"}), A.m_szLastError)
+        File.AppendAllText(CType(A.QueueFileAttachment_GetQ()(0), CTicket_Attachments).m_szLOCAL_FileQ_bin, "x")
+        Using U As New FormQueueAttachmentsUpload With {.m_AppData = A}
+            Run(Sub() U.ShowDialog(),
+                [On](Of FormQueueAttachmentsUpload)(Sub(D)
+                                                        Dim until As DateTime = DateTime.Now.AddSeconds(10)
+                                                        While Ctl(Of Button)(D, "btnCancel").Text <> "&Close" AndAlso DateTime.Now < until : Application.DoEvents() : End While
+                                                        Assert.Equal({"FAILED: photo.png", "    Error: File length mismatch."}, Ctl(Of ListView)(D, "ListViewLog").Items.Cast(Of ListViewItem).Select(Function(I) I.Text).ToArray())
+                                                        Click(D, "btnCancel")
+                                                    End Sub))
+        End Using
+        Assert.Equal(1, A.QueueFileAttachment_GetQ().Count)
     End Sub
 
     ' Job 15: a user button posts its response code for this ticket through FormPostResponse and the
