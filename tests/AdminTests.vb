@@ -259,6 +259,9 @@ Public Class AdminTests
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
             Dim A As AppData = UI.m_AppData
+            ' User map layers are off here, so a stored layer folder missing on this computer doesn't stop the save.
+            A.CUSTOMER_OPTION_SET(CustomerOptionEnum.USER_MAP_LAYERS_ENABLED, "1")
+            A.CUSTOMER_OPTION_SET(CustomerOptionEnum.USER_MAP_LAYERS_FOLDER, Path.Combine(Path.GetTempPath(), "webtms-missing-" & Guid.NewGuid().ToString("N")))
             Run(Sub() ClickTask(UI, "Task_ADMIN_Options"),
                 [On](Of FormCustomerOptions)(Sub(F) Click(F, "btnEMAIL_Add")),
                 [On](Of FormCustomerEmailSupplemental)(Sub(F)
