@@ -185,6 +185,45 @@ Public Class TicketViewTests
         Assert.Equal(1, A.QueueFileAttachment_GetQ().Count)
     End Sub
 
+    ' Job 50: the sketch's Text tool asks for its text; each click then places it once, and after
+    ' Cancel in the prompt a click places no text.
+    <Fact>
+    Public Sub SketchTextToolPlacesTextOncePerClick()
+        Dim clickPicture = Sub(F As FormQuickSketch)
+                               Dim P As PictureBox = Ctl(Of PictureBox)(F, "PictureBox1")
+                               GetType(Control).GetMethod("OnMouseDown", NonPublic).Invoke(P, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0)})
+                               GetType(Control).GetMethod("OnMouseUp", NonPublic).Invoke(P, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 20, 20, 0)})
+                               GetType(Control).GetMethod("OnClick", NonPublic).Invoke(P, New Object() {EventArgs.Empty})
+                           End Sub
+        Dim pick = Sub(F As FormQuickSketch, szTool As String)
+                       Dim C As ComboBox = Ctl(Of ComboBox)(F, "ComboBoxTool")
+                       C.SelectedItem = C.Items.Cast(Of Object).First(Function(o) o.ToString() = szTool)
+                   End Sub
+        Dim prompt = Function(szButton As String) New [Step] With {.FormType = "Form", .Act = Sub(F)
+                                                                                                 F.Controls.OfType(Of TextBox).First().Text = "GAS"
+                                                                                                 F.Controls.OfType(Of Button).First(Function(B) B.Text = szButton).PerformClick()
+                                                                                             End Sub}
+        Dim counts As New List(Of Integer)
+        Using D As New FormQuickSketch
+            Run(Sub() D.ShowDialog(),
+                [On](Of FormQuickSketch)(Sub(F) pick(F, "Text")),
+                prompt("OK"),
+                [On](Of FormQuickSketch)(Sub(F)
+                                             clickPicture(F)
+                                             counts.Add(Field(Of ArrayList)(F, "m_History").Count)
+                                             pick(F, "Line")
+                                             pick(F, "Text")
+                                         End Sub),
+                prompt("Cancel"),
+                [On](Of FormQuickSketch)(Sub(F)
+                                             clickPicture(F)
+                                             counts.Add(Field(Of ArrayList)(F, "m_History").Count)
+                                             F.DialogResult = DialogResult.OK
+                                         End Sub))
+        End Using
+        Assert.Equal({1, 1}, counts)
+    End Sub
+
     ' Job 15: a user button posts its response code for this ticket through FormPostResponse and the
     ' view then shows the posted responses.
     <Fact>
