@@ -18,13 +18,13 @@ Partial Public Class FormViewTicket_IR : Inherits System.Windows.Forms.Form
     Private Sub SET_MAP_MODE(ByVal nMode As MapMode)
 
         'always reset the color because something may have changed it (2D label?)
-        Dim aBTNxa() As Button = {btnMAP_MODE_Bullseye, _
+        Dim arrButtons() As Button = {btnMAP_MODE_Bullseye, _
                 btnMAP_MODE_Measure, btnMAP_MODE_Move, _
                 btnMAP_MODE_InterGet, _
                 btnMAP_MODE_Near, btnMAP_MODE_Place}
-        Dim bcxt As Button
-        For Each bcxt In aBTNxa
-            bcxt.BackColor = Color.White
+        Dim theButton As Button
+        For Each theButton In arrButtons
+            theButton.BackColor = Color.White
         Next
 
         ' Only measure mode creates a Graphics. It is disposed on every mode change so that
