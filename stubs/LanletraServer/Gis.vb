@@ -272,7 +272,7 @@ Public Class Gis
             ' Widen the extent to the picture's shape (degrees of longitude are shorter by cos(lat)).
             Dim k As Double = Math.Cos((top + bottom) / 2 * Math.PI / 180)
             Dim ew As Double = (right - left) * k, ns As Double = top - bottom
-            If ew / ns < w / CDbl(h) Then
+            If ew / ns < w / h Then
                 Dim d As Double = (ns * w / h / k - (right - left)) / 2
                 left -= d : right += d
             Else
