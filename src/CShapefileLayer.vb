@@ -244,10 +244,10 @@ Public Class CShapefileLayer
             ' Style codes: 0 is a circle, 1 a triangle, 2 a square, 3 a diamond and 4 a pentagon.
             ' Any other value draws no marker. All shapes span about 10 px around the point.
             Select Case m_UserMapLayerData.m_nPointStyle
-                Case 0
+                Case PointStyle.Circle
                     G.FillEllipse(MS_BR, New Rectangle(xpix1 - 5, ypix1 - 5, 10, 10))
                     G.DrawEllipse(Pens.Black, New Rectangle(xpix1 - 5, ypix1 - 5, 10, 10))
-                Case 3
+                Case PointStyle.Diamond
                     ReDim pts(3)
                     pts(0) = New Point(xpix1, ypix1 - 5)
                     pts(1) = New Point(xpix1 + 5, ypix1)
@@ -255,7 +255,7 @@ Public Class CShapefileLayer
                     pts(3) = New Point(xpix1 - 5, ypix1)
                     G.FillPolygon(MS_BR, pts)
                     G.DrawPolygon(Pens.Black, pts)
-                Case 4
+                Case PointStyle.Pentagon
                     ReDim pts(4)
                     pts(0) = New Point(xpix1, ypix1 - 5)
                     pts(1) = New Point(xpix1 + 5, ypix1)
@@ -264,11 +264,11 @@ Public Class CShapefileLayer
                     pts(4) = New Point(xpix1 - 5, ypix1)
                     G.FillPolygon(MS_BR, pts)
                     G.DrawPolygon(Pens.Black, pts)
-                Case 2
+                Case PointStyle.Square
                     ' The 9 x 9 square starting 4 px up and left is centred on the point.
                     G.FillRectangle(MS_BR, xpix1 - 4, ypix1 - 4, 9, 9)
                     G.DrawRectangle(Pens.Black, xpix1 - 4, ypix1 - 4, 9, 9)
-                Case 1
+                Case PointStyle.Triangle
                     ReDim pts(2)
                     pts(0) = New Point(xpix1, ypix1 - 5)
                     pts(1) = New Point(xpix1 + 5, ypix1 + 4)
