@@ -185,8 +185,8 @@ Partial Public Class FormViewTicket_IR
 
         ' Table 9 must hold at least one row; its first row supplies the ticket details. Grids
         ' from table 3 are appended, not replaced.
-        MY_ROW = Me.m_DS_TicketData.Tables(9).Rows(0)
-        With Me.m_DS_TicketData.Tables(3)
+        MY_ROW = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket).Rows(0)
+        With Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Grids)
             For Each row_grids In .Rows
                 m_TICKET_GRIDS.Add(CStr(row_grids("grid")))
             Next row_grids
@@ -198,7 +198,7 @@ Partial Public Class FormViewTicket_IR
         If (szGeoGrid.Length > 0) Then
             GeoLong = CDec(MY_ROW("geo_long"))
             GeoLat = CDec(MY_ROW("geo_lat"))
-            m_Ticket_GeoLatLong = New PolyMap.MapPoint(CDbl(GeoLong), CDbl(GeoLat), "")
+            m_Ticket_GeoLatLong = New PolyMap.MapPoint(GeoLong, GeoLat, "")
         Else
             Me.Label_TicketNotGeocoded.Visible = True
         End If
@@ -295,7 +295,7 @@ Partial Public Class FormViewTicket_IR
         Dim FormGetData As FormGetData
         Dim BSuccess As Boolean
 
-        TICKET_DETAILS = Me.m_DS_TicketData.Tables(9).Rows(0)
+        TICKET_DETAILS = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket).Rows(0)
         TID = CInt(TICKET_DETAILS("tid"))
         sql_string = m_AppData.GET_VIEW_TICKET_SQL(TID, True, "")
         PARAM = New FormGetDataThreadParam
@@ -333,16 +333,16 @@ Partial Public Class FormViewTicket_IR
         Dim DT, DT_Ticket, DT_Status, DT_Grids, DT_TicketPolygon, DT_AssignPrintText, DT_TicketNotes, DT_LatestResponse, DT_TICKET_HISTORY, DT_TICKET_REVISIONS As DataTable
         Dim LI As ListViewItem
         Dim TID As Integer
-        DT_Ticket = Me.m_DS_TicketData.Tables(1)
-        DT_TICKET_HISTORY = Me.m_DS_TicketData.Tables(2)
-        DT_Grids = Me.m_DS_TicketData.Tables(3)
-        DT_TicketPolygon = Me.m_DS_TicketData.Tables(4)
-        DT_AssignPrintText = Me.m_DS_TicketData.Tables(5)
-        DT_Status = Me.m_DS_TicketData.Tables(6)
-        DT_LatestResponse = Me.m_DS_TicketData.Tables(7)
-        DT_TicketNotes = Me.m_DS_TicketData.Tables(8)
-        DT_TICKET_REVISIONS = Me.m_DS_TicketData.Tables(10)
-        TICKET_DETAILS = Me.m_DS_TicketData.Tables(9).Rows(0)
+        DT_Ticket = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Text)
+        DT_TICKET_HISTORY = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_History)
+        DT_Grids = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Grids)
+        DT_TicketPolygon = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Polygons)
+        DT_AssignPrintText = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_AutoAssign_Reports)
+        DT_Status = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Status)
+        DT_LatestResponse = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Responses)
+        DT_TicketNotes = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Notes)
+        DT_TICKET_REVISIONS = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Attachments)
+        TICKET_DETAILS = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket).Rows(0)
 
 
         Me.Text = CStr(DT_Ticket.Rows(0)("subject"))
@@ -355,7 +355,7 @@ Partial Public Class FormViewTicket_IR
 
         TID = CInt(TICKET_DETAILS("tid"))
 
-        DT = CType(Me.m_DS_TicketData.Tables(11), DataTable)
+        DT = Me.m_DS_TicketData.Tables(ViewTicketDataSetTable.Related_Tickets)
         Dim LISTVIEW_ITEM As ListViewItem
 
         Me.ListViewRevisions.Items.Clear()

@@ -24,9 +24,9 @@ Partial Public Class FormViewTicket_IR
         Dim LI As ListViewItem = Nothing
 
         HELPER_ClearListViewAttachments()
-        dt_attachments = m_DS_TicketData.Tables(10)
+        dt_attachments = m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Attachments)
         ' Tables(9) must hold at least one row.
-        DR_TICK = m_DS_TicketData.Tables(9).Rows(0)
+        DR_TICK = m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket).Rows(0)
 
         For Each DR_Attach In dt_attachments.Rows
             LI = ListViewAttachments.Items.Add(String.Format("{0}-{1}", DR_Attach("ticket"), DR_Attach("revision")))

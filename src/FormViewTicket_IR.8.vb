@@ -573,7 +573,7 @@ Partial Public Class FormViewTicket_IR
 
         If theParam.m_bTicketText Then
             ' Needs at least one ticket row. ticket_body must not be null for the String cast.
-            drowCurrent = m_DS_TicketData.Tables(1).Rows(0)
+            drowCurrent = m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Text).Rows(0)
             Dim strTicketDescription As String = CType(drowCurrent("ticket_body"), String)
             ' The polygon coordinates are replaced by the given placeholder text.
             strTicketDescription = CMUtility.RemovePolygonFromTicket(strTicketDescription, "<(lat,long) points not displayed>")
@@ -588,7 +588,7 @@ Partial Public Class FormViewTicket_IR
             sb.Append(" ----------  -----  --------------------  ----  ------------------------------")
             sb.Append(ControlChars.CrLf)
 
-            dtTicketHistory = m_DS_TicketData.Tables(7)
+            dtTicketHistory = m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Responses)
             For Each drowCurrent In dtTicketHistory.Rows
                 ' The widths of 10, 5, 20 and 4 match the dashed header. Stage and response are
                 ' right-aligned, the others left-aligned. The "g" format follows the current
@@ -606,7 +606,7 @@ Partial Public Class FormViewTicket_IR
             sb.Append(ControlChars.CrLf)
             sb.Append(" -----------  ----------  ----------------------------------------------------")
             sb.Append(ControlChars.CrLf)
-            dtTicketHistory = m_DS_TicketData.Tables(8)
+            dtTicketHistory = m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Notes)
 
             Dim strTicketNote As String
             Dim strCreated As String
@@ -632,7 +632,7 @@ Partial Public Class FormViewTicket_IR
             sb.Append(ControlChars.CrLf)
             sb.Append(" ----------------  --------------------------------------------")
             sb.Append(ControlChars.CrLf)
-            dtTicketHistory = m_DS_TicketData.Tables(2)
+            dtTicketHistory = m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_History)
 
             For Each drowCurrent In dtTicketHistory.Rows
                 ' "MM/dd/yy hh:mmtt" is 16 characters, which with the two spaces after it reaches
@@ -693,7 +693,7 @@ Partial Public Class FormViewTicket_IR
         Dim sb As New System.Text.StringBuilder(4096)
         Dim row_ticket As DataRow
 
-        row_ticket = m_DS_TicketData.Tables(1).Rows(0)
+        row_ticket = m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket_Text).Rows(0)
         ' Returns the ticket body alone, with the polygon left in.
         sb.Append(CType(row_ticket("ticket_body"), String))
 

@@ -153,7 +153,7 @@ Partial Public Class FormViewTicket_IR
     ''' A queue entry for this ticket, posted by the current user now.
     ''' </summary>
     Private Function NEW_QUEUED_ATTACHMENT(ByVal szType As String, ByVal szClientFilename As String) As CTicket_Attachments
-        Dim DR_TICK As DataRow = m_DS_TicketData.Tables(9).Rows(0)
+        Dim DR_TICK As DataRow = m_DS_TicketData.Tables(ViewTicketDataSetTable.Ticket).Rows(0)
         Dim TA As New CTicket_Attachments
         TA.m_cid = m_AppData.CID
         TA.m_tid = CInt(DR_TICK("tid"))
@@ -252,7 +252,7 @@ Partial Public Class FormViewTicket_IR
         theRevision = lvw.Tag
         theTid = CInt(theRevision("tid"))
 
-        theTable = m_DS_TicketData.Tables(12)
+        theTable = m_DS_TicketData.Tables(ViewTicketDataSetTable.Related_Ticket_Responses)
         For Each theResponse In theTable.Rows
             If (theTid = CInt(theResponse("tid"))) Then
                 lvw = ListViewRevisionResponses.Items.Add(CStr(theResponse("member_code")))
