@@ -185,7 +185,7 @@ Friend Module UserActions
     End Sub
 End Module
 
-' Options and the admin screens (jobs 34-44): each opened from its task link in the main window,
+' Options and the admin screens: each opened from its task link in the main window,
 ' edited through its own dialogs and saved with the server's procedures, then read back from the
 ' Lanletra stand-in and, where the window reloads its working set, from the main window.
 Public Class AdminTests
@@ -201,7 +201,7 @@ Public Class AdminTests
         Return CStr(Query(A, String.Format("SELECT [opt_value] FROM [User_Options] WHERE [cid] = 1001 AND [account] = 'admin' AND [opt_name] = '{0}'", szName)).Rows(0)(0))
     End Function
 
-    ' Job 34: the sound test plays the chosen alert and refuses a missing file; a user button without a
+    ' The sound test plays the chosen alert and refuses a missing file; a user button without a
     ' caption is refused; OK saves only the changed options, a new column set blanking its order, and
     ' the main window shows the new columns. Save Current Column Order sends the list's order.
     <Fact>
@@ -252,7 +252,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 35: supplemental e-mail deliveries are added (a missing name refused), edited and removed,
+    ' Supplemental e-mail deliveries are added (a missing name refused), edited and removed,
     ' and a changed option saved, all when OK is pressed.
     <Fact>
     Public Sub CompanyOptions_SupplementalEmail()
@@ -307,7 +307,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 35: where the settings and the customer allow user map layers, a folder that doesn't exist is
+    ' Where the settings and the customer allow user map layers, a folder that doesn't exist is
     ' refused; a layer found in a county folder is added and saved into the first layer slot.
     <Fact>
     Public Sub CompanyOptions_UserMapLayers()
@@ -356,7 +356,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 36: a user is added (an empty account and a taken one refused) with a CC address, edited
+    ' A user is added (an empty account and a taken one refused) with a CC address, edited
     ' with a second CC, and deleted; the main window's locator list follows each change.
     <Fact>
     Public Sub Users_AddEditDelete()
@@ -447,7 +447,7 @@ Public Class AdminTests
         Assert.Equal(1, Query(A, "SELECT * FROM [Users] WHERE [account] = 'locator1'").Rows.Count)
     End Sub
 
-    ' Job 37: a member code is added (an empty code and a taken one refused), edited and deleted; the
+    ' A member code is added (an empty code and a taken one refused), edited and deleted; the
     ' main window's member filter follows.
     <Fact>
     Public Sub MemberCodes_AddEditDelete()
@@ -497,7 +497,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 38: a response code is added (a missing description refused), made to complete, and deleted;
+    ' A response code is added (a missing description refused), made to complete, and deleted;
     ' the main window's working set has it while it exists.
     <Fact>
     Public Sub ResponseCodes_AddEditDelete()
@@ -541,7 +541,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 39: a response code's +response translation is changed, and a member's +response account
+    ' A response code's +response translation is changed, and a member's +response account
     ' saved (a missing password refused); the translation list holds one row per response code and
     ' a blank row, which Edit can't open, per +response account of the center.
     <Fact>
@@ -613,7 +613,7 @@ Public Class AdminTests
         Return tables
     End Function
 
-    ' Job 40: an auto-complete rule is added (none without a response code), disabled and deleted.
+    ' An auto-complete rule is added (none without a response code), disabled and deleted.
     <Fact>
     Public Sub AutoComplete_AddEditDelete()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
@@ -638,7 +638,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 41: a local area is added (an empty name and a taken one refused), described and deleted;
+    ' A local area is added (an empty name and a taken one refused), described and deleted;
     ' the main window's area filter follows.
     <Fact>
     Public Sub LocalAreas_AddEditDelete()
@@ -687,7 +687,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 42: an area-assign rule is added (none without a local area), given a street and deleted.
+    ' An area-assign rule is added (none without a local area), given a street and deleted.
     <Fact>
     Public Sub AreaAssign_AddEditDelete()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
@@ -713,7 +713,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 43: an auto-assign rule is added (none without a locator), weighted and deleted.
+    ' An auto-assign rule is added (none without a locator), weighted and deleted.
     <Fact>
     Public Sub AutoAssign_AddEditDelete()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
@@ -738,7 +738,7 @@ Public Class AdminTests
         End Try
     End Sub
 
-    ' Job 44 (its statistics): the grid screens count each area's or locator's grids per county and
+    ' The grid screens count each area's or locator's grids per county and
     ' member code, as the server holds them.
     <Theory>
     <InlineData("Task_ADMIN_AreaAssignGrids", "ListBoxLocalArea", "NORTH", "2")>

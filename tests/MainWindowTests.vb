@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Linq
 Imports System.Reflection
 
-' The main window WebTMSUI4 (jobs 7-12 and the roles) on the data of the Lanletra stand-in, loaded by
+' The main window WebTMSUI4 and the roles on the data of the Lanletra stand-in, loaded by
 ' the client's own startup load, with the task links, menu items and buttons clicked as a user would.
 Public Class MainWindowTests
     Implements IClassFixture(Of LanletraServerFixture)

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports System.Threading
 
-' Maps and the grid editor (jobs 44-46): the grid post against the server stand-in, the zoom
+' Maps and the grid editor: the grid post against the server stand-in, the zoom
 ' level menu of the main map, and the choice among several tickets under one map click.
 Public Class MapTests
     Implements IClassFixture(Of LanletraServerFixture)

@@ -1,6 +1,6 @@
 Imports System.IO
 
-' Offline mode (jobs 3, 53, 54): the *.mdb files CAccessDB keeps through the Jet stand-in, the offline
+' Offline mode: the *.mdb files CAccessDB keeps through the Jet stand-in, the offline
 ' response queue, and an offline login from the saved snapshot going online and replaying its queue
 ' on the Lanletra stand-in.
 Public Class OfflineTests

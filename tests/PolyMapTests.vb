@@ -8,8 +8,8 @@ Public Class PolyMapTests
         Return String.Format("{0},{1},{0},{3},{2},{3},{2},{1}", x, y, x + size, y + size)
     End Function
 
-    ' The export of UI.15: a polygon layer written with MapLayerWriter, read back by the readers
-    ' CShapefileLayer uses, then appended to.
+    ' The main window's shapefile export: a polygon layer written with MapLayerWriter, read back by the
+    ' readers CShapefileLayer uses, then appended to.
     <Fact>
     Public Sub LayerWrittenIsReadBackWithItsShapesAndAttributes()
         Dim dir As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid.ToString)

@@ -2,7 +2,7 @@ Imports System.Drawing.Printing
 Imports System.Linq
 Imports System.Reflection
 
-' Printing (jobs 23 and 24). Pages are counted on a PrintDocument under a preview controller, put
+' Printing. Pages are counted on a PrintDocument under a preview controller, put
 ' in place of the one the class prints to. Under Mono page settings need an installed printer even
 ' for a preview, so tests/run starts the stand-in printer.
 Public Class PrintTests

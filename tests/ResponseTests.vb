@@ -1,6 +1,6 @@
 Imports System.Linq
 
-' Posting responses (jobs 14 and 18): the queue FormPostResponse computes, and the process dialog
+' Posting responses: the queue FormPostResponse computes, and the process dialog
 ' posting it through WTM_Ticket_Response_POST on the Lanletra stand-in.
 Public Class ResponseTests
     Implements IClassFixture(Of LanletraServerFixture)

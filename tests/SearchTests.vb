@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Linq
 
-' The main window's lookups (jobs 25-33): ticket search and its copy, center messages, the
+' The main window's lookups: ticket search and its copy, center messages, the
 ' +response and e-mail queues, the event log, end-of-day audits and the report list, on the data of
 ' the Lanletra stand-in, each from its task link or tool as a user would.
 Public Class SearchTests
@@ -17,7 +17,7 @@ Public Class SearchTests
         Return L.Items.Cast(Of ListViewItem).Select(Function(I) String.Join("|", I.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(S) S.Text))).ToArray()
     End Function
 
-    ' Job 25: the link opens the search dialog; a search with neither dates nor ticket is refused and
+    ' The link opens the search dialog; a search with neither dates nor ticket is refused and
     ' the dialog stays; a ticket number finds its revisions, live and, where the settings allow it,
     ' in the archive database, with a row per response when a response column is chosen.
     <Fact>
@@ -99,7 +99,7 @@ Public Class SearchTests
         Assert.Equal(New Integer() {3}, run(szSQL))
     End Sub
 
-    ' Job 26: the results go to the clipboard and a file as padded text, CSV or tab text, with or
+    ' The results go to the clipboard and a file as padded text, CSV or tab text, with or
     ' without headers and for the selection only; saving without a file name is refused.
     <Fact>
     Public Sub CopyResults_AsTextCsvAndTabText()
@@ -143,7 +143,7 @@ Public Class SearchTests
         owner.Dispose()
     End Sub
 
-    ' Job 28: the month combo lists that month's center messages; View shows the chosen one.
+    ' The month combo lists that month's center messages; View shows the chosen one.
     <Fact>
     Public Sub Messages_ListByMonthAndView()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
@@ -169,7 +169,7 @@ Public Class SearchTests
         End Try
     End Sub
 
-    ' Job 29: the +response queue lists the server's queued responses.
+    ' The +response queue lists the server's queued responses.
     <Fact>
     Public Sub PositiveResponseQueue_Lists()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
@@ -182,7 +182,7 @@ Public Class SearchTests
         End Try
     End Sub
 
-    ' Job 30: Delete asks first; Cancel keeps the queued mail, OK removes it on the server and from
+    ' Delete asks first; Cancel keeps the queued mail, OK removes it on the server and from
     ' the list.
     <Fact>
     Public Sub MailQueue_DeleteAsksThenRemoves()
@@ -202,7 +202,7 @@ Public Class SearchTests
         End Try
     End Sub
 
-    ' Job 31: the event log shows the chosen day's events: today's three, none the day before.
+    ' The event log shows the chosen day's events: today's three, none the day before.
     <Fact>
     Public Sub EventLog_ShowsTheChosenDay()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
@@ -217,7 +217,7 @@ Public Class SearchTests
         End Try
     End Sub
 
-    ' Job 32: the month's end-of-day audits are listed with their summary, and View shows the report.
+    ' The month's end-of-day audits are listed with their summary, and View shows the report.
     <Fact>
     Public Sub EodAudits_ListTheMonthAndView()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
@@ -237,7 +237,7 @@ Public Class SearchTests
         End Try
     End Sub
 
-    ' Job 33: Refresh on the report page lists the user's reports of the last 90 days.
+    ' Refresh on the report page lists the user's reports of the last 90 days.
     <Fact>
     Public Sub Reports_ListTheUsersReports()
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")

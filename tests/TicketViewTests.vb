@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Linq
 Imports System.Reflection
 
-' The ticket view FormViewTicket_IR (jobs 13-17 and 48-52) on tickets of the Lanletra stand-in, opened
+' The ticket view FormViewTicket_IR on tickets of the Lanletra stand-in, opened
 ' the way the main window's VIEW_TICKET_IR opens it. Its buttons are clicked and their dialogs answered
 ' as UserActions does it.
 Public Class TicketViewTests
@@ -36,7 +36,7 @@ Public Class TicketViewTests
         Return F
     End Function
 
-    ' Job 13: every tab shows the ticket's rows from the server; a locator's view hides the
+    ' Every tab shows the ticket's rows from the server; a locator's view hides the
     ' auto-assign text and headers.
     <Theory>
     <InlineData("admin", "Admin#1", AppData.UserType.Administrator, 1, "IR")>
@@ -63,7 +63,7 @@ Public Class TicketViewTests
         End Using
     End Sub
 
-    ' Job 13: under Mono's auto-scaling of the view each shown button of a tab, right-anchored ones too,
+    ' Under Mono's auto-scaling of the view each shown button of a tab, right-anchored ones too,
     ' lies inside its page, so that a mouse reaches it.
     <Fact>
     Public Sub TabButtonsLieInsideTheirPages()
@@ -75,7 +75,7 @@ Public Class TicketViewTests
         End Using
     End Sub
 
-    ' Job 49: Download saves the stored attachment's bytes where the save dialog says.
+    ' Download saves the stored attachment's bytes where the save dialog says.
     <Fact>
     Public Sub DownloadSavesTheAttachment()
         Dim A As AppData = Login("locator1", "Loc#3", AppData.UserType.Locator)
@@ -87,7 +87,7 @@ Public Class TicketViewTests
         Assert.Equal(CType(Query(A, "SELECT [data] FROM [Ticket_Attachments] WHERE [tid] = 2 ORDER BY [id]").Rows(0)(0), Byte()), File.ReadAllBytes(szFile))
     End Sub
 
-    ' Job 52: New and Edit post through FormTicketNote, Delete through WTM_Ticket_Notes_DELETE; after each
+    ' New and Edit post through FormTicketNote, Delete through WTM_Ticket_Notes_DELETE; after each
     ' the list shows the server's notes and the selection shows its text.
     <Fact>
     Public Sub NoteAddEditDeleteRoundTrip()
@@ -122,7 +122,7 @@ Public Class TicketViewTests
         End Using
     End Sub
 
-    ' Job 50: a picked file and a sketch are queued for upload with the name and comment given, and
+    ' A picked file and a sketch are queued for upload with the name and comment given, and
     ' listed, queued and in yellow, after the stored attachment.
     <Fact>
     Public Sub FileAndSketchAreQueued()
@@ -159,7 +159,7 @@ Public Class TicketViewTests
             Assert.Equal("Gas line", list.Items(2).SubItems(5).Text)
         End Using
 
-        ' Sent from the main window (job 51), both are stored on the server for this ticket.
+        ' Sent from the main window, both are stored on the server for this ticket.
         Using U As New FormQueueAttachmentsUpload With {.m_AppData = A}
             Run(Sub() U.ShowDialog())
         End Using
@@ -185,7 +185,7 @@ Public Class TicketViewTests
         Assert.Equal(1, A.QueueFileAttachment_GetQ().Count)
     End Sub
 
-    ' Job 50: the sketch's Text tool asks for its text; each click then places it once, and after
+    ' The sketch's Text tool asks for its text; each click then places it once, and after
     ' Cancel in the prompt a click places no text.
     <Fact>
     Public Sub SketchTextToolPlacesTextOncePerClick()
@@ -224,7 +224,7 @@ Public Class TicketViewTests
         Assert.Equal({1, 1}, counts)
     End Sub
 
-    ' Job 15: a user button posts its response code for this ticket through FormPostResponse and the
+    ' A user button posts its response code for this ticket through FormPostResponse and the
     ' view then shows the posted responses.
     <Fact>
     Public Sub UserButtonPostsItsResponse()
@@ -253,7 +253,7 @@ Public Class TicketViewTests
         Assert.Equal("CT", Query(A, "SELECT [stage] FROM [Ticket_Status] WHERE [tid] = 5").Rows(0)(0))
     End Sub
 
-    ' Job 16: Print sends the ticket text from GET_PRINT_TEXT page by page; a text that fills its last
+    ' Print sends the ticket text from GET_PRINT_TEXT page by page; a text that fills its last
     ' page exactly leaves no empty page behind.
     <Fact>
     Public Sub PrintPagesTheTicketText()
@@ -279,7 +279,7 @@ Public Class TicketViewTests
         End Using
     End Sub
 
-    ' Job 17: Keep on Clipboard, shown for a clipboard ticket, marks it sticky and saves the clipboard.
+    ' Keep on Clipboard, shown for a clipboard ticket, marks it sticky and saves the clipboard.
     <Fact>
     Public Sub KeepOnClipboardIsSaved()
         Dim A As AppData = Login("admin", "Admin#1", AppData.UserType.Administrator)
@@ -295,7 +295,7 @@ Public Class TicketViewTests
         Assert.True(CClipboard.LOAD_CLIPBOARD(A).GetClipboardTicket(2).m_bKeepOnClipboard)
     End Sub
 
-    ' Job 48: the map tab loads the ticket's map from the server and the user map layers; zoom, Place and
+    ' The map tab loads the ticket's map from the server and the user map layers; zoom, Place and
     ' Near (a layer picked in FormNearTargetSelect, or the streets) answer a map click, and the layer
     ' controls unlabel and hide the layer and drop the layer overlay.
     <Fact>
@@ -370,7 +370,7 @@ Public Class TicketViewTests
         End Using
     End Sub
 
-    ' Job 48: Intersection Find on the map tab lists where the street and the cross street cross and
+    ' Intersection Find on the map tab lists where the street and the cross street cross and
     ' draws both; two streets that don't cross list nothing.
     <Fact>
     Public Sub IntersectionFindListsTheCrossing()

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Linq
 
-' Assignment, the clipboard, the polygon export and the attachment queue (jobs 20-22, 27 and 51),
+' Assignment, the clipboard, the polygon export and the attachment queue,
 ' driven from the main window as a user would, against the Lanletra stand-in.
 Public Class WorkTests
     Implements IClassFixture(Of LanletraServerFixture)
@@ -27,7 +27,7 @@ Public Class WorkTests
         Return Field(Of ListView)(UI, "ListView_Clipboard")
     End Function
 
-    ' Job 20: an administrator reassigns an AL ticket from its locator, offered as the source, to
+    ' An administrator reassigns an AL ticket from its locator, offered as the source, to
     ' another; the server then holds the new locator and the ticket's history tells of it.
     <Fact>
     Public Sub AssignLocator_ReassignsFromTheSourceLocator()
@@ -48,7 +48,7 @@ Public Class WorkTests
         End Try
     End Sub
 
-    ' Job 20, CT: with AL unchecked, checking CT offers the locator of a completed response as a
+    ' With AL unchecked, checking CT offers the locator of a completed response as a
     ' source.
     <Fact>
     Public Sub AssignLocator_CheckingCTOffersItsLocators()
@@ -70,7 +70,7 @@ Public Class WorkTests
         End Try
     End Sub
 
-    ' Job 20, a forwarding locator: the server refuses locator9, who forwards to locator2, and the
+    ' The server refuses locator9, who forwards to locator2, and the
     ' retry assigns locator2; the local row then holds locator2.
     <Fact>
     Public Sub AssignLocator_RecordsTheAlternateLocally()
@@ -93,7 +93,7 @@ Public Class WorkTests
         End Try
     End Sub
 
-    ' Job 20, the area filter: the operator of the NORTH area is offered its locator alone, not
+    ' The operator of the NORTH area is offered its locator alone, not
     ' locator2 of SOUTH, and the members of the ticket's NORTH responses.
     <Fact>
     Public Sub AssignLocator_OffersTheOperatorTheLocatorsOfItsArea()
@@ -112,7 +112,7 @@ Public Class WorkTests
         End Try
     End Sub
 
-    ' Jobs 21-22: locator1 adds two AL tickets to the clipboard, moves the second to the top and
+    ' locator1 adds two AL tickets to the clipboard, moves the second to the top and
     ' makes it sticky; they come back so at the next start, and one is then removed after asking.
     <Fact>
     Public Sub Clipboard_KeepsItsOrderAcrossARestart()
@@ -147,7 +147,7 @@ Public Class WorkTests
         End Try
     End Sub
 
-    ' Jobs 22 and 33: Google Map on the clipboard (one ticket: its address; two: directions) and the
+    ' Google Map on the clipboard (one ticket: its address; two: directions) and the
     ' Reports link hand their web address to the browser, here BROWSER through xdg-open.
     <Fact>
     Public Sub WebPages_OpenInTheBrowser()
@@ -178,7 +178,7 @@ Public Class WorkTests
         End Try
     End Sub
 
-    ' Job 27: the selected AL tickets' polygons are exported where the save dialog says, with a
+    ' The selected AL tickets' polygons are exported where the save dialog says, with a
     ' projection file, and read back with their ticket attributes and areas.
     <Fact>
     Public Sub ExportPolygons_WritesAShapefileReadBack()
@@ -211,7 +211,7 @@ Public Class WorkTests
         End Try
     End Sub
 
-    ' Job 51: a queued file shows the Send Attachments tool; its list uploads the file to the server
+    ' A queued file shows the Send Attachments tool; its list uploads the file to the server
     ' for the ticket and empties the queue, and the tool goes.
     <Fact>
     Public Sub SendAttachments_UploadsTheQueue()
