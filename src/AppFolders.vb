@@ -430,7 +430,7 @@ Public Class Win32API
 
     Public Shared Function ListView_GetColumnOrderArray(ByRef LV As System.Windows.Forms.ListView, ByRef columns() As Int32) As Boolean
 
-        Dim i, x As Int32, res As IntPtr
+        Dim x As Int32
         Dim aryOrder() As Int32
         x = LV.Columns.Count
         If x < 1 Then Return False 'No columns, nothing to do
@@ -445,7 +445,7 @@ Public Class Win32API
 
     Public Shared Function ListView_SetColumnOrderArray(ByRef LV As System.Windows.Forms.ListView, ByRef columns() As Int32) As Boolean
 
-        Dim i, x As Int32, res As IntPtr
+        Dim i, x As Int32
         x = LV.Columns.Count
         For i = 0 To x - 1
             LV.Columns(columns(i)).DisplayIndex = i

@@ -376,16 +376,14 @@ Public Class CMUtility
 		' round-trip.
 		Dim E As System.Text.Encoding = System.Text.Encoding.ASCII
 		Dim bytToEncode As Byte() = E.GetBytes(szText)
-		Dim szRES As String = Convert.ToBase64String(bytToEncode)
-		Return szRES
+		Return Convert.ToBase64String(bytToEncode)
 	End Function
 
 	Public Shared Function Base64Decode(ByVal szText As String) As String
 		Dim E As System.Text.Encoding = System.Text.Encoding.ASCII
 		' Invalid Base64 throws FormatException here.
 		Dim bytDecoded As Byte() = Convert.FromBase64String(szText)
-		Dim szRES As String = E.GetString(bytDecoded)
-		Return szRES
+		Return E.GetString(bytDecoded)
 	End Function
 
 	''' <summary>
