@@ -28,9 +28,15 @@ Public Class WorkTests
     End Function
 
     ' An administrator reassigns an AL ticket from its locator, offered as the source, to
-    ' another; the server then holds the new locator and the ticket's history tells of it.
+    ' another; the server then holds the new locator and the ticket's history tells of it. With AL
+    ' unchecked, checking CT offers the locator of a completed response as a source. The server
+    ' refuses locator9, who forwards to locator2, and the retry assigns locator2; the local row then
+    ' holds locator2.
     <Fact>
     Public Sub AssignLocator_ReassignsFromTheSourceLocator()
+        Dim U As New CUsers With {.m_cid = 1001, .m_account = "locator9", .m_password = "Loc#9", .m_ingroup = "Locator", .m_allowed = True, .m_area_id = 2,
+                                  .m_loc_force_alternate = True, .m_loc_alternate = "locator2"}
+        Query(m_Server.Connect("admin", "Admin#1"), String.Format("EXEC WTM_Users_INSERT 1001, 'admin', {0}, ''", U.GET_SQL_VALUES_FOR_INSERT()))
         Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
         Try
             ClickTask(UI, "Task_TM_AL")
@@ -43,18 +49,7 @@ Public Class WorkTests
                                            End Sub))
             Assert.Equal({"locator1"}, Values(Query(UI.m_AppData, "SELECT [locator] FROM [Ticket_Responses] WHERE [tid] = 3 AND [stage] = 'AL'"), "locator"))
             Assert.Equal(1, Query(UI.m_AppData, "SELECT * FROM [Ticket_History] WHERE [tid] = 3 AND [description] = 'EXGAS01 assigned to locator1'").Rows.Count)
-        Finally
-            CloseUI(UI)
-        End Try
-    End Sub
 
-    ' With AL unchecked, checking CT offers the locator of a completed response as a
-    ' source.
-    <Fact>
-    Public Sub AssignLocator_CheckingCTOffersItsLocators()
-        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
-        Try
-            ClickTask(UI, "Task_TM_AL")
             Dim T As DataRow = Field(Of ListView)(UI, "ListView_AL").Items.Cast(Of ListViewItem).First(Function(I) I.Text = "A000100002-000").Tag
             T.GetChildRows("RESPONSES")(0)("stage") = "CT"
             Using F As New FormAssignLocator With {.m_AppData = UI.m_AppData, .m_TICKETS = New ArrayList From {T}, .m_Context = FormAssignLocator.FormAssignLocatorContext.Context_AL}
@@ -65,28 +60,14 @@ Public Class WorkTests
                                                    Click(D, "btnCancel")
                                                End Sub))
             End Using
-        Finally
-            CloseUI(UI)
-        End Try
-    End Sub
 
-    ' The server refuses locator9, who forwards to locator2, and the
-    ' retry assigns locator2; the local row then holds locator2.
-    <Fact>
-    Public Sub AssignLocator_RecordsTheAlternateLocally()
-        Dim U As New CUsers With {.m_cid = 1001, .m_account = "locator9", .m_password = "Loc#9", .m_ingroup = "Locator", .m_allowed = True, .m_area_id = 2,
-                                  .m_loc_force_alternate = True, .m_loc_alternate = "locator2"}
-        Query(m_Server.Connect("admin", "Admin#1"), String.Format("EXEC WTM_Users_INSERT 1001, 'admin', {0}, ''", U.GET_SQL_VALUES_FOR_INSERT()))
-        Dim UI As WebTMSUI4 = OpenUI(m_Server, "admin", "Admin#1")
-        Try
-            ClickTask(UI, "Task_TM_AL")
             SelectRow(Field(Of ListView)(UI, "ListView_AL"), 0, "A000100003-000")
             Run(Sub() ClickTool(UI, "Toolbar_Tool_AssignLocator"),
                 [On](Of FormAssignLocator)(Sub(F)
                                                Ctl(Of ComboBox)(F, "ComboBoxLocator").SelectedItem = UI.m_AppData.GET_USER("locator9")
                                                Click(F, "btnOK")
                                            End Sub))
-            Dim T As DataRow = Field(Of ListView)(UI, "ListView_AL").Items.Cast(Of ListViewItem).First(Function(I) I.Text = "A000100003-000").Tag
+            T = Field(Of ListView)(UI, "ListView_AL").Items.Cast(Of ListViewItem).First(Function(I) I.Text = "A000100003-000").Tag
             Assert.Equal("locator2", T.GetChildRows("RESPONSES").First(Function(R) CStr(R("member_code")) = "EXGAS01")("locator"))
         Finally
             CloseUI(UI)
