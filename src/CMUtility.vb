@@ -21,6 +21,16 @@ Public Class CMUtility
 			B.SetBounds(B.Left, B.Top - (nHeight - B.Height) \ 2, B.Width, nHeight)
 		Next
 	End Sub
+	Public Delegate Sub FlashDrawHandler(ByVal theControl As Control, ByVal path As System.Drawing.Drawing2D.GraphicsPath, ByVal width As Single)
+	''' <summary>
+	''' Draws the path in red straight onto the control, so its next Refresh wipes it. A map's flash
+	''' thread calls it through the control's Invoke.
+	''' </summary>
+	Public Shared Sub FlashDrawPath(ByVal theControl As Control, ByVal path As System.Drawing.Drawing2D.GraphicsPath, ByVal width As Single)
+		Using g As Graphics = theControl.CreateGraphics(), p As New Pen(Color.Red, width)
+			g.DrawPath(p, path)
+		End Using
+	End Sub
 	''' <summary>
 	''' Opens a web address in the browser. Mono hands no URL to the system, so on Unix it goes to
 	''' xdg-open.

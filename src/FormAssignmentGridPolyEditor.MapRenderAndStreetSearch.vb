@@ -218,9 +218,7 @@ Partial Public Class FormAssignmentGridPolyEditor
         BS = G.MeasureString(label, m_Font_MapLabels, BX, SF, nChars, nLines) 'Measure string, should be nChars
 
         'DRAW background
-        Using brWhite As New System.Drawing.SolidBrush(Color.White)
-            G.FillRectangle(brWhite, CSng(x), CSng(y), BS.Width, BS.Height)
-        End Using
+        G.FillRectangle(Brushes.White, CSng(x), CSng(y), BS.Width, BS.Height)
 
         'Draw Text
         G.DrawString(label, m_Font_MapLabels, m_Brush_Black, x, y)
@@ -512,7 +510,7 @@ Partial Public Class FormAssignmentGridPolyEditor
             ' Each flash draws the path directly on the control, then Refresh repaints the map
             ' over it. Lines blink three times at 250 ms, points at 100 ms.
             For i As Integer = 1 To 3
-                m_Map.Invoke(New Action(Of Boolean)(AddressOf MAP_HELPER_FlashDraw), True)
+                m_Map.Invoke(New CMUtility.FlashDrawHandler(AddressOf CMUtility.FlashDrawPath), m_Map, m_FlashLn, 4.0F)
                 System.Threading.Thread.Sleep(250)
                 m_Map.Invoke(New MethodInvoker(AddressOf m_Map.Refresh))
                 System.Threading.Thread.Sleep(250)
@@ -521,25 +519,11 @@ Partial Public Class FormAssignmentGridPolyEditor
 
         If Not m_FlashPt Is Nothing AndAlso m_FlashPt.PointCount > 0 Then
             For i As Integer = 1 To 3
-                m_Map.Invoke(New Action(Of Boolean)(AddressOf MAP_HELPER_FlashDraw), False)
+                m_Map.Invoke(New CMUtility.FlashDrawHandler(AddressOf CMUtility.FlashDrawPath), m_Map, m_FlashPt, 3.0F)
                 System.Threading.Thread.Sleep(100)
                 m_Map.Invoke(New MethodInvoker(AddressOf m_Map.Refresh))
                 System.Threading.Thread.Sleep(100)
             Next i
-        End If
-    End Sub
-
-    Private Sub MAP_HELPER_FlashDraw(ByVal bLine As Boolean)
-        If bLine Then
-            If m_FlashLn Is Nothing OrElse m_FlashLn.PointCount = 0 Then Return
-            Using g As Graphics = m_Map.CreateGraphics(), p As New Pen(Color.Red, 4)
-                g.DrawPath(p, m_FlashLn)
-            End Using
-        Else
-            If m_FlashPt Is Nothing OrElse m_FlashPt.PointCount = 0 Then Return
-            Using g As Graphics = m_Map.CreateGraphics(), p As New Pen(Color.Red, 3)
-                g.DrawPath(p, m_FlashPt)
-            End Using
         End If
     End Sub
 

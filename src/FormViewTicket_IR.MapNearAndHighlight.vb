@@ -297,7 +297,7 @@ Partial Public Class FormViewTicket_IR
             If m_FlashLn.PointCount > 0 Then
 
                 For i As Integer = 1 To 3
-                    Me.m_Map.Invoke(New FlashDrawHandler(AddressOf MAP_HELPER_FlashDraw), m_FlashLn, 4.0F)
+                    Me.m_Map.Invoke(New CMUtility.FlashDrawHandler(AddressOf CMUtility.FlashDrawPath), Me.m_Map, m_FlashLn, 4.0F)
                     Thread.Sleep(250)
                     Me.m_Map.Invoke(New MethodInvoker(AddressOf Me.m_Map.Refresh))
                     Thread.Sleep(250)
@@ -312,7 +312,7 @@ Partial Public Class FormViewTicket_IR
             If m_FlashPt.PointCount > 0 Then
 
                 For i As Integer = 1 To 3
-                    Me.m_Map.Invoke(New FlashDrawHandler(AddressOf MAP_HELPER_FlashDraw), m_FlashPt, 3.0F)
+                    Me.m_Map.Invoke(New CMUtility.FlashDrawHandler(AddressOf CMUtility.FlashDrawPath), Me.m_Map, m_FlashPt, 3.0F)
                     Thread.Sleep(100)
                     Me.m_Map.Invoke(New MethodInvoker(AddressOf Me.m_Map.Refresh))
                     Thread.Sleep(100)
@@ -327,7 +327,7 @@ Partial Public Class FormViewTicket_IR
             If m_FlashPoly.PointCount > 0 Then
 
                 For i As Integer = 1 To 3
-                    Me.m_Map.Invoke(New FlashDrawHandler(AddressOf MAP_HELPER_FlashDraw), m_FlashPoly, 3.0F)
+                    Me.m_Map.Invoke(New CMUtility.FlashDrawHandler(AddressOf CMUtility.FlashDrawPath), Me.m_Map, m_FlashPoly, 3.0F)
                     Thread.Sleep(100)
                     Me.m_Map.Invoke(New MethodInvoker(AddressOf Me.m_Map.Refresh))
                     Thread.Sleep(100)
@@ -337,16 +337,6 @@ Partial Public Class FormViewTicket_IR
 
         End If
 
-    End Sub
-
-    Private Delegate Sub FlashDrawHandler(ByVal path As GraphicsPath, ByVal width As Single)
-
-    Private Sub MAP_HELPER_FlashDraw(ByVal path As GraphicsPath, ByVal width As Single)
-        Dim g As Graphics = Me.m_Map.CreateGraphics
-        Using p As New Pen(Color.Red, width)
-            g.DrawPath(p, path)
-        End Using
-        g.Dispose()
     End Sub
 
     Private Sub MAP_HELPER_InterStreet(ByRef near As MapPoint)
