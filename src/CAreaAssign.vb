@@ -171,11 +171,11 @@ Public Class CAreaAssign
 		cb.AppendFormat("'{0}'", m_ticket_type.Replace("'", "''"))
 
 		If cb.Length > 0 Then cb.Append(",")
-		cb.AppendFormat("'{0}'", m_created.ToString("yyyy-MM-ddTHH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+		cb.AppendFormat("'{0}'", m_created.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
 		If cb.Length > 0 Then cb.Append(",")
 		cb.AppendFormat("'{0}'", m_created_by.Replace("'", "''"))
 		If cb.Length > 0 Then cb.Append(",")
-		cb.AppendFormat("'{0}'", m_updated.ToString("yyyy-MM-ddTHH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+		cb.AppendFormat("'{0}'", m_updated.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
 		If cb.Length > 0 Then cb.Append(",")
 		cb.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
 

@@ -171,11 +171,11 @@ Public Class CAutoAssign
         S.AppendFormat("'{0}'", m_ticket_type.Replace("'", "''"))
 
         If (S.Length > 0) Then S.Append(",")
-        S.AppendFormat("'{0}'", m_created.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+        S.AppendFormat("'{0}'", m_created.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If (S.Length > 0) Then S.Append(",")
         S.AppendFormat("'{0}'", m_created_by.Replace("'", "''"))
         If (S.Length > 0) Then S.Append(",")
-        S.AppendFormat("'{0}'", m_updated.ToString("yyyy-MM-dd'T'HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+        S.AppendFormat("'{0}'", m_updated.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If (S.Length > 0) Then S.Append(",")
         S.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
 

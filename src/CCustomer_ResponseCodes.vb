@@ -92,7 +92,7 @@ Public Class CCustomer_ResponseCodes
         If SB.Length > 0 Then SB.Append(",")
         ' ISO 8601 date and time with seconds, e.g. 1990-01-01T00:00:00, the same in every
         ' culture.
-        SB.AppendFormat("'{0}'", m_created.ToString("yyyy-MM-dd\THH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
+        SB.AppendFormat("'{0}'", m_created.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If SB.Length > 0 Then SB.Append(",")
         SB.AppendFormat("'{0}'", m_created_by.Replace("'", "''"))
         Return SB.ToString
