@@ -142,9 +142,9 @@ Public Class COfflineResponse
 
         sb.AppendFormat(", '{0}'", m_szMemberCode.Replace("'", "''"))
         sb.AppendFormat(", '{0}'", m_szResponseCode.Replace("'", "''"))
-        ' "g" is the current culture's short date and time, so seconds are dropped. For example,
-        ' 3:45:30 PM is stored as 3:45 PM.
-        sb.AppendFormat(", #{0}#", m_dtDateLocated.ToString("g"))
+        ' Jet reads a #date# literal as month/day/year under any culture. For example,
+        ' 5 March 2024 3:45:30 PM is written #03/05/2024 15:45:30#.
+        sb.AppendFormat(", #{0}#", m_dtDateLocated.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
         sb.AppendFormat(", '{0}'", m_szLocator.Replace("'", "''"))
         sb.AppendFormat(", '{0}'", m_szWorkDone.Replace("'", "''"))
         sb.AppendFormat(", '{0}'", m_szContacted.Replace("'", "''"))
@@ -153,11 +153,11 @@ Public Class COfflineResponse
         sb.AppendFormat(", '{0}'", m_szWorkDoneType.Replace("'", "''"))
         sb.AppendFormat(", {0}", m_nWorkDoneFeet)
         sb.AppendFormat(", {0}", m_nWorkDoneCount)
-        sb.AppendFormat(", #{0}#", m_dtResponseDate.ToString("g"))
+        sb.AppendFormat(", #{0}#", m_dtResponseDate.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
 
         ' Boolean.ToString writes True or False, which Jet reads as YESNO values.
         sb.AppendFormat(", {0}", m_bPOSTED.ToString())
-        sb.AppendFormat(", #{0}#", m_dtPOST_TIME.ToString("g"))
+        sb.AppendFormat(", #{0}#", m_dtPOST_TIME.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture))
         sb.AppendFormat(", '{0}'", Replace(m_szPOST_TS_Stage, "'", "''"))
         sb.AppendFormat(", '{0}'", Replace(m_szPOST_TR_Stage, "'", "''"))
         sb.Append(" )")

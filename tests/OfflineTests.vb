@@ -84,6 +84,16 @@ Public Class OfflineTests
         L = COfflineResponseQueue.LOAD_RESP_QUEUE_MDB(A)
         Assert.Equal(2, L.Count)
         Assert.Equal("20", L.GET_RESPONSE(1).m_szResponseCode)
+
+        ' Saved under a day-first culture, a date keeps its day, month and seconds.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        R.m_dtDateLocated = New DateTime(2024, 3, 5, 14, 7, 30)
+        L = New COfflineResponseQueue
+        L.ADD_RESPONSE(R)
+        Assert.True(L.SAVE_RESP_QUEUE_MDB(A))
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Assert.Equal(R.m_dtDateLocated, COfflineResponseQueue.LOAD_RESP_QUEUE_MDB(A).GET_RESPONSE(1).m_dtDateLocated)
     End Sub
 
     ' Logged in offline from the snapshot written at exit, the user queues responses; going online

@@ -102,7 +102,7 @@ Public Class OleDbCommand
     End Sub
 
     ''' <summary>
-    ''' Rewrites Jet date literals (#3/5/2024 2:07 PM#, written in the current culture) as ISO text,
+    ''' Rewrites Jet date literals (#3/5/2024 2:07 PM#, month first under any culture, as Jet reads them) as ISO text,
     ''' the form SQLite compares and reads back as dates. Quoted text is left as it is.
     ''' </summary>
     Public Shared Function TranslateJetSQL(ByVal szSQL As String) As String
@@ -127,7 +127,7 @@ Public Class OleDbCommand
                 i = j + 1
             ElseIf c = "#"c AndAlso szSQL.IndexOf("#"c, i + 1) > i Then
                 Dim j As Integer = szSQL.IndexOf("#"c, i + 1)
-                Dim dt As DateTime = DateTime.Parse(szSQL.Substring(i + 1, j - i - 1), CultureInfo.CurrentCulture)
+                Dim dt As DateTime = DateTime.Parse(szSQL.Substring(i + 1, j - i - 1), CultureInfo.InvariantCulture)
                 sb.Append("'").Append(dt.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)).Append("'")
                 i = j + 1
             Else
