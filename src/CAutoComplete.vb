@@ -249,13 +249,13 @@ Public Class CAutoComplete
         If sValues.Length > 0 Then sValues.Append(",")
         sValues.AppendFormat("'{0}'", m_keyword.Replace("'", "''"))
         If sValues.Length > 0 Then sValues.Append(",")
-        ' "g" is the current culture's short date plus short time, so seconds are dropped and
-        ' the text layout follows the thread culture.
-        sValues.AppendFormat("'{0}'", m_created.ToString("g"))
+        ' "s" is the sortable ISO 8601 pattern, so seconds are kept and the text layout doesn't
+        ' follow the thread culture.
+        sValues.AppendFormat("'{0}'", m_created.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sValues.Length > 0 Then sValues.Append(",")
         sValues.AppendFormat("'{0}'", m_created_by.Replace("'", "''"))
         If sValues.Length > 0 Then sValues.Append(",")
-        sValues.AppendFormat("'{0}'", m_updated.ToString("g"))
+        sValues.AppendFormat("'{0}'", m_updated.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
         If sValues.Length > 0 Then sValues.Append(",")
         sValues.AppendFormat("'{0}'", m_updated_by.Replace("'", "''"))
         Return sValues.ToString()

@@ -97,9 +97,9 @@ Public Class CMessages
 		If S.Length > 0 Then S.Append(",")
 		S.AppendFormat("{0}", m_center_id)
 		If S.Length > 0 Then S.Append(",")
-		' The "g" format uses the current culture's short date and short time. Seconds are not
-		' written, and the text depends on the machine's locale.
-		S.AppendFormat("'{0}'", m_received.ToString("g"))
+		' "s" is the sortable ISO 8601 pattern. It keeps seconds, and its text doesn't depend on
+		' the machine's locale.
+		S.AppendFormat("'{0}'", m_received.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
 		If S.Length > 0 Then S.Append(",")
 		' Doubling single quotes keeps the text inside the SQL literal, so it's becomes
 		' 'it''s'.
@@ -125,7 +125,7 @@ Public Class CMessages
 		If S.Length > 0 Then S.Append(",")
 		S.AppendFormat("{0}", m_center_id)
 		If S.Length > 0 Then S.Append(",")
-		S.AppendFormat("'{0}'", m_received.ToString("g"))
+		S.AppendFormat("'{0}'", m_received.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
 		If S.Length > 0 Then S.Append(",")
 		S.AppendFormat("'{0}'", m_mailto.Replace("'", "''"))
 		If S.Length > 0 Then S.Append(",")
@@ -149,7 +149,7 @@ Public Class CMessages
 		If S.Length > 0 Then S.Append(",")
 		S.AppendFormat("{0}", m_center_id)
 		If S.Length > 0 Then S.Append(",")
-		S.AppendFormat("'{0}'", m_received.ToString("g"))
+		S.AppendFormat("'{0}'", m_received.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
 		If S.Length > 0 Then S.Append(",")
 		S.AppendFormat("'{0}'", m_mailto.Replace("'", "''"))
 		If S.Length > 0 Then S.Append(",")
@@ -174,7 +174,7 @@ Public Class CMessages
 		If S.Length > 0 Then S.Append(",")
 		S.AppendFormat("{0}", m_center_id)
 		If S.Length > 0 Then S.Append(",")
-		S.AppendFormat("'{0}'", m_received.ToString("g"))
+		S.AppendFormat("'{0}'", m_received.ToString("s", System.Globalization.CultureInfo.InvariantCulture))
 		If S.Length > 0 Then S.Append(",")
 		S.AppendFormat("'{0}'", m_mailto.Replace("'", "''"))
 		If S.Length > 0 Then S.Append(",")
