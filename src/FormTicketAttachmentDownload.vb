@@ -58,8 +58,11 @@ Public Class FormTicketAttachmentDownload
 
     Private Sub DownloadingThread()
         Try
-            btnCancel.Enabled = True
-            btnCancel.Text = "&Cancel"
+            ' The download thread sets the form's controls through Invoke.
+            Me.Invoke(New Action(Sub()
+                                     btnCancel.Enabled = True
+                                     btnCancel.Text = "&Cancel"
+                                 End Sub))
             DownloadingThread_WORKER()
         Catch ex As Exception
 
@@ -88,16 +91,18 @@ Public Class FormTicketAttachmentDownload
         BytesCount = 0
         Const BufferSize As Integer = 512
         Dim buffer(BufferSize) As Byte
-        ProgressBar1.Minimum = 0
-        ProgressBar1.Maximum = m_TA.m_length
-        ProgressBar1.Value = 0
+        Me.Invoke(New Action(Sub()
+                                 ProgressBar1.Minimum = 0
+                                 ProgressBar1.Maximum = m_TA.m_length
+                                 ProgressBar1.Value = 0
+                             End Sub))
         m_bSuccess = False
         Try
             Dim client As New System.Net.WebClient
             client.Headers.Add("Cookie", HelperFunc.LanletraCookie(m_AppData.ServerUsername, m_AppData.ServerPassword))
             stream_Down = client.OpenRead(URL)
             br_REMOTE = New System.IO.BinaryReader(stream_Down)
-            bw_LOCAL = New System.IO.BinaryWriter(System.IO.File.OpenWrite(m_szFilename))
+            bw_LOCAL = New System.IO.BinaryWriter(System.IO.File.Create(m_szFilename))
             Dim bAbort As Boolean = False
             BytesCount = 0
             Do
@@ -111,9 +116,10 @@ Public Class FormTicketAttachmentDownload
                 End If
                 BytesCount = BytesCount + nReadSize
                 bw_LOCAL.Write(buffer, 0, nReadSize)
-                Label_RECV.Text = HelperFunc.GetSizeDescription(BytesCount)
-
-                ProgressBar1.Value = BytesCount
+                Me.Invoke(New Action(Sub()
+                                         Label_RECV.Text = HelperFunc.GetSizeDescription(BytesCount)
+                                         ProgressBar1.Value = BytesCount
+                                     End Sub))
 
                 Application.DoEvents()
             Loop

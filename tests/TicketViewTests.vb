@@ -75,14 +75,16 @@ Public Class TicketViewTests
         End Using
     End Sub
 
-    ' Download saves the stored attachment's bytes where the save dialog says.
+    ' Download saves the stored attachment's bytes where the save dialog says, replacing a larger
+    ' file that stands there.
     <Fact>
     Public Sub DownloadSavesTheAttachment()
         Dim A As AppData = Login("locator1", "Loc#3", AppData.UserType.Locator)
         Dim szFile As String = Path.Combine(A.m_szAppDataFolder, "site.png")
+        File.WriteAllBytes(szFile, New Byte(999999) {})
         Using F As FormViewTicket_IR = Open(A, 2, "AL")
             Reveal(Ctl(Of ListView)(F, "ListViewAttachments")).Items(0).Selected = True
-            Run(Sub() Click(F, "btnAttachmentDownload"), FileDialog(szFile))
+            Run(Sub() Click(F, "btnAttachmentDownload"), FileDialog(szFile), Msg("already exists"))
         End Using
         Assert.Equal(CType(Query(A, "SELECT [data] FROM [Ticket_Attachments] WHERE [tid] = 2 ORDER BY [id]").Rows(0)(0), Byte()), File.ReadAllBytes(szFile))
     End Sub
