@@ -521,6 +521,7 @@ Partial Public Class WebTMSUI4
           ' share one slot. Index range is 0 to 1439; 14:05 maps to 845.
           i = CInt(CType(.Item("received"), DateTime).Hour * 60 + CType(.Item("received"), DateTime).Minute)
           ptCur(i) += 1   '<-- ALL RECORDS WITHIN LAST 24 HOURS
+          ptAll(i) += 1
           nAllCount += 1
 
           ' Types other than the four listed count toward the total only. A DBNull "type" or

@@ -84,7 +84,9 @@ Public Class MainWindowTests
         Try
             ClickTask(UI, "Task_TM_Welcome")
             Assert.Equal("Example Utilities Co", Field(Of Label)(UI, "Label_OVERVIEW_CustomerName").Text)
-            Assert.NotNull(Field(Of PictureBox)(UI, "PictureBoxSystemOverview").Image)
+            ' The upper plot draws the mail received today in yellow.
+            Dim Graph As Bitmap = CType(Field(Of PictureBox)(UI, "PictureBoxSystemOverview").Image, Bitmap)
+            Assert.True(Enumerable.Range(0, Graph.Width * Graph.Height \ 2).Select(Function(n) Graph.GetPixel(n Mod Graph.Width, n \ Graph.Width)).Any(Function(c) c.R > 100 AndAlso c.G > 100 AndAlso c.B < 60))
             Dim Summary As ListView = Lv(UI, "ListViewSummary")
             Assert.Equal({"locator1", "locator2"}, Summary.Items.Cast(Of ListViewItem).Select(Function(I) I.Text).OrderBy(Function(s) s))
 
