@@ -191,12 +191,12 @@ Public Class FormCopyClipboard
             For iIndex = 1 To lvi.SubItems.Count
                 szItem = lvi.SubItems(iIndex - 1).Text
 
-                ' A trailing " PM" is dropped when the rest parses as a date, and " AM" is kept.
-                ' Widths were measured before this, so such columns keep 3 extra characters of
-                ' padding.
+                ' A date ending in " PM" is written in the list's 24-hour form, so 3/5/2024 2:07 PM
+                ' becomes 2024/03/05 14:07; " AM" is kept. Widths were measured before this, so such
+                ' columns keep the extra padding.
                 If szItem.Trim().Length >= 4 AndAlso _
                     szItem.EndsWith(" PM") AndAlso IsDate(szItem.Substring(0, szItem.Length - 3)) Then
-                    szItem = szItem.Substring(0, szItem.Length - 3)
+                    szItem = CDate(szItem).ToString("yyyy/MM/dd HH:mm")
                 End If
                 szFormat = String.Format("{0}0,-{1}:G{2}", "{", iMaxCharacterCount(iIndex).ToString, "}")
                 sb.AppendFormat(szFormat, szItem)

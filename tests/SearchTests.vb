@@ -139,6 +139,9 @@ Public Class SearchTests
         Assert.Equal("""Ticket""" & vbTab & """Type""" & vbTab & vbCrLf & vbCrLf & """A000100001-000""" & vbTab & """EMERGENCY""" & vbTab & vbCr & """A000100002-000""" & vbTab & """NORMAL""" & vbTab & vbCr, copy("RadioButtonExcel", True, False))
         L.Items(1).SubItems(1).Text = "NORMAL ""B"""
         Assert.Equal("""Ticket"",""Type""" & vbCrLf & """A000100002-000"",""NORMAL """"B""""""" & vbCrLf, copy("RadioButtonCSV", True, True))
+        ' An afternoon time keeps its hour, in the list's 24-hour form.
+        L.Items(1).SubItems(1).Text = "3/5/2024 2:07 PM"
+        Assert.Equal("A000100002-000  2024/03/05 14:07" & vbCrLf, copy("RadioButtonText", False, True))
         File.Delete(szFile)
         owner.Dispose()
     End Sub
