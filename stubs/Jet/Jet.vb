@@ -102,8 +102,8 @@ Public Class OleDbCommand
     End Sub
 
     ''' <summary>
-    ''' Rewrites Jet date literals (#3/5/2024 2:07 PM#, month first under any culture, as Jet reads them) as ISO text,
-    ''' the form SQLite compares and reads back as dates. Quoted text is left as it is.
+    ''' Rewrites Jet date literals (#3/5/2024 2:07 PM#, month first under any culture, as Jet reads
+    ''' them) as ISO text, the form SQLite compares and reads back as dates. Quoted text is left as it is.
     ''' </summary>
     Public Shared Function TranslateJetSQL(ByVal szSQL As String) As String
         Dim sb As New StringBuilder(szSQL.Length + 16)
